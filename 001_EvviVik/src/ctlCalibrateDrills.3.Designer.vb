@@ -1,0 +1,5 @@
+Partial Class ctlCalibrateDrills
+    Inherits BaseUC
+
+    Public WithEvents TableLayoutPanel6 As TableLayoutPanel
+End Class

@@ -1,0 +1,5 @@
+Partial Class ctlSystemSettings
+    Inherits BaseUC
+
+    Public WithEvents TableLayoutPanel14 As TableLayoutPanel
+End Class

@@ -1,0 +1,17 @@
+Partial Public Class ctlSystemSettings
+    Inherits EvviVik.BaseUC
+
+    Private Sub btnMergeFormat_Click(sender As Object, e As EventArgs) Handles btnMergeFormat.Click
+        ' The three flags are passed positionally; check ShowScreen's parameter order before
+        ' changing any of them.
+        ShowScreen(ShowScreenTypes.Merge, True, False, True)
+    End Sub
+    ''' <summary>
+    ''' The method name does not match the button; the Handles clause is what wires this to
+    ''' btnUserList, so renaming either side needs the clause updated too.
+    ''' </summary>
+    Private Sub btnSecurity_Click(sender As Object, e As EventArgs) Handles btnUserList.Click
+        ' ShowDialog is modal, so this handler does not return until the user list is closed.
+        frmUsers.ShowDialog()
+    End Sub
+End Class
