@@ -1313,9 +1313,21 @@ EXIT_NOW:
 
 #Region "Read Machine Information"
     ''' <summary>
+    ''' The update server's folder: MachineSettings.ini [MachineSettings] UpdateServer, or the maker's
+    ''' server when the key is missing.
+    ''' </summary>
+    Public Function UpdateServer() As String
+
+        Dim strInput As New System.Text.StringBuilder(260)
+        GetPrivateProfileString("MachineSettings", "UpdateServer", "http://www.soltalingroup.example/ATI/files/RhinoFAB/", strInput, strInput.Capacity, GetAppPath() & "\MachineSettings.ini")
+        Return strInput.ToString
+
+    End Function
+
+    ''' <summary>
     ''' Reads MachineSettings.ini from the application folder. A missing file, or a missing
     ''' FirstTime, Type, Direction or EncoderNumerator value, shows a message and ends the program
-    ''' with End. WriteParameters and MoxaIP have fallbacks.
+    ''' with End. WriteParameters, MoxaIP, Controller1IP and Controller2IP have fallbacks.
     ''' </summary>
     Public Sub ReadMachineSettings()
 
@@ -1426,6 +1438,17 @@ EXIT_NOW:
         Else
             IPAddr = strInput.ToString
         End If
+        strInput.Clear()
+
+        ' The controller addresses keep their built-in values (YASKAWA.vb) when the keys are absent.
+        strInput = New System.Text.StringBuilder(20)
+        iReturn = GetPrivateProfileString("MachineSettings", "Controller1IP", "", strInput, strInput.Capacity, GetAppPath() & "\MachineSettings.ini")
+        If iReturn > 0 AndAlso strInput.ToString <> "" Then Controller1IP = strInput.ToString
+        strInput.Clear()
+
+        strInput = New System.Text.StringBuilder(20)
+        iReturn = GetPrivateProfileString("MachineSettings", "Controller2IP", "", strInput, strInput.Capacity, GetAppPath() & "\MachineSettings.ini")
+        If iReturn > 0 AndAlso strInput.ToString <> "" Then Controller2IP = strInput.ToString
         strInput.Clear()
 
         Exit Sub

@@ -365,7 +365,7 @@ Err_:
         ' gives 7.
         If str1_end = -1 Then str1_end = Len(STRING1) - str1_begin + 1
 
-        MATCH = InStr(CShort(Mid(STRING1, str1_begin, str1_end)), STRING2, STARTPOS)
+        MATCH = InStr(STARTPOS, Mid(STRING1, str1_begin, str1_end), STRING2)
 
         Exit Function
 Err_:

@@ -1,4 +1,3 @@
-Imports YaskawaControls.Yaskawa.RobotMotionControl
 Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1Input
 Imports System.Runtime.InteropServices
@@ -112,7 +111,7 @@ Partial Module YASKAWA
 Retry_move:
         completed = YasTriggerAbsoluteState(Motor, False) 'disable trigger
         completed = YasTriggerRelativeState(Motor, False) 'disable trigger
-        start_clock = Timer
+        start_clock = DateAndTime.Timer
         Call Wait(0.05)
         If Stop_Button(0) = True Then StopAllOilers() : Exit Sub
         If SMStop(0, False) Then StopAllOilers() : Exit Sub
@@ -153,18 +152,18 @@ Retry_move:
         retries = 0
         distance_moved = -999
         pusher_pos = SMPosition(mPusher, True)
-        Start_Time = Timer
-        start_clock = Timer
+        Start_Time = DateAndTime.Timer
+        start_clock = DateAndTime.Timer
         ' This loop ends after 0.75 s with no change over 0.01. It also ends after consecutive
         ' still samples of 0.05 s each: more than 10 for the pusher (about 0.55 s) and more than 1
         ' for the other axes.
-        While Math.Abs(Timer - start_clock) < 0.75 'if the move did NOT happen then stop retry, this loop waiting for detectable move
+        While Math.Abs(DateAndTime.Timer - start_clock) < 0.75 'if the move did NOT happen then stop retry, this loop waiting for detectable move
             reading = YasReadPosition(Motor, False)
             If SMStop(0, False) Or Stop_Button(0) Then StopAllOilers() : Exit Sub
             If SystemHalt = True Then StopAllOilers() : Exit Sub
             If Math.Abs(reading - old_reading) > 0.01 Then
                 old_reading = reading
-                start_clock = Timer
+                start_clock = DateAndTime.Timer
                 stopped = False
                 retries = 0
             Else
@@ -183,7 +182,7 @@ Retry_move:
             End If
         End While
 
-        Time_Out = Timer
+        Time_Out = DateAndTime.Timer
         Alarm_num = 0
 
         ' This polls at most 501 times, which is about 25 s, before giving up on settling.

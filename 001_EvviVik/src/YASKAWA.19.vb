@@ -1,5 +1,4 @@
 Imports DorreNo
-Imports MSIYaskawaControls
 Imports System.Reflection
 Partial Module YASKAWA
 

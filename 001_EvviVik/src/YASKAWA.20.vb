@@ -1,9 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports YaskawaControls
-Imports YaskawaControlsInterpolated
-
 Module YASKAWA
     ''' <summary>
     ''' Values count up from 0, so each bit is the member's position; inserting or reordering
@@ -37,5 +34,12 @@ Module YASKAWA
         vib_SetPusherOpenLoop
         vib_SetPusherHomeToIndex
         vib_PauseBetweenInterpolatedMoves
+    End Enum
+
+    ''' <summary>
+    ''' Compared with mBevel, the bevel motor number; a machine without a bevel axis has -1 there.
+    ''' </summary>
+    Public Enum BevelType As Integer
+        No_Bevel = -1
     End Enum
 End Module

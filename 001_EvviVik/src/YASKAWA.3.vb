@@ -1,4 +1,3 @@
-Imports MSIYaskawaControls1400
 Imports EvviVik.modAlnoviaUtils
 Imports EvviVik.modFabFunctions
 Imports EvviVik.modMain

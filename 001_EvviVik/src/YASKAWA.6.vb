@@ -76,7 +76,7 @@ Error_:
         If TESTSTOCK > (MaxDim(0) - 2) Then TESTSTOCK = MaxDim(0) - 2
         If TESTSTOCK < 10 Then TESTSTOCK = 120
         ' Backup is added to the test length before it goes to the loader.
-        Call PID_BELLENO.LOAD_MACHINE(TESTSTOCK + Backup, 0, False)
+        Call PID_TPS.LOAD_MACHINE(TESTSTOCK + Backup, 0, False)
         Stop_Button(0) = False
         Exit Sub
 ErrHandler:

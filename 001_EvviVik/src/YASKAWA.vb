@@ -10,9 +10,12 @@ Partial Module YASKAWA
     Private curr_vel2 As Single
     Private completed As Boolean
     Public DigitalOutputBCD As Long
-    Public YasControl1 As MSIYaskawaControls.iInterface
+    Public YasControl1 As DorreNo.iInterface
     Public YasControl2 As DorreNo.iInterface
-    Public YasControlSigma7 As MSIYaskawaControls1400.YaskawaControlsClass
+    Public YasControlSigma7 As DorreNo.YaskawaControlsClass
+    ' Controller addresses; MachineSettings.ini's Controller1IP and Controller2IP replace them.
+    Public Controller1IP As String = "192.168.42.1"
+    Public Controller2IP As String = "192.168.42.2"
     Private iBadPlungerCount As Integer
 
     Public CONTINU As Integer
@@ -128,11 +131,11 @@ Partial Module YASKAWA
                 Or My.Computer.Name.ToUpper = "DEV-PC4" Or My.Computer.Name.ToUpper = "DEV-PC5" _
                  Or My.Computer.Name = "Dev-Laptop1" Or My.Computer.Name.ToUpper = "DEV-PC6" Or My.Computer.Name.ToUpper = "DEV-PC7" _
                  Or My.Computer.Name.ToUpper = "DEV-PC8" Then
-            If Not My.Computer.Network.Ping("192.168.42.1") Then
+            If Not My.Computer.Network.Ping(Controller1IP) Then
                 If bIsSigma7 Then
-                    YasControlSigma7 = New MSIYaskawaControls1400.YaskawaControlsClass
+                    YasControlSigma7 = New DorreNo.YaskawaControlsClass
                 Else
-                    YasControl1 = New MSIYaskawaControls.YaskawaControlsClass
+                    YasControl1 = New DorreNo.YaskawaControlsClass
                     YasControl2 = New DorreNo.YaskawaControlsClass
                 End If
 
@@ -144,8 +147,8 @@ Partial Module YASKAWA
         ' Sigma7 machines use one controller. Others use YasControl1, plus YasControl2 only when
         ' the machine has drills. Any failed connection sets demo mode and skips the motor search.
         If bIsSigma7 Then
-            YasControlSigma7 = New MSIYaskawaControls1400.YaskawaControlsClass
-            YasControlSigma7.xWriteSetIPAddress("192.168.42.1")
+            YasControlSigma7 = New DorreNo.YaskawaControlsClass
+            YasControlSigma7.xWriteSetIPAddress(Controller1IP)
             completed = YasControlSigma7.xBaseReadConnected
             If Not completed Then
                 Demo = True
@@ -155,8 +158,8 @@ Partial Module YASKAWA
                 Wait(1)
             End If
         Else
-            YasControl1 = New MSIYaskawaControls.YaskawaControlsClass
-            YasControl1.xWriteSetIPAddress("192.168.42.1")
+            YasControl1 = New DorreNo.YaskawaControlsClass
+            YasControl1.xWriteSetIPAddress(Controller1IP)
             completed = YasControl1.xBaseReadConnected
 
             If Not completed Then
@@ -167,7 +170,7 @@ Partial Module YASKAWA
 
                 If bHasDrills Then
                     YasControl2 = New DorreNo.YaskawaControlsClass
-                    YasControl2.xWriteSetIPAddress("192.168.42.2")
+                    YasControl2.xWriteSetIPAddress(Controller2IP)
                     completed = YasControl2.xBaseReadConnected
                     If Not completed Then
                         Demo = True

@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports System.Threading
 Imports System.Xml.Serialization
 Imports C1.Win.C1FlexGrid
-Imports YaskawaControls.ClsBaseObject
 Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Imports System.ServiceProcess
@@ -319,17 +318,22 @@ errrestart:
 
         If bIsSigma7 Then
             YasReadPosition = 0
-            ' ExtEncoder picks the auxiliary encoder over the motor position.
-            If ExtEncoder = False Then
-                YasReadPosition = YasControlSigma7.xReadMotionPosition(mPusher)
+            ' ExtEncoder picks the auxiliary encoder over the pusher's motor position.
+            If ExtEncoder = False Or Motor <> mPusher Then
+                YasReadPosition = YasControlSigma7.xReadMotionPosition(Motor)
             Else
                 YasReadPosition = YasControlSigma7.xReadMotionAuxEncoder(mPusher)
             End If
         Else
             YasReadPosition = 0
 
-            If ExtEncoder = False Then
-                YasReadPosition = YasControl1.xReadMotionPosition(mPusher)
+            If ExtEncoder = False Or Motor <> mPusher Then
+                Select Case Motor
+                    Case mPusher, mTZ, mFX, mBZ, DRILL_TOP, DRILL_FNT, DRILL_BTM, mConveyor, mStroke, mMiter
+                        YasReadPosition = YasControl1.xReadMotionPosition(Motor)
+                    Case mTX, mTY, mFZ, mFY, mBX, mBY, SAW_MOTOR
+                        YasReadPosition = YasControl2.xReadMotionPosition(Motor)
+                End Select
             Else
                 YasReadPosition = YasControl1.xReadMotionAuxEncoder(mPusher)
             End If

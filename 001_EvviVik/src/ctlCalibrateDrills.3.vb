@@ -256,7 +256,7 @@ errHandler:
 
     Private Sub btnSelectPart_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSelectPart.Click
         SelectPartBool = True
-        ShowScreen(ShowScreenTypes.SelectExtrusion, True, False, True)
+        ShowScreen(ShowScreenTypes.PartsLibrary, True, False, True)
     End Sub
 
     ''' <summary>

@@ -126,6 +126,7 @@ Partial Public Class ctlCalibrateDrills
 
             txtTopIPlane.Text = NullCheckNum(DV.Item(0)("IPlaneTop"), 3)
             txtFrontIPlane.Text = NullCheckNum(DV.Item(0)("IPlaneFront"), 3)
+            txtBottomIPlane.Text = NullCheckNum(DV.Item(0)("IPlaneBottom"), 3)
             txtBackIPlane.Text = NullCheckNum(DV.Item(0)("IPlaneBack"), 3)
             txtTrim.Text = NullCheckNum(DV.Item(0)("Trim"), 3)
             txtCutLength.Text = NullCheckNum(DV.Item(0)("CutLength"), 3)

@@ -1,4 +1,4 @@
-Imports EvviVik.modBELLENOGlobals
+Imports EvviVik.modTPSGlobals
 Public Class ctlCalibratePusher
 
     Private Sub btnCalibrate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalibrate.Click
@@ -462,7 +462,7 @@ ErrorMessage:
 
 
     Private Sub btnExit_Click(sender As Object, e As EventArgs) Handles btnExit.Click
-        ShowScreen(ShowScreenTypes.scrMainMenu, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
     End Sub
 
     Private Sub btnSawOutClamp_Click(sender As Object, e As EventArgs) Handles btnSawOutClamp.Click

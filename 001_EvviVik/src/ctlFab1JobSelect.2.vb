@@ -46,24 +46,24 @@ Partial Public Class ctlFab1JobSelect
                 For i As Integer = 0 To dataCM.Count - 1
                     data.RowFilter = "Name = '" & dataCM(i).Item("PartName") & "' AND Finish = '" & dataCM(i).Item("Finish") & "'"
                     If data.Count > 0 Then
-                        ShowScreen(ShowScreenTypes.Fab1ColorSelect, True, False, True)
+                        ShowScreen(ShowScreenTypes.ColorMenu, True, False, True)
                         btnSelectList.Enabled = True
                         Exit Sub
                     End If
                 Next
 
-                ' Clearance is compared as the text "1". Level 1 gets the operator material
-                ' confirmation; every other level gets the standard one.
+                ' Clearance is compared as the text "1". Level 1 and every other level go on
+                ' to the cut list.
                 If CurrentClearanceLevel = "1" Then
-                    ShowScreen(ShowScreenTypes.Fab1OperatorOrderMaterialConfirm, True, False, True)
+                    ShowScreen(ShowScreenTypes.Fab2CutList, True, False, True)
                 Else
-                    ShowScreen(ShowScreenTypes.Fab1MaterialConfirm, True, False, True)
+                    ShowScreen(ShowScreenTypes.Fab2CutList, True, False, True)
                 End If
             Else
                 If CurrentClearanceLevel = "1" Then
-                    ShowScreen(ShowScreenTypes.Fab1OperatorOrderMaterialConfirm, True, False, True)
+                    ShowScreen(ShowScreenTypes.Fab2CutList, True, False, True)
                 Else
-                    ShowScreen(ShowScreenTypes.Fab1MaterialConfirm, True, False, True)
+                    ShowScreen(ShowScreenTypes.Fab2CutList, True, False, True)
                 End If
             End If
         End If

@@ -477,7 +477,7 @@ L0:
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
     ' Defaults are saved before the screen is switched.
     Call PID_TPS.Update_defaults()
-        ShowScreen(ShowScreenTypes.Screen_Argos_Selection, True, False, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, False, True)
 
     End Sub
 

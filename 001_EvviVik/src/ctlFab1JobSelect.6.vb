@@ -2,7 +2,7 @@ Partial Public Class ctlFab1JobSelect
     Inherits BaseUC
 
     ''' <summary>
-    ''' Creates an empty custom order named by the user, then opens the type-select screen for it.
+    ''' Creates an empty custom order named by the user, then opens its cut list.
     ''' </summary>
     Private Sub btnCreateList_Click(sender As System.Object, e As System.EventArgs) Handles btnCreateList.Click
         On Error GoTo err_Renamed
@@ -42,7 +42,7 @@ Partial Public Class ctlFab1JobSelect
 
         FabRun.IsCustom = True
 
-        ShowScreen(ShowScreenTypes.Screen_Window_TypeSelect, True, False, True)
+        ShowScreen(ShowScreenTypes.Fab2CutList, True, False, True)
 
         btnCreateList.Enabled = True
 

@@ -70,8 +70,8 @@ Partial Public Class ctlFab1JobSelect
     Friend WithEvents btnMarkComplete As Button
     Friend WithEvents btnRunTime As Button
     Friend WithEvents btnRefresh As Button
-    Friend WithEvents MouseDownTimer As Timer
-    Friend WithEvents tmrEstimate As Timer
+    Friend WithEvents MouseDownTimer As System.Windows.Forms.Timer
+    Friend WithEvents tmrEstimate As System.Windows.Forms.Timer
     Friend WithEvents btnCancelOrder As Button
 
     Dim MousedownStopWatch As New Stopwatch

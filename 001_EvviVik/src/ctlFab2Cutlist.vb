@@ -391,7 +391,7 @@ Public Class ctlFab2Cutlist
                 VERIFY_CUTLIST_DATA(FabRun.OrderID)
             End If
 
-            ShowScreen(ShowScreenTypes.ctlFabList, True, False, True)
+            ShowScreen(ShowScreenTypes.Fab3SelectPart, True, False, True)
             frmMain.Cursor = Cursors.Default
             btnFabList.Enabled = True
         Catch
@@ -658,7 +658,7 @@ Public Class ctlFab2Cutlist
                         bChanged = False
                 End Select
             End If
-            ShowScreen(ShowScreenTypes.ctlMainMenu, True, False, True)
+            ShowScreen(ShowScreenTypes.MainMenu, True, False, True)
         Catch
             SafelyDisplayError(Err.Description, "")
         End Try

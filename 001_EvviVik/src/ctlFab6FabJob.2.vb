@@ -24,7 +24,7 @@ Partial Public Class ctlFab6FabJob
         ' The button is disabled only while ShowScreen runs and is enabled again when the call
         ' returns. If ShowScreen throws, the next line is skipped and the button stays disabled.
         btnPullList.Enabled = False
-        modScreens.ShowScreen(modScreens.ShowScreenTypes.CutLists, True, False, True)
+        modScreens.ShowScreen(modScreens.ShowScreenTypes.Fab5PullList, True, False, True)
         btnPullList.Enabled = True
     End Sub
 

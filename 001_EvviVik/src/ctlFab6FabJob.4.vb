@@ -3,8 +3,8 @@ Imports EvviVik.modAlnoviaUtils
 Imports EvviVik.modFabFunctions
 Imports EvviVik.modOptimize
 Imports EvviVik.modPartFunctions
-Imports EvviVik.modBELLENOGlobals
-Imports EvviVik.PID_BELLENO
+Imports EvviVik.modTPSGlobals
+Imports EvviVik.PID_TPS
 Imports EvviVik.TPSUTIL
 Imports EvviVik.YASKAWA
 

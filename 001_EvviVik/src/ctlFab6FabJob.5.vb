@@ -57,8 +57,8 @@ Partial Public Class ctlFab6FabJob
             ' The log file is exported here only when AutoExport is set to "Every Job".
             If AutoExport = "Every Job" Then ExportLogFile()
 
-            YasTriggerJog(mBevelDrive)
-            YasTriggerJog(SAW_MOTOR)
+            YasTriggerJog(mBevelDrive, False)
+            YasTriggerJog(SAW_MOTOR, False)
 
             message = "JOB COMPLETED."
             Call OPTMSG(message)
@@ -104,7 +104,7 @@ Partial Public Class ctlFab6FabJob
             ' the batch value are doubled before it goes into the SQL.
             NewView = GetDataView(sQuery, DataDB)
 
-            ' When the batch is finished the color menu is shown. Otherwise the batch menu is
+            ' When the batch is finished the color menu is shown. Otherwise part selection is
             ' shown, with ColorMenu on the stack so Back returns to it.
             If NewView.Count = 0 Then 'Finished with batch
                 message = FabRun.Color & " BATCH " & FabRun.Batch & " COMPLETED."
@@ -123,7 +123,7 @@ Partial Public Class ctlFab6FabJob
                 ScreenStack.Push(ShowScreenTypes.MainMenu)
                 ScreenStack.Push(ShowScreenTypes.Fab1Job)
                 ScreenStack.Push(ShowScreenTypes.ColorMenu)
-                ShowScreen(ShowScreenTypes.BatchMenu)
+                ShowScreen(ShowScreenTypes.Fab3SelectPart)
             End If
         End If
         Exit Sub

@@ -183,8 +183,8 @@ RetryLoad:
         OutfeedCuts = 0
         OldPosition = SMPosition(mPusher, False)
 
-        If (RhinoVersion = modBELLENOGlobals.RV.vRhinoPusher_1) Or (RhinoVersion = modBELLENOGlobals.RV.vRhinoStop_1) Or _
-           (RhinoVersion = modBELLENOGlobals.RV.vRhinoPusher_2) Or (RhinoVersion = modBELLENOGlobals.RV.vRhinoStop_2) Then
+        If (RhinoVersion = modTPSGlobals.RV.vRhinoPusher_1) Or (RhinoVersion = modTPSGlobals.RV.vRhinoStop_1) Or _
+           (RhinoVersion = modTPSGlobals.RV.vRhinoPusher_2) Or (RhinoVersion = modTPSGlobals.RV.vRhinoStop_2) Then
             TheLength = Val(txtStockSize.Text)
         Else
             TheLength = Measure(OldPosition, txtStockSize.Text)

@@ -17,7 +17,7 @@ Public Class ctlMainMenu
     Private Sub btnManualCutting_Click(sender As Object, e As EventArgs) Handles btnManualCutting.Click
 
         Me.Enabled = False
-        ShowScreen(ShowScreenTypes.ManualCutting, True, False, True)
+        ShowScreen(ShowScreenTypes.Manual, True, False, True)
         Me.Enabled = True
 
     End Sub
@@ -31,13 +31,13 @@ Public Class ctlMainMenu
     Private Sub btnFabJob_Click(sender As Object, e As EventArgs) Handles btnFabJob.Click
         Me.Enabled = False
         If Mfg.ToUpper.Contains("EVLETIA") Then CheckForCancelledOrders()
-        ShowScreen(ShowScreenTypes.FabJobScreen, True, False, True)
+        ShowScreen(ShowScreenTypes.Fab1Job, True, False, True)
         Me.Enabled = True
     End Sub
 
     Private Sub btnMachineSetup_Click(sender As Object, e As EventArgs) Handles btnMachineSetup.Click
         Me.Enabled = False
-        ShowScreen(ShowScreenTypes.SystemSetupMenu, True, False, True)
+        ShowScreen(ShowScreenTypes.MachineSetupMenu, True, False, True)
         Me.Enabled = True
     End Sub
 
@@ -278,7 +278,7 @@ ErrHandler:
         tmrDownload.Start()
 
         Dim FileName As String = VersionAvailable.Replace(".", "-")
-        Dim sURL As String = "http://www.soltalingroup.example/ATI/files/RhinoFAB/" + FileName + ".zip"
+        Dim sURL As String = UpdateServer() + FileName + ".zip"
 
         Call DownloadFileASync(sURL, FileName + ".zip")
 
@@ -397,7 +397,7 @@ ErrHandler:
 
         Using writer As New IO.StreamWriter(GetAppPath() + "\UpdateInfo.txt", True)
 
-            writer.WriteLine("http://www.soltalingroup.example/ATI/files/RhinoFAB/" + VersionAvailable.Replace(".", "-") + ".zip")
+            writer.WriteLine(UpdateServer() + VersionAvailable.Replace(".", "-") + ".zip")
             writer.WriteLine(GetAppPath() + "\TempDL " + Now.ToString.Replace("/", "-").Replace(":", "꞉") + ".zip")
             writer.WriteLine(GetAppPath())
 

@@ -24,7 +24,7 @@ Partial Public Class ctlManualCutting
 
 
         'LOAD CUT DESIGN PARAMETERS FROM DATABASE
-        Dim part = GetDataView("SELECT * FROM EXTRUSION WHERE PART_NAME = '" & Replace(SelectedPart, "'", "''") & "'", DataDB, "", True)
+        Dim part = GetDataView("SELECT * FROM EXTRUSION WHERE PART_NAME = '" & Strings.Replace(SelectedPart, "'", "''") & "'", DataDB, "", True)
 
         If part.Table.Rows.Count > 0 Then
             txtHeight.Text = NullCheckNum(part(0)("HEIGHT"), 0)
@@ -66,19 +66,19 @@ Partial Public Class ctlManualCutting
     End Function
 
     Private Sub ctlBackButton1_MouseClickCustom(sender As Object, e As EventArgs) Handles ctlBackButton1.MouseClickCustom
-        ShowScreen(ShowScreenTypes.ScreenHomeGroup, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
         ctlBackButton1.CancelMouseClick = True
         Exit Sub
     End Sub
 
     Private Sub ctlMainMenuButton1_MouseClickCustom(sender As Object, e As EventArgs) Handles ctlMainMenuButton1.MouseClickCustom
-        ShowScreen(ShowScreenTypes.ScreenHomeGroup, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
         ctlMainMenuButton1.CancelMouseClick = True
         Exit Sub
     End Sub
 
     Private Sub btnExit_Click(sender As Object, e As EventArgs) Handles btnExit.Click
-        ShowScreen(ShowScreenTypes.ScreenHomeGroup, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
     End Sub
 
     Private Sub btnLTrim_Click(sender As Object, e As EventArgs) Handles btnLTrim.Click
@@ -293,7 +293,7 @@ Partial Public Class ctlManualCutting
         ' barcodes, so an empty scan never matches a row.
         If Not (RhinoVersion = RV.v545 Or
            RhinoVersion = RV.v145) Then Exit Sub
-        Dim rsbar = GetDataView("SELECT * FROM CUTLIST WHERE (Barcode = '" & Replace(sBarcode, "'", "''") & "') AND (Barcode <> '') AND NOT(Barcode IS NULL)",
+        Dim rsbar = GetDataView("SELECT * FROM CUTLIST WHERE (Barcode = '" & Strings.Replace(sBarcode, "'", "''") & "') AND (Barcode <> '') AND NOT(Barcode IS NULL)",
                                 DataDB, "", True)
         txtBarcode.Text = sBarcode
         ' Only the first matching row is used. Length, quantity and both angles always come from

@@ -51,7 +51,7 @@ Partial Public Class ctlNotcherSettings
         PID_TPS.Update_defaults()
         ' This is reached only when nothing above raised an error; otherwise the operator stays on
         ' this page with the entries still in the boxes.
-        ShowScreen(ShowScreenTypes.SettingsMenuScreen, True, False, True) 'go back to yaskawa settings screen
+        ShowScreen(ShowScreenTypes.MainMenu, True, False, True) 'go back to the main menu
 
         Exit Sub
 
@@ -140,7 +140,7 @@ catchError:
     ''' </summary>
     Private Sub btnExit_Click(sender As Object, e As EventArgs) Handles btnExit.Click
 
-        ShowScreen(ShowScreenTypes.SettingsMenuScreen, True, False, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, False, True)
 
     End Sub
 
@@ -284,7 +284,7 @@ CatchError:
     Private Sub btnMergeFormat_Click(sender As Object, e As EventArgs) Handles btnMergeFormat.Click
 
         ' Opens the merge format screen without applying the edits on this page.
-        ShowScreen(ShowScreenTypes.cmdCreateXMLMergeFiles, True, False, True)
+        ShowScreen(ShowScreenTypes.MergeFileFormat, True, False, True)
 
     End Sub
 

@@ -36,7 +36,7 @@ Partial Public Class ctlSystemSettings
 
         Saw_Kerf = Val(txtSawKerf.Text)
         If SawRPM <> (Val(txtSawRPM.Text)) Then
-            If SAW_MOTOR_IS_ON() Then
+            If YASKAWA.SAW_MOTOR_IS_ON() Then
                 OPTMSG("SAW MOTOR MUST BE TURNED OFF FOR RPM CHANGE TO TAKE EFFECT", False)
             End If
 
@@ -239,7 +239,7 @@ Partial Public Class ctlSystemSettings
         Me.Enabled = False
         Me.Visible = False
 
-        ShowScreen(ShowScreenTypes.vstMainMenu, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
@@ -435,7 +435,7 @@ ErrHandler:
     ''' are not saved.
     ''' </summary>
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
-        ShowScreen(ShowScreenTypes.vstMainMenu, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
     End Sub
 
     Private Sub btnMinAutoload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMinAutoload.Click

@@ -4,7 +4,7 @@ Partial Public Class ctlSystemSettings
     Private Sub btnMergeFormat_Click(sender As Object, e As EventArgs) Handles btnMergeFormat.Click
         ' The three flags are passed positionally; check ShowScreen's parameter order before
         ' changing any of them.
-        ShowScreen(ShowScreenTypes.Merge, True, False, True)
+        ShowScreen(ShowScreenTypes.MergeFileFormat, True, False, True)
     End Sub
     ''' <summary>
     ''' The method name does not match the button; the Handles clause is what wires this to

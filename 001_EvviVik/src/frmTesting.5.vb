@@ -131,12 +131,12 @@ Partial Public Class frmTesting
             TurnOnOutput(OIL_TOP)
             TurnOnOutput(OIL_FNT)
             TurnOnOutput(OIL_BTM)
-            If RhinoVersion = modBELLENOGlobals.RV.v1400 Then TurnOnOutput(OIL_BACK)
+            If RhinoVersion = modTPSGlobals.RV.v1400 Then TurnOnOutput(OIL_BACK)
             Wait(0.125)
             TurnOffOutput(OIL_TOP)
             TurnOffOutput(OIL_FNT)
             TurnOffOutput(OIL_BTM)
-            If RhinoVersion = modBELLENOGlobals.RV.v1400 Then TurnOffOutput(OIL_BACK)
+            If RhinoVersion = modTPSGlobals.RV.v1400 Then TurnOffOutput(OIL_BACK)
             Wait(0.25)
 
         Next

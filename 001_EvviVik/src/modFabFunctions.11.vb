@@ -95,13 +95,13 @@ Partial Module modFabFunctions
                 Select Case modAlnoviaUtils.NullCheckStr(dvPatternList(Pattern).Item("FabLocation"))
                     ' Faces map to 1–4 for GetFabData. Any other FabLocation is ignored.
                     Case "TOP"
-                        PID_BELLENO.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 1)
+                        PID_TPS.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 1)
                     Case "FRONT"
-                        PID_BELLENO.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 2)
+                        PID_TPS.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 2)
                     Case "BOTTOM"
-                        PID_BELLENO.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 3)
+                        PID_TPS.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 3)
                     Case "BACK"
-                        PID_BELLENO.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 4)
+                        PID_TPS.GetFabData(dvPatternList(Pattern).Item("Tool").ToString(), 4)
                 End Select
             Next
 

@@ -52,7 +52,7 @@ L1:
 
         Dim ActPos As Single
         Dim TargetPos As Single
-        Dim Trx As Single = Timer
+        Dim Trx As Single = DateAndTime.Timer
         Dim Tries As Integer
 
         TargetPos = SMPosition(mPusher, False)

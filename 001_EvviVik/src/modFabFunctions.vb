@@ -72,8 +72,8 @@ Load_Stock_Restart:
         End If
 
 
-        PID_BELLENO.READ_HOME(mPusher)
-        PID_BELLENO.SET_HOME()
+        PID_TPS.READ_HOME(mPusher)
+        PID_TPS.SET_HOME()
         LoadMachine = True
         Exit Function
 
@@ -81,8 +81,8 @@ SkipLoad:
 
         ' These machine versions always take the no-autoloader path, whatever the conveyor
         ' setting.
-        If RhinoVersion = modBELLENOGlobals.RV.vRhinoPusher_1 Or RhinoVersion = modBELLENOGlobals.RV.vRhinoStop_1 _
-            Or RhinoVersion = modBELLENOGlobals.RV.vRhinoPusher_2 Or RhinoVersion = modBELLENOGlobals.RV.vRhinoStop_2 Then CONVEYOR_ENABLED = False
+        If RhinoVersion = modTPSGlobals.RV.vRhinoPusher_1 Or RhinoVersion = modTPSGlobals.RV.vRhinoStop_1 _
+            Or RhinoVersion = modTPSGlobals.RV.vRhinoPusher_2 Or RhinoVersion = modTPSGlobals.RV.vRhinoStop_2 Then CONVEYOR_ENABLED = False
 
         If CONVEYOR_ENABLED Then GoTo Autoload Else GoTo Noaltoload
 
@@ -132,7 +132,7 @@ Autoload:
                             ScreenStack.Push(ShowScreenTypes.MainMenu)
                             ScreenStack.Push(ShowScreenTypes.Fab1Job)
                             ScreenStack.Push(ShowScreenTypes.Fab2CutList)
-                            ShowScreen(ShowScreenTypes.PartSelect, True, False, True)
+                            ShowScreen(ShowScreenTypes.Fab3SelectPart, True, False, True)
                             Return False
                         Else
                             GoTo Autoload
@@ -221,7 +221,7 @@ Move_To_Load:
                     BELLENO_Status.Close()
                 End If
             End If
-            PID_BELLENO.LOAD_MACHINE(LoadPos, 0, bSuccess)
+            PID_TPS.LOAD_MACHINE(LoadPos, 0, bSuccess)
             If FabCancel Then Return False
             If Not bSuccess Then
                 ' After a failed autoload both loader flags are dropped, so the jump back to
@@ -367,7 +367,7 @@ Measure_Again:
                 CurctlCalibrateDrills.lblStatus.Text = "MEASURING PART LENGTH..."
             End If
 
-            Response = PID_BELLENO.MeasureStock()
+            Response = PID_TPS.MeasureStock()
             If Stop_Button(0) Or FabCancel Then
                 Halt_ALL_Runs()
                 Return -1
@@ -416,7 +416,7 @@ Measure_Again:
                 If (Response + 0.005) < Val(CurctlFab6FabJob.txtMinLength.Text) And Response <> -1 Then
                     MsgBox("NOT ENOUGH MATERIAL!" & vbCrLf & CurctlFab6FabJob.txtMinLength.Text & " REQUIRED." & Response & " MEASURED.", vbOKOnly, "SHORT MATERIAL")
                     ' Version 545 drives a different roll output from the other versions.
-                    If Not RhinoVersion = modBELLENOGlobals.RV.v545 Then YASKAWA.TurnOffOutput(YASKAWA.ROLL_F_IN) Else YASKAWA.TurnOffOutput(YASKAWA.ROLL_S_IN)
+                    If Not RhinoVersion = modTPSGlobals.RV.v545 Then YASKAWA.TurnOffOutput(YASKAWA.ROLL_F_IN) Else YASKAWA.TurnOffOutput(YASKAWA.ROLL_S_IN)
                     If Stop_Button(0) Or FabCancel Then
                         Halt_ALL_Runs()
                         Return -1

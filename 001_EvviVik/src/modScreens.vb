@@ -476,6 +476,24 @@ ErrHand:
         Resume Next
     End Sub
 
+    ''' <summary>
+    ''' Fills a view from a query whose values are passed as the parameters @p0, @p1, ... in the
+    ''' order given.
+    ''' </summary>
+    Public Function GetParamDataView(ByVal sQuery As String, ByVal ParamArray Values() As Object) As DataView
+        Dim cmd As New SqlClient.SqlCommand(sQuery, DataDB)
+        For i As Integer = 0 To Values.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i.ToString, Values(i))
+        Next
+        Dim DT As New DataTable
+        DT.Locale = System.Globalization.CultureInfo.InvariantCulture
+        Using DA As New SqlClient.SqlDataAdapter(cmd)
+            DA.Fill(DT)
+        End Using
+        cmd.Dispose()
+        Return New DataView(DT)
+    End Function
+
 
     ' to give some screens custom initialization (re-load fresh data)
     Private Sub LoadCustomScreenOptions(ShowScrnType As ShowScreenTypes)

@@ -59,6 +59,7 @@ Module modTPSGlobals
     ''' below.
     ''' </summary>
     Public EngineProcess(11) As Short
+    Public PartCutLength(11) As Single
     ''' <summary>
     ''' Each of these four arrays holds 1501 entries, indices 0 to 1500. They share that bound, so
     ''' any index valid in one is valid in all four.
@@ -74,6 +75,12 @@ Module modTPSGlobals
     Public Stock_Multiplier(11) As Short
     Public LoadList() As String
     Public Stop_Button(11) As Boolean
+    ''' <summary>
+    ''' Indices into Stop_Button. The transport stop is slot 0, the master stop the machine code checks.
+    ''' </summary>
+    Public Enum StringNotch As Integer
+        ST_TRANSPORT = 0
+    End Enum
     Public Decimal_flag As Short
     Public bTestRun As Boolean = False
     Public iTestRunQty As Integer = 1
@@ -193,7 +200,7 @@ Module modTPSGlobals
     ''' <summary>
     ''' Every member has an explicit number, so an Integer stored or compared against RV keeps
     ''' naming the same machine when members are added or reordered. A new member needs a number not
-    ''' yet taken; the highest so far is 21.
+    ''' yet taken; the highest so far is 114.
     ''' </summary>
     Public Enum RV As Integer
         v145 = 0
@@ -218,6 +225,121 @@ Module modTPSGlobals
         v100_Sigma5 = 19 'S 5
         vNotcher = 20
         vNotcher_Sigma5 = 21
+        ' From 22 on, numbered models follow their model number (a variant after its base model),
+        ' then the unnumbered families, the named builds, and the dated builds in date order.
+        ' Every model from v1800 on is homed directly at start-up (MyApplication).
+        v12 = 22
+        v14EUR = 23
+        v16 = 24
+        v19 = 25
+        v84ET = 26
+        v84v3 = 27
+        v102 = 28
+        v125 = 29
+        v130 = 30
+        v131 = 31
+        v135 = 32
+        v140 = 33
+        v145OA = 34
+        v156 = 35
+        v215 = 36
+        v245 = 37
+        v255 = 38
+        v290 = 39
+        v300 = 40
+        v325 = 41
+        v350 = 42
+        v445 = 43
+        v460 = 44
+        v468 = 45
+        v473 = 46
+        v505 = 47
+        v600 = 48
+        v600V1 = 49
+        v600V2 = 50
+        v900 = 51
+        v900_4 = 52
+        v900_5 = 53
+        v1000 = 54
+        v1000_CSB = 55
+        v1000_OBO = 56
+        v1000_PSS = 57
+        v1000_STD = 58
+        v1000_XL = 59
+        v1000_XP = 60
+        v1050_Sigma5 = 61
+        v1135 = 62
+        v1135_1350 = 63
+        v1150_Sigma5 = 64
+        v1200 = 65
+        v1300 = 66
+        v1350_Sigma5 = 67
+        v1500 = 68
+        v1600 = 69
+        v1600_slx = 70
+        v1800 = 71
+        v2000 = 72
+        v2400 = 73
+        v2400_slx = 74
+        v2600_slx = 75
+        v3000 = 76
+        v3001 = 77
+        v3600 = 78
+        v3600_WIN7 = 79
+        v3600_slx = 80
+        v3600XP = 81
+        v3600XP_WIN7 = 82
+        v6000 = 83
+        v8000 = 84
+        vNotcher_NG = 85
+        vRhino1200 = 86
+        DORNER = 87
+        DTCNC_FC = 88
+        DTCNC_FC4 = 89
+        DTCNC_FC4H = 90
+        Quaneren = 91
+        zenritro1400 = 92
+        zenritro1500 = 93
+        Rhino_600_07_17 = 94
+        Rhino_900_06_18 = 95
+        Rhino_600_09_18 = 96
+        Rhino_100_10_18 = 97
+        Rhino_145_10_18 = 98
+        Rhino_545_10_18 = 99
+        Rhino_600_10_18 = 100
+        Rhino_900_10_18 = 101
+        Rhino_950_10_18 = 102
+        Rhino_950_10_18Rev2 = 103
+        Rhino_1100_10_18 = 104
+        Rhino_1150_10_18 = 105
+        Rhino_1350_10_18 = 106
+        Rhino_1400_10_18 = 107
+        Rhino_Stop_03_19 = 108
+        Rhino_100_04_19 = 109
+        Rhino_Stop_04_19 = 110
+        EvviVik_07_19 = 111
+        EvviVik_Auto_11_19 = 112
+        EvviVik_Auto_01_2020 = 113
+        EvviVik_Auto_03_2020 = 114
+    End Enum
+
+    ''' <summary>
+    ''' Frame families whose clamp offsets ClampPositions sets when RhinoVersion holds one of them.
+    ''' The numbers start at 1000, clear of every RV member, so no RV model takes a family's offsets.
+    ''' </summary>
+    Public Enum eRhinoMachineVersion As Integer
+        Pegasus = 1000
+        Metaler = 1001
+        Legacy = 1002
+        Capricorn = 1003
+        TaurusForward = 1004
+        Taurus = 1005
+        Virgo = 1006
+        GeminiScorpio = 1007
+        Libra = 1008
+        Unknown = 1009
+        TaurusII = 1010
+        Sol = 1011
     End Enum
 
     ''' <summary>
@@ -494,6 +616,12 @@ Module modTPSGlobals
 
     Public Automatic As Short
     Public AutomaticSave As Short
+    ''' <summary>
+    ''' Values of Automatic. ManualCut marks the manual cutting screen.
+    ''' </summary>
+    Public Enum AM As Short
+        ManualCut = 1
+    End Enum
     Public New_Stock As Boolean
     Public JOB_NAME As String
     Public PrevJobName As String

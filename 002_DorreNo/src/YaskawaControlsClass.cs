@@ -318,6 +318,39 @@ namespace DorreNo
         }
 
         /// <summary>
+        /// Reads two registers as one int32, decoded as xModbusReadReal decodes a float (the
+        /// inverse of xModbusSetInteger). A failed read is only recorded, and the zeroed buffer
+        /// gives 0.
+        /// </summary>
+        private int xModbusReadLong(int vii_IntegerRegisterOffset)
+        {
+            try
+            {
+                byte[] dst = new byte[4];
+                try
+                {
+                    this.vguser_Modbus.ReadInputRegister(this.vgi_WriteId, Convert.ToUInt16(vii_IntegerRegisterOffset), 2, ref dst, 1);
+                }
+                catch (Exception exception)
+                {
+                    this.xBaseShowMessage(exception.Message, "xModbusReadLong - vguser_Modbus.ReadInputRegister");
+                }
+                byte num = dst[3];
+                dst[3] = dst[2];
+                dst[2] = num;
+                num = dst[1];
+                dst[1] = dst[0];
+                dst[0] = num;
+                return BitConverter.ToInt32(dst, 0);
+            }
+            catch (Exception exception2)
+            {
+                this.xBaseShowMessage(exception2.Message, "YaskawaControls - xModbusReadLong");
+                return 0;
+            }
+        }
+
+        /// <summary>
         /// Keeps a shadow copy of each slot's control word and rewrites the whole word at the
         /// slot's base register. Every bit change resends all bits from this cache, so the cache
         /// must match the controller. vii_WhichAxis must be 0 to 16, and vii_BitOffset 0 to 30.
@@ -832,6 +865,219 @@ namespace DorreNo
                 this.vgb_ReturnBoolean = false;
             }
             return this.vgb_ReturnBoolean;
+        }
+
+        /// <summary>
+        /// The pause-option forms first set bit 23 (pause between interpolated moves) to vib_Pause as
+        /// a level on the set's slot, then add the segment as the plain forms do.
+        /// </summary>
+        public bool xAddPathQueueArcPauseOption(int vii_axisSetNumber, float vif_Radius, float vif_StartAngle, float vif_TraverseAngle, bool vib_Pause)
+        {
+            this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 0x17, vib_Pause);
+            return this.xAddPathQueueArc(vii_axisSetNumber, vif_Radius, vif_StartAngle, vif_TraverseAngle);
+        }
+
+        public bool xAddPathQueueLinePauseOption(int vii_axisSetNumber, float vif_xPos, float vif_yPos, bool vib_Pause)
+        {
+            this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 0x17, vib_Pause);
+            return this.xAddPathQueueLine(vii_axisSetNumber, vif_xPos, vif_yPos);
+        }
+
+        /// <summary>
+        /// IO block n is a 32-bit word at register 2n of the machine area below the first slot, low
+        /// word first, laid out like xModbusSetInteger: inputs in the input table, outputs in the
+        /// holding table. Bit k is input k.
+        /// </summary>
+        public int xReadIOBlock(int vii_BlockNumber)
+        {
+            lock (this.vpu_Lock)
+            {
+                return this.xModbusReadLong(vii_BlockNumber * 2);
+            }
+        }
+
+        public float xReadMotionAuxEncoder(int vii_AxisNumber)
+        {
+            lock (this.vpu_Lock)
+            {
+                // The aux encoder is a float at slot base + 20.
+                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 20);
+            }
+        }
+
+        /// <summary>
+        /// Input register 120 holds the onboard program version as digits: 123 reads "v1.23".
+        /// </summary>
+        public string xReadMotionOnboardVersion()
+        {
+            string str = this.xModbusReadInteger(120, 1).ToString();
+            return "v" + str.Substring(0, 1) + "." + str.Substring(1);
+        }
+
+        /// <summary>
+        /// Writes the whole output block (see xReadIOBlock). Only the low 32 bits of vil_Bits are
+        /// sent.
+        /// </summary>
+        public bool xWriteIOBlock(int vii_BlockNumber, long vil_Bits)
+        {
+            return this.xModbusSetInteger((int) vil_Bits, vii_BlockNumber * 2);
+        }
+
+        public bool xWriteMotionEnableConveyorMove(int vii_AxisNumber, bool vib_Enable)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 0x10, vib_Enable);
+        }
+
+        /// <summary>
+        /// The encoder scale pair for the pusher's external encoder sits in the int gaps at slot
+        /// base + 12 (numerator) and + 14 (denominator).
+        /// </summary>
+        public bool xWriteMotionScaleDenominatorEncoder(int vii_AxisNumber, int vii_Denomenator)
+        {
+            return this.xModbusSetInteger(vii_Denomenator, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 14);
+        }
+
+        public bool xWriteMotionScaleNumeratorEncoder(int vii_AxisNumber, int vii_Numerator)
+        {
+            return this.xModbusSetInteger(vii_Numerator, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 12);
+        }
+
+        /// <summary>
+        /// The spelling the controller 1 build used for xWriteMotionSetAccelerationStop.
+        /// </summary>
+        public bool xWriteMotionSetAcelerationStop(int vii_AxisNumber, float vif_Acceleration)
+        {
+            return this.xWriteMotionSetAccelerationStop(vii_AxisNumber, vif_Acceleration);
+        }
+
+        public bool xWriteMotionSetAuxEncoderOrigin(int vii_AxisNumber, float vif_OriginSetPoint)
+        {
+            return this.xModbusSetReal(vif_OriginSetPoint, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x10);
+        }
+
+        /// <summary>
+        /// Conveyor distance and speed are floats in the two gaps at slot base + 60 and + 0x3e. The
+        /// conveyor moves that distance when bit 16 (enable) is high and bit 17 (continue) rises.
+        /// </summary>
+        public bool xWriteMotionSetConveyorMoveDistance(int vii_AxisNumber, float vif_Distance)
+        {
+            return this.xModbusSetReal(vif_Distance, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 60);
+        }
+
+        public bool xWriteMotionSetConveyorSpeed(int vii_AxisNumber, float vif_Speed)
+        {
+            return this.xModbusSetReal(vif_Speed, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x3e);
+        }
+
+        /// <summary>
+        /// The position an axis backs off to after an E-stop, a float at slot base + 8 (the path
+        /// set id register, which nothing else writes).
+        /// </summary>
+        public bool xWriteMotionSetEstopMoveBackPosition(int vii_AxisNumber, double vid_Position)
+        {
+            return this.xModbusSetReal((float) vid_Position, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 8);
+        }
+
+        /// <summary>
+        /// The name the controller 1 build used for xWriteMotionSetHomingTorque.
+        /// </summary>
+        public bool xWriteMotionSetHomeTorque(int vii_AxisNumber, float torquePercentage)
+        {
+            return this.xWriteMotionSetHomingTorque(vii_AxisNumber, torquePercentage);
+        }
+
+        public bool xWriteMotionSetPusherOpenLoop(int vii_AxisNumber, bool vib_OpenLoop)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 0x15, vib_OpenLoop);
+        }
+
+        public bool xWriteMotionTriggerConveyorContinue(int vii_AxisNumber)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 0x11, 2);
+        }
+
+        public bool xWriteMotionTriggerFindOtherEnd(int vii_AxisNumber, bool vib_Run)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 0x13, vib_Run);
+        }
+
+        /// <summary>
+        /// The controller 1 name for the level form of xWriteMotionTriggerSetOrigin.
+        /// </summary>
+        public bool xWriteMotionTriggerOrigin(int vii_AxisNumber, bool vib_OnOff)
+        {
+            return this.xWriteMotionTriggerSetOrigin(vii_AxisNumber, vib_OnOff);
+        }
+
+        public bool xWriteMotionTriggerResetAbsEncoder(int vii_AxisNumber, bool vib_OnOff)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 6, vib_OnOff);
+        }
+
+        /// <summary>
+        /// Latches the aux encoder origin on bit 24, the first bit above the named ones.
+        /// </summary>
+        public bool xWriteMotionTriggerSetAuxEncoderOrigin(int vii_AxisNumber, bool vib_OnOff)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 0x18, vib_OnOff);
+        }
+
+        /// <summary>
+        /// Level form of the set-origin bit 4: the caller raises and lowers it.
+        /// </summary>
+        public bool xWriteMotionTriggerSetOrigin(int vii_AxisNumber, bool vib_OnOff)
+        {
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 4, vib_OnOff);
+        }
+
+        /// <summary>
+        /// Has the drive store its parameters: a rising edge on bit 15 as in
+        /// xWriteMotionSetDirectionBit, without the bit 7 write, then status is polled every 10 ms
+        /// for up to 15 s until bit 11 (complete) or bit 12 (error). Returns true only when bit 11
+        /// was seen. Bit 15 is lowered on every path; with vib_Write false that is all it does.
+        /// </summary>
+        public bool xWriteParametersToDrive(int vii_AxisNumber, bool vib_Write)
+        {
+            bool flag = false;
+            if (!vib_Write)
+            {
+                return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 0);
+            }
+            try
+            {
+                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15))
+                {
+                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 0);
+                    Thread.Sleep(40);
+                }
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 1);
+                DateTime time = DateTime.Now.AddMilliseconds(15000.0);
+                bool flag2 = false;
+                while (!flag && (!flag2 && (time.CompareTo(DateTime.Now) > 0)))
+                {
+                    Thread.Sleep(10);
+                    int num = this.xReadMotionStatus(vii_AxisNumber);
+                    if (num >= 0)
+                    {
+                        flag = (num & ((int) Math.Pow(2.0, 11.0))) > 0;
+                        flag2 = (num & ((int) Math.Pow(2.0, 12.0))) > 0;
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                this.xBaseShowMessage(exception.Message, "YaskawaControlsClass - xWriteParametersToDrive");
+            }
+            this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 0);
+            return flag;
+        }
+
+        /// <summary>
+        /// The number of VFDs on the machine, an int32 at register 0x3e of the machine area.
+        /// </summary>
+        public bool xWriteVFDQuantity(int vii_Quantity)
+        {
+            return this.xModbusSetInteger(vii_Quantity, 0x3e);
         }
 
         private bool xWriteTrigger(int vii_AxisNumber, int vii_Offset, bool vib_TriggerState)

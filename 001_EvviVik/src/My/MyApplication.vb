@@ -183,12 +183,12 @@ Partial Friend Class MyApplication
                 frmMain.ctlMainMenu1.SSPanel4.BackColor = Color.Gold
             Else
                 ' This comparison relies on the numeric order of the RV values. Every model at or
-                ' above v1800 is homed directly, and lower models open the Railswitch screen
+                ' above v1800 is homed directly, and lower models open the Home Axis screen
                 ' first.
                 If RhinoVersion >= RV.v1800 Then
                     Call SET_HOME
                 Else
-                    ShowScreen(ShowScreenTypes.Railswitch, True)
+                    ShowScreen(ShowScreenTypes.HomeAxis, True)
                 End If
             End If
         End If

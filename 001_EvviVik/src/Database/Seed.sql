@@ -1,0 +1,201 @@
+-- EvviVik database: the rows a machine starts with. Run after Schema.sql on an empty database.
+-- Two models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
+--   4  = RV.v600_2: no drills, pusher only, one controller.
+--   10 = RV.v1100: drills (top, front, bottom heads), two controllers.
+-- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)). Axes routed to the second
+-- controller (topx, topy, frontz, fronty, bottomx, bottomy) take 3, 4, 6, 7, 9, 10, the axis
+-- numbers that controller maps to its slots 0..5; the other axes and the spindles go to the first
+-- controller.
+-- Inputs and outputs: numbers are 1-based, names as DefineSettings looks them up.
+
+-- SystemSettings: one row per model.
+INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
+VALUES (4, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
+GO
+
+INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
+VALUES (10, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 30, 10, 12, 20, 40, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
+GO
+
+-- MotorSettings, model 4: the pusher.
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (4, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+
+-- MotorSettings, model 10: pusher, the three axes of each drill head, the three spindles.
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 2, 'topz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 3, 'topx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 5, 'frontx', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 6, 'frontz', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 8, 'bottomz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 9, 'bottomx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 11, 'drill_top', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 12, 'drill_front', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (10, 13, 'drill_bottom', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+
+-- Inputs, both models.
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 1, 'CONTINUE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 2, 'ADVANCE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 3, 'CONVEYOR', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 4, 'OIL_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 5, 'EYE FAB IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 6, 'EYE FAB OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 7, 'EYE_SAW_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 8, 'EYE_SAW_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 9, 'SAW_DOWN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 10, 'SAW_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 11, 'SAW_MID', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 12, 'SAW_HIGH', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 1, 'CONTINUE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 2, 'ADVANCE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 3, 'CONVEYOR', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 4, 'OIL_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 5, 'EYE FAB IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 6, 'EYE FAB OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 7, 'EYE_SAW_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 8, 'EYE_SAW_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 9, 'SAW_DOWN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 10, 'SAW_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 11, 'SAW_MID', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 12, 'SAW_HIGH', 0)
+GO
+
+-- Outputs, model 4.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 1, 'SAW_EXTEND', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 2, 'CLAMP_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 3, 'ROLL_S_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 4, 'ROLL_S_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 5, 'DUST', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 6, 'OIL_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 7, 'CONV_LIFT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 8, 'YELLOW_LIGHT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 9, 'GREEN_LIGHT', 0)
+GO
+
+-- Outputs, model 10: adds the fab clamps and rollers, the head oilers and the plunger.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 1, 'SAW_EXTEND', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 2, 'CLAMP_F_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 3, 'CLAMP_F_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 4, 'CLAMP_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 5, 'ROLL_F_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 6, 'ROLL_F_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 7, 'ROLL_S_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 8, 'ROLL_S_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 9, 'DUST', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 10, 'OIL_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 11, 'OIL TOP', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 12, 'OIL FRONT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 13, 'OIL BOTTOM', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 14, 'PLUNGER', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 15, 'CONV_LIFT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 16, 'YELLOW_LIGHT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 17, 'GREEN_LIGHT', 0)
+GO
+
+-- MergeInfo: comma-separated .csv job files, the same columns as the built-in default
+-- (1 order, 2 part, 3 finish, 4 quantity, 5 length, 7 remarks, 8 bin, 10 machine; no batch).
+INSERT INTO MergeInfo (FileExtension, F_Delimiter, F_Order, F_Name, F_Finish, F_Quantity, F_Length, F_Bin, F_Remarks, F_Batch, F_Machine)
+VALUES ('.csv', ',', 1, 2, 3, 4, 5, 8, 7, 0, 10)
+GO
+
+-- Parts and the stock to cut them from.
+INSERT INTO Extrusion (PART_NAME, DIENAME, HEIGHT, DEPTH, IPLANETOP, IPLANEFRONT, LeadTrim, TrailTrim, StrokeSpeed, Saw_kerf, Offset, OIL)
+VALUES ('TEST-100', 'TEST-100', 3.25, 2, 0, 0, 0.5, 0.5, 0, 0.125, 0, 0)
+GO
+INSERT INTO Extrusion (PART_NAME, DIENAME, HEIGHT, DEPTH, IPLANETOP, IPLANEFRONT, LeadTrim, TrailTrim, StrokeSpeed, Saw_kerf, Offset, OIL)
+VALUES ('TEST-200', 'TEST-200', 2.5, 1.5, 0, 0, 0.5, 0.5, 0, 0.125, 0, 0)
+GO
+INSERT INTO Stock (PARTNAME, FINISH, LENGTH, QTY, RACKNAME, BINNO) VALUES ('TEST-100', 'WHITE', 288, 50, 'A', 1)
+GO
+INSERT INTO Stock (PARTNAME, FINISH, LENGTH, QTY, RACKNAME, BINNO) VALUES ('TEST-200', 'WHITE', 288, 50, 'A', 2)
+GO
+
+-- Tools for the drill heads. ChuckLibrary2 holds the two chucks the program names; it adds
+-- IsDefault itself and picks the default chuck.
+INSERT INTO DrillLib (DrillName, DrillLen, DrillDia, DrillFeed, DrillRPM, StepLength, StepDia, StepFeed, StepRPM, CSAngle, CSOffset, Image, Collet, OILPPM)
+VALUES ('DRILL-0.250', 3, 0.25, 10, 12000, 0, 0, 0, 0, 0, 0, '', 'ER20', 0)
+GO
+INSERT INTO DrillLib (DrillName, DrillLen, DrillDia, DrillFeed, DrillRPM, StepLength, StepDia, StepFeed, StepRPM, CSAngle, CSOffset, Image, Collet, OILPPM)
+VALUES ('DRILL-0.375', 3.5, 0.375, 8, 10000, 0, 0, 0, 0, 0, 0, '', 'ER20', 0)
+GO
+INSERT INTO ChuckLibrary2 (ChuckName, ChuckType, ColletSize, Dimension1, Dimension2, Dimension3) VALUES ('HSK4001', 'CIRCLE', 'ER20', 1.575, 2.5, 0)
+GO
+INSERT INTO ChuckLibrary2 (ChuckName, ChuckType, ColletSize, Dimension1, Dimension2, Dimension3) VALUES ('HSK3201', 'CIRCLE', 'ER16', 1.26, 2, 0)
+GO

@@ -1,0 +1,2 @@
+Public Class ScreenProps
+End Class

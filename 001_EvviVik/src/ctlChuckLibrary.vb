@@ -1,0 +1,38 @@
+Public Class ctlChuckLibrary
+
+    Private dcChucks As DataCls
+
+    Private Sub ctlChuckLibrary_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CurctlChuckLibrary = Me
+        BottomMenu = tlpBottomMenu
+        Call BindData()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the chuck library (ChuckLibrary2); IsDefault marks the chuck the drill calibration starts with.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Public Sub BindData()
+        On Error GoTo ErrHandler
+        If dcChucks IsNot Nothing Then
+            dcChucks.Dispose()
+            dcChucks = Nothing
+        End If
+        dcChucks = New DataCls("SELECT * FROM ChuckLibrary2", DataDB, True, True, True)
+        dgvChucks.DataSource = dcChucks.DT
+        If dgvChucks.Columns.Contains("PKey") Then dgvChucks.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvChucks.EndEdit()
+        dcChucks.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

@@ -1,0 +1,38 @@
+Public Class ctlColorMenuSettings
+
+    Private dcColorMenu As DataCls
+
+    Private Sub ctlColorMenuSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CurctlColorMenuSettings = Me
+        BottomMenu = tlpBottomMenu
+        Call LoadScreen()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the color menu (ColorMenu): the color and caption each part and finish is run under.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Public Sub LoadScreen()
+        On Error GoTo ErrHandler
+        If dcColorMenu IsNot Nothing Then
+            dcColorMenu.Dispose()
+            dcColorMenu = Nothing
+        End If
+        dcColorMenu = New DataCls("SELECT * FROM ColorMenu", DataDB, True, True, True)
+        dgvColorMenu.DataSource = dcColorMenu.DT
+        If dgvColorMenu.Columns.Contains("PKey") Then dgvColorMenu.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvColorMenu.EndEdit()
+        dcColorMenu.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

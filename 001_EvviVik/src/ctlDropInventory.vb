@@ -1,0 +1,38 @@
+Public Class ctlDropInventory
+
+    Private dcDrops As DataCls
+
+    Private Sub ctlDropInventory_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CurctlDropInventory = Me
+        BottomMenu = tlpBottomMenu
+        Call SetupScreen()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the stored drops (Drops) that the optimiser uses before new stock.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Public Sub SetupScreen()
+        On Error GoTo ErrHandler
+        If dcDrops IsNot Nothing Then
+            dcDrops.Dispose()
+            dcDrops = Nothing
+        End If
+        dcDrops = New DataCls("SELECT * FROM Drops", DataDB, True, True, True)
+        dgvDrops.DataSource = dcDrops.DT
+        If dgvDrops.Columns.Contains("PKey") Then dgvDrops.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvDrops.EndEdit()
+        dcDrops.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

@@ -1,0 +1,3 @@
+Public Class ctlFab4LoadTools
+    Inherits BaseUC
+End Class

@@ -1,0 +1,3 @@
+Public Class ctlFab4LoadTools1Spindle
+    Inherits BaseUC
+End Class

@@ -1,0 +1,38 @@
+Public Class ctlMergeFormat
+
+    Private dcMergeInfo As DataCls
+
+    Private Sub ctlMergeFormat_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CurctlMergeFormat = Me
+        BottomMenu = tlpBottomMenu
+        Call LoadScreen()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the merge formats (MergeInfo): for each file extension, the delimiter and the field number of each cut-list column.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Public Sub LoadScreen()
+        On Error GoTo ErrHandler
+        If dcMergeInfo IsNot Nothing Then
+            dcMergeInfo.Dispose()
+            dcMergeInfo = Nothing
+        End If
+        dcMergeInfo = New DataCls("SELECT * FROM MergeInfo", DataDB, True, True, True)
+        dgvMergeInfo.DataSource = dcMergeInfo.DT
+        If dgvMergeInfo.Columns.Contains("PKey") Then dgvMergeInfo.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvMergeInfo.EndEdit()
+        dcMergeInfo.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

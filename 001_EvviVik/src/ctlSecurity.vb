@@ -1,0 +1,37 @@
+Public Class ctlSecurity
+
+    Private dcUsers As DataCls
+
+    Private Sub ctlSecurity_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        BottomMenu = tlpBottomMenu
+        Call LoadUsers()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the users (Users) with their passwords and clearance levels.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Private Sub LoadUsers()
+        On Error GoTo ErrHandler
+        If dcUsers IsNot Nothing Then
+            dcUsers.Dispose()
+            dcUsers = Nothing
+        End If
+        dcUsers = New DataCls("SELECT * FROM Users", DataDB, True, True, True)
+        dgvUsers.DataSource = dcUsers.DT
+        If dgvUsers.Columns.Contains("PKey") Then dgvUsers.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvUsers.EndEdit()
+        dcUsers.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

@@ -1,0 +1,38 @@
+Public Class ctlStockInventory
+
+    Private dcStock As DataCls
+
+    Private Sub ctlStockInventory_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CurctlStockinventory = Me
+        BottomMenu = tlpBottomMenu
+        Call SetupScreen()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the stock lengths in the racks (Stock) that the optimiser cuts from.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Public Sub SetupScreen()
+        On Error GoTo ErrHandler
+        If dcStock IsNot Nothing Then
+            dcStock.Dispose()
+            dcStock = Nothing
+        End If
+        dcStock = New DataCls("SELECT * FROM Stock", DataDB, True, True, True)
+        dgvStock.DataSource = dcStock.DT
+        If dgvStock.Columns.Contains("PKey") Then dgvStock.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvStock.EndEdit()
+        dcStock.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

@@ -1,0 +1,38 @@
+Public Class ctlToolLibrary
+
+    Private dcTools As DataCls
+
+    Private Sub ctlToolLibrary_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        CurctlToolLibrary = Me
+        BottomMenu = tlpBottomMenu
+        Call SetupScreen()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the drill library (DrillLib) that the fab runs and the drill calibration read their tools from.
+    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' </summary>
+    Public Sub SetupScreen()
+        On Error GoTo ErrHandler
+        If dcTools IsNot Nothing Then
+            dcTools.Dispose()
+            dcTools = Nothing
+        End If
+        dcTools = New DataCls("SELECT * FROM DrillLib", DataDB, True, True, True)
+        dgvTools.DataSource = dcTools.DT
+        If dgvTools.Columns.Contains("PKey") Then dgvTools.Columns("PKey").Visible = False
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        On Error GoTo ErrHandler
+        dgvTools.EndEdit()
+        dcTools.UpdateTable()
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+End Class

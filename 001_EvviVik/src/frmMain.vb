@@ -1,0 +1,7 @@
+''' <summary>
+''' The main window. Every screen gets its own page on C1TabCenter (modScreens.ShowScreen); the
+''' main menu stays on the fixed page C1DockingTabPage2.
+''' </summary>
+Public Class frmMain
+
+End Class
