@@ -1,8 +1,16 @@
 #!/bin/bash
 # Builds everything and runs every test project under Mono (and Xvfb for the WinForms parts).
+# The tests run in a network namespace of their own with only the loopback device (needs root), so
+# the program's computer name resolves through /etc/hosts to 127.0.0.1 and nothing leaves this
+# machine.
 set -uo pipefail
 cd "$(dirname "$0")"
-dotnet build EvviVik.sln -nologo -v q || exit 1
+if [ -z "${EVVIVIK_IN_NETNS:-}" ]; then
+  dotnet build EvviVik.sln -nologo -v q || exit 1
+  grep -qw "$(hostname)" /etc/hosts || echo "127.0.0.1 $(hostname)" >> /etc/hosts
+  exec env EVVIVIK_IN_NETNS=1 unshare -n "$0" "$@"
+fi
+ip link set lo up
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 export MONO_IOMAP=all
 passed=0; failed=0

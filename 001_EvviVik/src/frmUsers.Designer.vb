@@ -24,6 +24,7 @@ Partial Class frmUsers
     Private Sub InitializeComponent()
         Me.dgvUsers = New System.Windows.Forms.DataGridView()
         Me.pnlButtons = New System.Windows.Forms.Panel()
+        Me.btnAdd = New System.Windows.Forms.Button()
         Me.btnSave = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
         CType(Me.dgvUsers, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -32,6 +33,7 @@ Partial Class frmUsers
         '
         'dgvUsers
         '
+        Me.dgvUsers.AllowUserToAddRows = False
         Me.dgvUsers.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvUsers.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvUsers.Name = "dgvUsers"
@@ -40,6 +42,7 @@ Partial Class frmUsers
         '
         'pnlButtons
         '
+        Me.pnlButtons.Controls.Add(Me.btnAdd)
         Me.pnlButtons.Controls.Add(Me.btnSave)
         Me.pnlButtons.Controls.Add(Me.btnClose)
         Me.pnlButtons.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -47,15 +50,27 @@ Partial Class frmUsers
         Me.pnlButtons.Size = New System.Drawing.Size(800, 60)
         Me.pnlButtons.TabIndex = 1
         '
+        'btnAdd
+        '
+        Me.btnAdd.BackColor = System.Drawing.Color.DimGray
+        Me.btnAdd.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
+        Me.btnAdd.ForeColor = System.Drawing.Color.White
+        Me.btnAdd.Location = New System.Drawing.Point(12, 5)
+        Me.btnAdd.Name = "btnAdd"
+        Me.btnAdd.Size = New System.Drawing.Size(150, 50)
+        Me.btnAdd.TabIndex = 2
+        Me.btnAdd.Text = "ADD USER"
+        Me.btnAdd.UseVisualStyleBackColor = False
+        '
         'btnSave
         '
         Me.btnSave.BackColor = System.Drawing.Color.DimGray
         Me.btnSave.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
         Me.btnSave.ForeColor = System.Drawing.Color.White
-        Me.btnSave.Location = New System.Drawing.Point(12, 5)
+        Me.btnSave.Location = New System.Drawing.Point(174, 5)
         Me.btnSave.Name = "btnSave"
         Me.btnSave.Size = New System.Drawing.Size(150, 50)
-        Me.btnSave.TabIndex = 2
+        Me.btnSave.TabIndex = 3
         Me.btnSave.Text = "SAVE"
         Me.btnSave.UseVisualStyleBackColor = False
         '
@@ -67,7 +82,7 @@ Partial Class frmUsers
         Me.btnClose.Location = New System.Drawing.Point(638, 5)
         Me.btnClose.Name = "btnClose"
         Me.btnClose.Size = New System.Drawing.Size(150, 50)
-        Me.btnClose.TabIndex = 3
+        Me.btnClose.TabIndex = 4
         Me.btnClose.Text = "CLOSE"
         Me.btnClose.UseVisualStyleBackColor = False
         '
@@ -91,6 +106,7 @@ Partial Class frmUsers
 
     Friend WithEvents dgvUsers As DataGridView
     Friend WithEvents pnlButtons As Panel
+    Friend WithEvents btnAdd As Button
     Friend WithEvents btnSave As Button
     Friend WithEvents btnClose As Button
 End Class

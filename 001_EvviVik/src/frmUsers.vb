@@ -17,6 +17,13 @@ ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    ''' <summary>
+    ''' Rows are added here rather than through the grid's empty last row.
+    ''' </summary>
+    Private Sub btnAdd_Click(sender As Object, e As EventArgs) Handles btnAdd.Click
+        dcUsers.DT.Rows.Add(dcUsers.DT.NewRow)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
         dgvUsers.EndEdit()

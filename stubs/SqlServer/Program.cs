@@ -5,22 +5,25 @@
 //   dotnet run --project stubs/SqlServer -- --db EvviVik.sqlite --fresh --init Schema.sql --init Seed.sql
 //
 // --db FILE      SQLite file for the catalog (default EvviVik.sqlite); other catalogs a client asks
-//                for (Initial Catalog or AttachDbFilename) live in FILE's folder as <name>.sqlite
-// --fresh        delete FILE first; --init scripts (T-SQL, batches split by GO lines) run when FILE is new
+//                for (Initial Catalog or AttachDbFilename) start empty, beside it as FILE.<name>.sqlite
+// --fresh        delete those files first; --init scripts (T-SQL, batches split by GO lines) run when
+//                FILE is new
 // --catalog NAME the main catalog (default EvviVik); --instance NAME (default SQLEXPRESS)
 // --host ADDR    address to listen on (default 127.0.0.1); --port N TCP port (default 0 = any free)
+// SQLSTANDIN_TRACE=1 in the environment prints every statement to stderr; errors are always printed.
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
+using System.Text.RegularExpressions;
 
 sealed class Server
 {
-    public readonly string Catalog, Folder;
+    public readonly string Catalog, File;
     readonly Dictionary<string, Engine> engines = new(StringComparer.OrdinalIgnoreCase);
 
-    public Server(Engine main, string catalog, string folder)
+    public Server(Engine main, string catalog, string file)
     {
-        Catalog = catalog; Folder = folder; engines[catalog] = main;
+        Catalog = catalog; File = file; engines[catalog] = main;
     }
 
     // The catalog a login asks for: AttachDbFilename names a file, else Initial Catalog; empty = main.
@@ -33,7 +36,7 @@ sealed class Server
             if (!engines.TryGetValue(name, out var e))
             {
                 string file = new string(name.Select(c => char.IsLetterOrDigit(c) || c == '-' || c == '_' ? c : '_').ToArray());
-                engines[name] = e = new Engine(Path.Combine(Folder, file + ".sqlite"));
+                engines[name] = e = new Engine(Path.ChangeExtension(File, file + ".sqlite"));
             }
             return (e, name);
         }
@@ -66,21 +69,36 @@ static class Program
         Encoding.RegisterProvider(CodePagesEncodingProvider.Instance);
         db = Path.GetFullPath(db);
         if (fresh)
-            foreach (var f in new[] { db, db + "-wal", db + "-shm", db + "-journal" })
-                if (File.Exists(f)) File.Delete(f);
+        {
+            string name = Path.GetFileName(db), stem = Path.GetFileNameWithoutExtension(db);
+            var mine = new Regex("^(" + Regex.Escape(name) + "|" + Regex.Escape(stem) + @"\.[\w-]+\.sqlite)(-wal|-shm|-journal)?$");
+            foreach (var f in Directory.GetFiles(Path.GetDirectoryName(db)))
+                if (mine.IsMatch(Path.GetFileName(f))) File.Delete(f);
+        }
         bool isNew = !File.Exists(db);
         var main = new Engine(db);
         if (isNew)
             foreach (var f in inits)
             {
                 try { main.RunScript(File.ReadAllText(f)); }
-                catch (Exception e) { Console.Error.WriteLine($"init {f}: {e.Message}"); return 1; }
+                catch (Exception e)
+                {
+                    Console.Error.WriteLine($"init {f}: {e.Message}");
+                    foreach (var x in new[] { db, db + "-wal", db + "-shm" }) File.Delete(x);
+                    return 1;
+                }
             }
-        var server = new Server(main, catalog, Path.GetDirectoryName(db));
-        var listener = new TcpListener(IPAddress.Parse(host), port);
-        listener.Start();
-        port = ((IPEndPoint)listener.LocalEndpoint).Port;
-        var udp = new UdpClient(new IPEndPoint(IPAddress.Parse(host), 1434));
+        var server = new Server(main, catalog, db);
+        TcpListener listener;
+        UdpClient udp;
+        try
+        {
+            listener = new TcpListener(IPAddress.Parse(host), port);
+            listener.Start();
+            port = ((IPEndPoint)listener.LocalEndpoint).Port;
+            udp = new UdpClient(new IPEndPoint(IPAddress.Parse(host), 1434));
+        }
+        catch (SocketException e) { Console.Error.WriteLine($"cannot listen on {host} (tcp {port}, udp 1434): {e.Message}"); return 1; }
         new Thread(() => Browser(udp, instance, port)) { IsBackground = true }.Start();
         Console.WriteLine($"SQL Server stand-in ready: {instance} on {host} tcp {port}, browser udp 1434, catalog {catalog} in {db}"
                           + (isNew ? $" (new, {inits.Count} init scripts)" : " (existing)"));

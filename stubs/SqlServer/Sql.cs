@@ -14,7 +14,7 @@ sealed class TableInfo
 {
     public string Name;
     public bool AutoInc;
-    public List<(string Name, ColType Type, bool Pk)> Cols = new();
+    public List<(string Name, ColType Type)> Cols = new();
 }
 
 sealed class Engine
@@ -49,7 +49,7 @@ sealed class Engine
         {
             var t = new TableInfo { Name = (string)row[0], AutoInc = ((string)row[1]).Contains("AUTOINCREMENT", StringComparison.OrdinalIgnoreCase) };
             foreach (var c in Rows($"PRAGMA table_info([{t.Name}])"))
-                t.Cols.Add(((string)c[1], ColType.FromDecl(c[2] as string), (long)c[5] != 0));
+                t.Cols.Add(((string)c[1], ColType.FromDecl(c[2] as string)));
             r[t.Name] = t;
         }
         return r;
@@ -83,9 +83,13 @@ sealed class Engine
     public void Tran(string what) { lock (this) { try { Run(what); } catch (SqlErr) when (what != "BEGIN") { } } }
 
     // One SQL batch (or the statement of sp_executesql, inProc) → tokens in o. False on error.
+    static readonly bool trace = Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE") == "1";
+
     public bool ExecuteBatch(Session s, string text, Dictionary<string, object> prms, Out o, bool inProc)
     {
+        if (trace) Console.Error.WriteLine("sql: " + text + (prms == null ? "" : "  " + string.Join(", ", prms.Select(p => p.Key + "=" + p.Value))));
         int done = inProc ? 0xFF : 0xFD;
+        bool fmtOnly = s.FmtOnly, browse = s.Browse;
         lock (this)
         {
             List<Tok> current = null;
@@ -98,10 +102,12 @@ sealed class Engine
                 }
                 return true;
             }
-            catch (SqlErr e)
+            catch (Exception ex)
             {
+                var e = ex as SqlErr ?? new SqlErr(50000, ex.Message);
                 s.LastError = e.Message + (current != null ? " [in: " + Tsql.Join(current) + "]" : "");
                 Console.Error.WriteLine("sql error: " + s.LastError);
+                s.FmtOnly = fmtOnly; s.Browse = browse;   // SQL Server compiles a batch first: none of it ran
                 o.Error(e.Number, e.Message);
                 o.Done(done, 2, 0, 0);
                 return false;
@@ -137,6 +143,7 @@ sealed class Engine
                 {
                     int i = 2;
                     s.BulkTable = Tsql.Name(st, ref i);
+                    s.BulkKeepNulls = st.Any(t => t.Is("KEEP_NULLS"));
                     o.Done(done, 0, 0, 0);
                     return;
                 }
@@ -157,7 +164,7 @@ sealed class Engine
                 o.Done(done, 0, 0, 0);
                 return;
             case "EXEC": case "EXECUTE":
-                Procedure(s, st.Skip(1).SkipWhile(t => t.K == T.Dot || t.IsName && !t.S.StartsWith("sp_", StringComparison.OrdinalIgnoreCase) && st.Count > 2).ToList(), o, done);
+                Procedure(s, st.Skip(1).SkipWhile(t => t.K == T.Dot || t.IsName && !t.S.StartsWith("sp_", StringComparison.OrdinalIgnoreCase)).ToList(), o, done);
                 return;
             case "SP_RENAME":
                 Procedure(s, st, o, done);
@@ -233,7 +240,8 @@ sealed class Engine
             i = 2;
             string name = Tsql.Name(st, ref i);
             Run($"DELETE FROM [{name}]");
-            Exec("DELETE FROM sqlite_sequence WHERE name = @n COLLATE NOCASE", new() { ["@n"] = name });
+            if (Tables.TryGetValue(name, out var ti) && ti.AutoInc)
+                Exec("DELETE FROM sqlite_sequence WHERE name = @n COLLATE NOCASE", new() { ["@n"] = ti.Name });
         }
         else if (st[0].Is("DROP") && st[1].Is("TABLE"))
         {
@@ -257,7 +265,7 @@ sealed class Engine
             {
                 foreach (var def in Tsql.SplitTop(rest, 0, rest.Count))
                     if (!def[0].Is("CONSTRAINT") && !def[0].Is("PRIMARY") && !def[0].Is("UNIQUE"))
-                        Run($"ALTER TABLE [{ti.Name}] ADD COLUMN " + Tsql.ColDef(def, out _, out _));
+                        Run($"ALTER TABLE [{ti.Name}] ADD COLUMN " + Tsql.ColDef(def, out _));
             }
             else if (st[i].Is("ALTER") && rest.Count > 1 && rest[0].Is("COLUMN"))
             {
@@ -315,16 +323,17 @@ sealed class Engine
             try
             {
                 if (table == null) throw new SqlErr(4804, "While reading current row from host, a premature end-of-message was encountered.");
-                string sql = $"INSERT INTO [{table}] ({string.Join(", ", cols.Select(c => "[" + c + "]"))}) VALUES ({string.Join(", ", cols.Select((c, i) => "@b" + i))})";
                 bool own = raw.sqlite3_get_autocommit(db) != 0;
                 if (own) Run("BEGIN");
                 try
                 {
                     foreach (var row in rows)
                     {
-                        var p = new Dictionary<string, object>();
-                        for (int i = 0; i < cols.Count; i++) p["@b" + i] = row[i];
-                        Exec(sql, p);
+                        // without KEEP_NULLS a NULL takes the column's default: leave such columns out
+                        var use = Enumerable.Range(0, cols.Count).Where(i => row[i] != null || s.BulkKeepNulls).ToList();
+                        var p = use.ToDictionary(i => "@b" + i, i => row[i]);
+                        Exec(use.Count == 0 ? $"INSERT INTO [{table}] DEFAULT VALUES"
+                            : $"INSERT INTO [{table}] ({string.Join(", ", use.Select(i => "[" + cols[i] + "]"))}) VALUES ({string.Join(", ", use.Select(i => "@b" + i))})", p);
                     }
                     if (own) Run("COMMIT");
                 }
@@ -370,10 +379,11 @@ sealed class Engine
     SqlErr Error(string sql)
     {
         string m = raw.sqlite3_errmsg(db).utf8_to_string();
-        string Arg(string prefix) => m[prefix.Length..].Trim();
+        string Arg(string prefix) => m[prefix.Length..].Trim().Replace("\"", "").Replace("[", "").Replace("]", "");
         if (m.StartsWith("no such column: ")) return new SqlErr(207, $"Invalid column name '{Arg("no such column: ").Split('.')[^1]}'.");
+        if (m.StartsWith("table ") && m.Contains(" has no column named ")) return new SqlErr(207, $"Invalid column name '{m[(m.IndexOf(" named ") + 7)..]}'.");
         if (m.StartsWith("no such table: ")) return new SqlErr(208, $"Invalid object name '{Arg("no such table: ").Replace("main.", "")}'.");
-        if (m.StartsWith("table ") && m.EndsWith(" already exists")) return new SqlErr(2714, $"There is already an object named '{m[6..^15]}' in the database.");
+        if (m.StartsWith("table ") && m.EndsWith(" already exists")) return new SqlErr(2714, $"There is already an object named '{m[6..^15].Trim('"', '[', ']')}' in the database.");
         if (m.StartsWith("duplicate column name: ")) return new SqlErr(2705, $"Column names in each table must be unique. Column name '{Arg("duplicate column name: ")}' is specified more than once.");
         if (m.StartsWith("UNIQUE constraint failed: ")) return new SqlErr(2627, $"Violation of UNIQUE KEY constraint. Cannot insert duplicate key in object 'dbo.{Arg("UNIQUE constraint failed: ").Split('.')[0]}'.");
         if (m.StartsWith("NOT NULL constraint failed: "))
@@ -450,6 +460,7 @@ sealed class Engine
                 {
                     raw.sqlite3_table_column_metadata(db, "main", c.Table, c.Origin, out _, out _, out int notNull, out int pk, out int autoInc);
                     c.Key = pk != 0; c.Identity = autoInc != 0; c.Nullable = notNull == 0 && autoInc == 0;
+                    if (c.Type != null) c.Type.NotNull = !c.Nullable;
                 }
                 else if (!System.Text.RegularExpressions.Regex.IsMatch(c.Name, @"^[\p{L}_#][\p{L}\p{N}_@#$ ]*$")) c.Name = "";
                 cols.Add(c);
@@ -632,8 +643,10 @@ static class Tsql
             case "ALTER":
                 return next != null && (next.Is("TABLE") || next.Is("INDEX") || next.Is("VIEW"));
             case "INSERT": case "EXEC": case "EXECUTE": case "CREATE": case "DROP": case "TRUNCATE": case "USE": case "DECLARE": case "PRINT":
-            case "COMMIT": case "ROLLBACK": case "SP_RENAME":
+            case "COMMIT": case "ROLLBACK":
                 return true;
+            case "SP_RENAME":
+                return !prev.Is("EXEC") && !prev.Is("EXECUTE");
             case "BEGIN":
                 return next != null && (next.Is("TRAN") || next.Is("TRANSACTION"));
             default: return false;
@@ -921,7 +934,7 @@ static class Tsql
             var el = el0[0].Is("CONSTRAINT") ? el0.Skip(2).ToList() : el0;
             if (el[0].Is("PRIMARY") || el[0].Is("UNIQUE")) { keys.Add(el); continue; }
             if (el[0].Is("FOREIGN") || el[0].Is("CHECK") || el[0].Is("INDEX")) continue;
-            defs.Add(ColDef(el, out bool ident, out _));
+            defs.Add(ColDef(el, out bool ident));
             if (ident) identity = el[0].S;
         }
         foreach (var k in keys)
@@ -935,7 +948,7 @@ static class Tsql
     }
 
     // A column definition: the SQL Server type is kept as the declared type; IDENTITY becomes the rowid.
-    public static string ColDef(List<Tok> el, out bool identity, out ColType type)
+    public static string ColDef(List<Tok> el, out bool identity)
     {
         identity = false;
         string col = el[0].S;
@@ -952,7 +965,7 @@ static class Tsql
                 i = c + 1;
             }
         }
-        type = ColType.FromDecl(typeText);
+        var type = ColType.FromDecl(typeText);
         bool pk = false, notNull = false, unique = false;
         string def = null;
         while (i < el.Count)

@@ -15,8 +15,11 @@ sealed class Session
     public bool FmtOnly, Browse;
     public object Identity;          // @@IDENTITY of this session (null = NULL)
     public string BulkTable;         // target named by the last "insert bulk"
+    public bool BulkKeepNulls;
+    public string LastError;
+    int nextPacketSize;
 
-    public Session(TcpClient c, Server s) { client = c; ns = c.GetStream(); server = s; }
+    public Session(TcpClient c, Server s) { client = c; ns = c?.GetStream(); server = s; }
 
     public void Run()
     {
@@ -27,18 +30,30 @@ sealed class Session
                 var msg = ReadMessage(out byte type);
                 if (msg == null) return;
                 var o = new Out();
-                switch (type)
+                try
                 {
-                    case 0x12: Prelogin(o); break;
-                    case 0x10: Login(msg, o); break;
-                    case 0x01: Db.ExecuteBatch(this, Encoding.Unicode.GetString(msg, SkipHeaders(msg), msg.Length - SkipHeaders(msg)), null, o, false); o.Finish(); break;
-                    case 0x03: Rpc(msg, o); o.Finish(); break;
-                    case 0x07: Bulk(msg, o); o.Finish(); break;
-                    case 0x0E: Transaction(msg, o); o.Finish(); break;
-                    case 0x06: o.Done(0xFD, 0x20, 0, 0); o.Finish(); break;
-                    default: o.Error(50000, $"Unsupported TDS packet type 0x{type:X2}."); o.Done(0xFD, 2, 0, 0); o.Finish(); break;
+                    switch (type)
+                    {
+                        case 0x12: Prelogin(o); break;
+                        case 0x10: Login(msg, o); break;
+                        case 0x01: Db.ExecuteBatch(this, Encoding.Unicode.GetString(msg, SkipHeaders(msg), msg.Length - SkipHeaders(msg)), null, o, false); break;
+                        case 0x03: Rpc(msg, o); break;
+                        case 0x07: Bulk(msg, o); break;
+                        case 0x0E: Transaction(msg, o); break;
+                        case 0x06: o.Done(0xFD, 0x20, 0, 0); break;
+                        default: throw new SqlErr(50000, $"Unsupported TDS packet type 0x{type:X2}.");
+                    }
                 }
+                catch (Exception e) when (type != 0x12 && type != 0x10)
+                {
+                    Console.Error.WriteLine("request error: " + e.Message);
+                    o = new Out();
+                    o.Error((e as SqlErr)?.Number ?? 50000, e.Message);
+                    o.Done(0xFD, 2, 0, 0);
+                }
+                if (type != 0x12) o.Finish();
                 Send(0x04, o.ToArray());
+                if (nextPacketSize > 0) { packetSize = nextPacketSize; nextPacketSize = 0; }
             }
         }
         catch (IOException) { }
@@ -118,14 +133,9 @@ sealed class Session
         ack.U8(1); ack.U8((int)(tds >> 24)); ack.U8((int)(tds >> 16)); ack.U8((int)(tds >> 8)); ack.U8((int)tds);
         ack.BVar("Microsoft SQL Server"); ack.U8(15); ack.U8(0); ack.U8(0x07); ack.U8(0xD0);
         o.U8(0xAD); o.U16(ack.Length); o.Bytes(ack.ToArray());
-        if (size >= 512 && size <= 32767) { o.EnvChange(4, size.ToString(), packetSize.ToString()); }
+        if (size >= 512 && size <= 32767) { o.EnvChange(4, size.ToString(), packetSize.ToString()); nextPacketSize = size; }
         if ((m[27] & 0x10) != 0) { o.U8(0xAE); o.U8(0xFF); }   // FEATUREEXTACK, nothing acknowledged
         o.Done(0xFD, 0, 0, 0);
-        o.Finish();
-        Send(0x04, o.ToArray());
-        o.Clear();
-        if (size >= 512 && size <= 32767) packetSize = size;
-        o.Suppress = true;
     }
 
     void Rpc(byte[] m, Out o)
@@ -217,10 +227,8 @@ sealed class Out
 {
     MemoryStream ms = new();
     int lastDone = -1;
-    public bool Suppress;
     public int Length => (int)ms.Length;
     public byte[] ToArray() => ms.ToArray();
-    public void Clear() { ms = new MemoryStream(); lastDone = -1; }
     public void U8(int v) => ms.WriteByte((byte)v);
     public void U16(int v) { U8(v); U8(v >> 8); }
     public void I32(int v) { U16(v); U16(v >> 16); }
@@ -238,7 +246,6 @@ sealed class Out
 
     public void Finish()
     {
-        if (Suppress) return;
         if (lastDone < 0) Done(0xFD, 0, 0, 0);
         var b = ms.GetBuffer();
         b[lastDone] &= 0xFE;
@@ -285,7 +292,7 @@ sealed class Out
             var c = cols[i];
             int tn = c.Table == null ? 0 : tables.FindIndex(x => x.Equals(c.Table, StringComparison.OrdinalIgnoreCase)) + 1;
             bool diff = c.Origin != null && c.Origin != c.Name;
-            ci.U8(i + 1); ci.U8(tn); ci.U8((tn == 0 ? 0x04 : 0) | (c.Key ? 0x08 : 0) | (c.Hidden ? 0x10 : 0) | (diff ? 0x20 : 0));
+            ci.U8(i + 1); ci.U8(tn); ci.U8((tn == 0 ? 0x04 : 0) | (c.Key ? 0x08 : 0) | (diff ? 0x20 : 0));
             if (diff) ci.BVar(c.Origin);
         }
         U8(0xA5); U16(ci.Length); Bytes(ci.ToArray());
@@ -302,7 +309,7 @@ sealed class ResultCol
 {
     public string Name, Table, Origin;
     public ColType Type;
-    public bool Nullable = true, Identity, Key, Hidden;
+    public bool Nullable = true, Identity, Key;
 }
 
 sealed class Rd
@@ -327,7 +334,8 @@ sealed class ColType
     public Kind Kind;
     public int Len;            // characters for text, bytes for binary; -1 = MAX
     public int Prec = 18, Scale;
-    public int Wire = -1, WireLen; // as read from a client: TDS type byte and its length field
+    public int WireType = -1, WireLen; // as read from a client: TDS type byte and its length field
+    public bool NotNull;
 
     public ColType(Kind k, int len = 0) { Kind = k; Len = len; if (k == Kind.Time || k == Kind.DateTime2 || k == Kind.DateTimeOffset) Scale = 7; }
 
@@ -392,6 +400,7 @@ sealed class ColType
 
     public void WriteTypeInfo(Out o)
     {
+        if (FixedCode != 0) { o.U8(FixedCode); return; }
         switch (Kind)
         {
             case Kind.TinyInt: o.U8(0x26); o.U8(1); break;
@@ -421,81 +430,82 @@ sealed class ColType
     // Writes a value as stored in SQLite (long, double, string, byte[] or null) in this type.
     public void WriteValue(Out o, object v)
     {
+        if (IsText)
+        {
+            string s = Conv.ToText(v);
+            if (s != null && (Kind == Kind.NChar || Kind == Kind.Char) && s.Length < Len) s = s.PadRight(Len);
+            WriteBytes(o, s == null ? null : (Kind is Kind.NVarChar or Kind.NChar ? Encoding.Unicode : Wire.Ansi).GetBytes(s));
+            return;
+        }
+        if (Kind is Kind.VarBinary or Kind.Binary) { WriteBytes(o, v as byte[] ?? (v is string str ? Encoding.UTF8.GetBytes(str) : null)); return; }
+        byte[] b = null;
         switch (Kind)
         {
             case Kind.TinyInt: case Kind.SmallInt: case Kind.Int: case Kind.BigInt:
-                {
-                    int n = Kind == Kind.TinyInt ? 1 : Kind == Kind.SmallInt ? 2 : Kind == Kind.Int ? 4 : 8;
-                    if (!Conv.TryLong(v, out long l)) { o.U8(0); return; }
-                    o.U8(n); for (int i = 0; i < n; i++) o.U8((int)(l >> (8 * i)));
-                    return;
-                }
+                if (Conv.TryLong(v, out long l)) b = BitConverter.GetBytes(l)[..(Kind == Kind.TinyInt ? 1 : Kind == Kind.SmallInt ? 2 : Kind == Kind.Int ? 4 : 8)];
+                break;
             case Kind.Bit:
-                if (!Conv.TryBool(v, out bool b)) { o.U8(0); return; }
-                o.U8(1); o.U8(b ? 1 : 0); return;
+                if (Conv.TryBool(v, out bool bit)) b = new[] { (byte)(bit ? 1 : 0) };
+                break;
             case Kind.Real:
-                if (!Conv.TryDouble(v, out double f)) { o.U8(0); return; }
-                o.U8(4); o.Bytes(BitConverter.GetBytes((float)f)); return;
+                if (Conv.TryDouble(v, out double f)) b = BitConverter.GetBytes((float)f);
+                break;
             case Kind.Float:
-                if (!Conv.TryDouble(v, out double d)) { o.U8(0); return; }
-                o.U8(8); o.Bytes(BitConverter.GetBytes(d)); return;
+                if (Conv.TryDouble(v, out double d)) b = BitConverter.GetBytes(d);
+                break;
             case Kind.Money:
+                if (Conv.TryDecimal(v, out decimal money))
                 {
-                    if (!Conv.TryDecimal(v, out decimal m)) { o.U8(0); return; }
-                    long x = (long)Math.Round(m * 10000m);
-                    o.U8(8); o.I32((int)(x >> 32)); o.I32((int)x); return;
+                    long x = (long)Math.Round(money * 10000m);
+                    b = BitConverter.GetBytes((int)(x >> 32)).Concat(BitConverter.GetBytes((int)x)).ToArray();
                 }
+                break;
             case Kind.Decimal:
+                if (Conv.TryDecimal(v, out decimal m))
                 {
-                    if (!Conv.TryDecimal(v, out decimal m)) { o.U8(0); return; }
                     m = Math.Round(m, Scale);
-                    var mag = System.Numerics.BigInteger.Abs(new System.Numerics.BigInteger(m * (decimal)Math.Pow(10, Scale)));
-                    int len = DecLen(Prec);
-                    var bytes = mag.ToByteArray();
-                    o.U8(len); o.U8(m < 0 ? 0 : 1);
-                    for (int i = 0; i < len - 1; i++) o.U8(i < bytes.Length ? bytes[i] : 0);
-                    return;
+                    var mag = System.Numerics.BigInteger.Abs(new System.Numerics.BigInteger(m * (decimal)Math.Pow(10, Scale))).ToByteArray();
+                    b = new byte[DecLen(Prec)];
+                    b[0] = (byte)(m < 0 ? 0 : 1);
+                    Array.Copy(mag, 0, b, 1, Math.Min(mag.Length, b.Length - 1));
                 }
+                break;
             case Kind.DateTime:
+                if (Conv.TryDate(v, out DateTime t))
                 {
-                    if (!Conv.TryDate(v, out DateTime t)) { o.U8(0); return; }
                     var (days, ticks) = Conv.ToDateTimeParts(t);
-                    o.U8(8); o.I32(days); o.I32((int)ticks); return;
+                    b = BitConverter.GetBytes(days).Concat(BitConverter.GetBytes(ticks)).ToArray();
                 }
+                break;
             case Kind.Date:
-                {
-                    if (!Conv.TryDate(v, out DateTime t)) { o.U8(0); return; }
-                    int days = (int)(t.Date - DateTime.MinValue).TotalDays;
-                    o.U8(3); o.U8(days); o.U8(days >> 8); o.U8(days >> 16); return;
-                }
+                if (Conv.TryDate(v, out DateTime date)) b = BitConverter.GetBytes((int)(date.Date - DateTime.MinValue).TotalDays)[..3];
+                break;
             case Kind.Time:
-                {
-                    if (!Conv.TryTime(v, out TimeSpan ts)) { o.U8(0); return; }
-                    int n = TimeLen(Scale);
-                    o.U8(n); WriteTime(o, ts, n); return;
-                }
+                if (Conv.TryTime(v, out TimeSpan ts)) b = Time(ts);
+                break;
             case Kind.DateTime2: case Kind.DateTimeOffset:
-                {
-                    if (!Conv.TryDate(v, out DateTime t)) { o.U8(0); return; }
-                    int n = TimeLen(Scale);
-                    int days = (int)(t.Date - DateTime.MinValue).TotalDays;
-                    o.U8(n + 3); WriteTime(o, t.TimeOfDay, n); o.U8(days); o.U8(days >> 8); o.U8(days >> 16); return;
-                }
+                if (Conv.TryDate(v, out DateTime dt2)) b = Time(dt2.TimeOfDay).Concat(BitConverter.GetBytes((int)(dt2.Date - DateTime.MinValue).TotalDays)[..3]).ToArray();
+                break;
             case Kind.Guid:
-                if (!Conv.TryGuid(v, out Guid g)) { o.U8(0); return; }
-                o.U8(16); o.Bytes(g.ToByteArray()); return;
-            case Kind.NVarChar: case Kind.NChar: case Kind.VarChar: case Kind.Char:
-                {
-                    string s = Conv.ToText(v);
-                    if (s != null && (Kind == Kind.NChar || Kind == Kind.Char) && s.Length < Len) s = s.PadRight(Len);
-                    byte[] data = s == null ? null : (Kind is Kind.NVarChar or Kind.NChar ? Encoding.Unicode : Wire.Ansi).GetBytes(s);
-                    WriteBytes(o, data);
-                    return;
-                }
-            case Kind.VarBinary: case Kind.Binary:
-                WriteBytes(o, v as byte[] ?? (v is string str ? Encoding.UTF8.GetBytes(str) : null)); return;
+                if (Conv.TryGuid(v, out Guid g)) b = g.ToByteArray();
+                break;
         }
+        if (FixedCode != 0) o.Bytes(b ?? new byte[FixedSize]);
+        else if (b == null) o.U8(0);
+        else { o.U8(b.Length); o.Bytes(b); }
     }
+
+    // A NOT NULL column of a fixed-size type travels as SQL Server sends it: INT4, BIT, FLT4, ...
+    // without a length byte (SqlClient reads such columns by their non-nullable type).
+    int FixedCode => !NotNull ? 0 : Kind switch
+    {
+        Kind.TinyInt => 0x30, Kind.SmallInt => 0x34, Kind.Int => 0x38, Kind.BigInt => 0x7F, Kind.Bit => 0x32,
+        Kind.Real => 0x3B, Kind.Float => 0x3E, Kind.DateTime => 0x3D, Kind.Money => 0x3C, _ => 0,
+    };
+
+    int FixedSize => Kind switch { Kind.TinyInt or Kind.Bit => 1, Kind.SmallInt => 2, Kind.Int or Kind.Real => 4, _ => 8 };
+
+    byte[] Time(TimeSpan ts) => BitConverter.GetBytes(ts.Ticks / (long)Math.Pow(10, 7 - Scale))[..TimeLen(Scale)];
 
     void WriteBytes(Out o, byte[] data)
     {
@@ -508,12 +518,6 @@ sealed class ColType
         }
         else if (data == null) o.U16(0xFFFF);
         else { o.U16(data.Length); o.Bytes(data); }
-    }
-
-    void WriteTime(Out o, TimeSpan ts, int n)
-    {
-        long v = ts.Ticks / (long)Math.Pow(10, 7 - Scale);
-        for (int i = 0; i < n; i++) o.U8((int)(v >> (8 * i)));
     }
 }
 
@@ -577,7 +581,7 @@ static class Wire
                 t = new ColType(Kind.NVarChar, -1) { WireLen = 0xFFFF }; break;
             default: throw new SqlErr(50000, $"TDS type 0x{tds:X2} is not supported by the stand-in.");
         }
-        t.Wire = tds;
+        t.WireType = tds;
         return t;
     }
 
@@ -588,7 +592,7 @@ static class Wire
     {
         if (t.Kind == Kind.Null) return null;
         byte[] b;
-        if (Fixed(t.Wire)) b = r.Take(t.WireLen);
+        if (Fixed(t.WireType)) b = r.Take(t.WireLen);
         else if (t.Len == -1)
         {
             ulong total = r.U64();
@@ -603,7 +607,7 @@ static class Wire
             if (n == uint.MaxValue) return null;
             b = r.Take((int)n);
         }
-        else if (t.Wire is 0xE7 or 0xEF or 0xA7 or 0xAF or 0xA5 or 0xAD)
+        else if (t.WireType is 0xE7 or 0xEF or 0xA7 or 0xAF or 0xA5 or 0xAD)
         {
             int n = r.U16();
             if (n == 0xFFFF) return null;
@@ -684,8 +688,7 @@ static class Conv
     public static string DateText(DateTime t)
     {
         var (d, k) = ToDateTimeParts(t);
-        var r = new DateTime(1900, 1, 1).AddDays(d).AddTicks((long)Math.Round(k * 10000.0 / 3) * TimeSpan.TicksPerMillisecond / 1000);
-        return r.ToString(IsoDate, CultureInfo.InvariantCulture);
+        return new DateTime(1900, 1, 1).AddDays(d).AddMilliseconds(Math.Round(k * 10.0 / 3)).ToString(IsoDate, CultureInfo.InvariantCulture);
     }
 
     public static string TimeText(TimeSpan t) => t.ToString(@"hh\:mm\:ss\.fffffff", CultureInfo.InvariantCulture);
@@ -766,6 +769,7 @@ static class Conv
         {
             case string s:
                 s = s.Trim();
+                if (s == "") { t = new DateTime(1900, 1, 1); return true; }
                 if (DateTime.TryParseExact(s, IsoDate, CultureInfo.InvariantCulture, DateTimeStyles.None, out t)) return true;
                 if (System.Text.RegularExpressions.Regex.IsMatch(s, @"^\d{1,2}:\d{2}"))
                 {
