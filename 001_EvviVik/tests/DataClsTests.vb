@@ -1,47 +1,10 @@
-Imports System.Data.SqlClient
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-
 ''' <summary>
-''' DataCls against the SQL Server stand-in (stubs/SqlServer, built first with dotnet build), on a
-''' fresh database made from 001_EvviVik/src/Database/Schema.sql.
+''' DataCls against the SQL Server stand-in, on the machine the fixture started.
 ''' </summary>
+<Collection("Machine")>
 Public Class DataClsTests
-    Implements IDisposable
 
-    Private ReadOnly Server As Process
-    Private ReadOnly Folder As String
-
-    Public Sub New()
-        Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(Root, "stubs", "SqlServer"))
-            Root = Path.GetDirectoryName(Root.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        Dim Host As String = "127.0.0." & New Random().Next(100, 250)
-        Dim Listener As New TcpListener(IPAddress.Parse(Host), 0)
-        Listener.Start()
-        Dim Port As Integer = CType(Listener.LocalEndpoint, IPEndPoint).Port
-        Listener.Stop()
-
-        Folder = Path.Combine(Path.GetTempPath(), "DataClsTests-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(Folder)
-        Server = Process.Start(New ProcessStartInfo("dotnet", String.Join(" ",
-            Path.Combine(Root, "stubs", "SqlServer", "bin", "Debug", "net10.0", "SqlServer.dll"),
-            "--db", Path.Combine(Folder, "EvviVik.sqlite"), "--fresh",
-            "--init", Path.Combine(Root, "001_EvviVik", "src", "Database", "Schema.sql"),
-            "--host", Host, "--port", Port.ToString)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        ' The stand-in prints its ready line once it listens.
-        Server.StandardOutput.ReadLine()
-
-        EvviVik.modAlnoviaUtils.OpenDatabase(EvviVik.modAlnoviaUtils.DataDB, "Data Source=" & Host & "," & Port & ";Initial Catalog=EvviVik;User ID=Rhino;Password=test")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        EvviVik.modAlnoviaUtils.DataDB.Close()
-        Server.Kill()
-        Server.WaitForExit()
-        Directory.Delete(Folder, True)
+    Public Sub New(ByVal Machine As MachineFixture)
     End Sub
 
     Private Shared Function OrderRows(ByVal sWhere As String) As DataTable

@@ -2,6 +2,8 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Collections.ObjectModel
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The machine the job tests run on: the SQL Server stand-in on a fresh database from Schema.sql
 ''' and Seed.sql, the controller and Moxa stand-in on 127.0.0.1/.2/.3 (as MachineSettings.ini beside
