@@ -9,13 +9,13 @@ set -uo pipefail
 root=$(cd "$(dirname "$0")" && pwd)
 cd "$root"
 if [ -z "${EVVIVIK_IN_NETNS:-}" ]; then
-  dotnet build EvviVik.sln -nologo -v q || exit 1
+  [ -n "${EVVIVIK_NO_BUILD:-}" ] || dotnet build EvviVik.sln -nologo -v q || exit 1
   grep -qw "$(hostname)" /etc/hosts || echo "127.0.0.1 $(hostname)" >> /etc/hosts
   exec env EVVIVIK_IN_NETNS=1 unshare -n "$0" "$@"
 fi
 ip link set lo up
 out=$root/001_EvviVik/src/bin/Debug/net48
-run=$root/run
+run=${EVVIVIK_RUN:-$root/run}
 mkdir -p "$run/printer"
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null' EXIT

@@ -23,20 +23,22 @@ Partial Class frmEULA
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.txtEULA = New System.Windows.Forms.TextBox()
+        Me.pnlAccept = New System.Windows.Forms.Panel()
         Me.chkSendData = New System.Windows.Forms.CheckBox()
         Me.btnAccept = New System.Windows.Forms.Button()
+        Me.pnlAccept.SuspendLayout()
         Me.SuspendLayout()
         '
         'txtEULA
         '
         Me.txtEULA.BackColor = System.Drawing.Color.White
+        Me.txtEULA.Dock = System.Windows.Forms.DockStyle.Fill
         Me.txtEULA.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!)
-        Me.txtEULA.Location = New System.Drawing.Point(12, 12)
         Me.txtEULA.Multiline = True
         Me.txtEULA.Name = "txtEULA"
         Me.txtEULA.ReadOnly = True
         Me.txtEULA.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtEULA.Size = New System.Drawing.Size(576, 300)
+        Me.txtEULA.Size = New System.Drawing.Size(600, 330)
         Me.txtEULA.TabIndex = 0
         Me.txtEULA.TabStop = False
         Me.txtEULA.Text = "END USER LICENSE AGREEMENT" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & _
@@ -46,13 +48,22 @@ Partial Class frmEULA
             "With the box below ticked, the software sends diagnostic data (error messages, the software version and " & _
             "the machine type) to the supplier. This can be changed later under SYSTEM SETTINGS, Send DMG Data."
         '
+        'pnlAccept
+        '
+        Me.pnlAccept.Controls.Add(Me.chkSendData)
+        Me.pnlAccept.Controls.Add(Me.btnAccept)
+        Me.pnlAccept.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlAccept.Name = "pnlAccept"
+        Me.pnlAccept.Size = New System.Drawing.Size(600, 100)
+        Me.pnlAccept.TabIndex = 1
+        '
         'chkSendData
         '
-        Me.chkSendData.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold)
-        Me.chkSendData.Location = New System.Drawing.Point(12, 324)
+        Me.chkSendData.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
+        Me.chkSendData.Location = New System.Drawing.Point(12, 8)
         Me.chkSendData.Name = "chkSendData"
         Me.chkSendData.Size = New System.Drawing.Size(576, 30)
-        Me.chkSendData.TabIndex = 1
+        Me.chkSendData.TabIndex = 2
         Me.chkSendData.Text = "SEND DIAGNOSTIC DATA"
         Me.chkSendData.UseVisualStyleBackColor = True
         '
@@ -61,10 +72,10 @@ Partial Class frmEULA
         Me.btnAccept.BackColor = System.Drawing.Color.DimGray
         Me.btnAccept.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
         Me.btnAccept.ForeColor = System.Drawing.Color.White
-        Me.btnAccept.Location = New System.Drawing.Point(225, 366)
+        Me.btnAccept.Location = New System.Drawing.Point(225, 44)
         Me.btnAccept.Name = "btnAccept"
         Me.btnAccept.Size = New System.Drawing.Size(150, 50)
-        Me.btnAccept.TabIndex = 2
+        Me.btnAccept.TabIndex = 3
         Me.btnAccept.Text = "ACCEPT"
         Me.btnAccept.UseVisualStyleBackColor = False
         '
@@ -74,20 +85,21 @@ Partial Class frmEULA
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Silver
         Me.ClientSize = New System.Drawing.Size(600, 430)
-        Me.ControlBox = False
         Me.Controls.Add(Me.txtEULA)
-        Me.Controls.Add(Me.chkSendData)
-        Me.Controls.Add(Me.btnAccept)
+        Me.Controls.Add(Me.pnlAccept)
+        Me.ControlBox = False
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "frmEULA"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "LICENSE AGREEMENT"
+        Me.pnlAccept.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
 
     Friend WithEvents txtEULA As TextBox
+    Friend WithEvents pnlAccept As Panel
     Friend WithEvents chkSendData As CheckBox
     Friend WithEvents btnAccept As Button
 End Class

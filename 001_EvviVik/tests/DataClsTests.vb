@@ -42,8 +42,12 @@ Public Class DataClsTests
         Assert.Equal(CInt(dr("PKey")) + 1, CInt(dr2("PKey")))
         Assert.Equal(1, OrderRows("NAME = 'FIRST'").Rows.Count)
 
-        dr("REMARKS") = "EDITED"
-        dr2.Delete()
+        dc.Dispose()
+
+        ' Edits and deletes go through a table loaded afresh, as the screens load theirs.
+        dc = New EvviVik.DataCls("SELECT * FROM ORDERS WHERE PKey >= " & CInt(dr("PKey")), EvviVik.modAlnoviaUtils.DataDB, True, True, True)
+        dc.DT.Rows(0)("REMARKS") = "EDITED"
+        dc.DT.Rows(1).Delete()
         dc.UpdateTable()
         dc.Dispose()
 
