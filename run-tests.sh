@@ -16,7 +16,7 @@ export MONO_IOMAP=all
 passed=0; failed=0
 for dll in 002_DorreNo/tests/bin/Debug/net48/DorreNo.Tests.dll 001_EvviVik/tests/bin/Debug/net48/EvviVik.Tests.dll; do
   [ -f "$dll" ] || continue
-  out=$(xvfb-run -a mono "$runner" "$dll" -noshadow 2>&1); echo "$out"
+  out=$(timeout 1800 xvfb-run -a mono "$runner" "$dll" -noshadow 2>&1); echo "$out"
   line=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" | tail -1)
   t=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/'); f=$(echo "$line" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
   e=$(echo "$line" | sed -E 's/.*Errors: ([0-9]+).*/\1/'); s=$(echo "$line" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')

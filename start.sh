@@ -22,12 +22,18 @@ trap 'kill "${pids[@]}" 2>/dev/null' EXIT
 db=$root/001_EvviVik/src/Database
 dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll --db "$run/EvviVik.sqlite" --init "$db/Schema.sql" --init "$db/Seed.sql" > "$run/sqlserver.log" 2>&1 & pids+=($!)
 # Controllers on 127.0.0.1/.2, Moxa on .3; the saw's down/up switches follow SAW_EXTEND (output 1).
+# The eyes and switches that the material and the operator work are set through run/inputs (README).
+rm -f "$run/inputs"; mkfifo "$run/inputs"; exec 3<> "$run/inputs"
 dotnet stubs/YaskawaController/bin/Debug/net10.0/YaskawaController.dll --quiet --moxa 127.0.0.3 \
   --io 127.0.0.1:8=!0 --io 127.0.0.1:9=0@300 --io 127.0.0.1:10=0@300 --io 127.0.0.1:11=0@300 \
-  127.0.0.1 127.0.0.2 > "$run/controller.log" 2>&1 & pids+=($!)
+  127.0.0.1 127.0.0.2 <&3 > "$run/controller.log" 2>&1 & pids+=($!)
 stubs/AutoUpdate/update-server.sh 8087 2.1.0.0 "$run/updates" > "$run/updates.log" 2>&1 & pids+=($!)
 [ -f "$out/SmartFilter-faed233fe29b.json" ] || stubs/Google.Apis.Sheets.v4/make-credential.sh "$out" "$out/Sheets"
 until grep -q "ready" "$run/sqlserver.log" 2>/dev/null; do sleep 0.2; done
 export MONO_IOMAP=all EVVIVIK_PRINTER_DIR=$run/printer
 cd "$out"
 if [ -n "${DISPLAY:-}" ]; then mono ./EvviVik.exe; else xvfb-run -a mono ./EvviVik.exe; fi
+rc=$?
+# Automatic Update starts AutoUpdate.exe and ends the program; the update server stays up until it is done.
+while pgrep -f "$out.AutoUpdate.exe" > /dev/null; do sleep 0.5; done
+exit $rc

@@ -213,7 +213,7 @@ Printer_err:
         If FirstTextSpaceInchesNeeded < (UsableSpaceInches / 2) Then SecondTextSpaceInchesNeeded = UsableSpaceInches - FirstTextSpaceInchesNeeded
         If SecondTextSpaceInchesNeeded < (UsableSpaceInches / 2) Then FirstTextSpaceInchesNeeded = UsableSpaceInches - SecondTextSpaceInchesNeeded
 
-        FirstTextLen = CInt(Math.Floor(FirstTextSpaceInchesNeeded * FirstFontPitch)) - SeparatorText.Length
+        FirstTextLen = CInt(Math.Floor(Math.Round(FirstTextSpaceInchesNeeded * FirstFontPitch, 6))) - SeparatorText.Length
         If FirstTextLen > FirstText.Length Then FirstTextLen = FirstText.Length
         SecondTextLen = Math.Floor(SecondTextSpaceInchesNeeded * SecondFontPitch)
         If SecondTextLen > SecondText.Length Then SecondTextLen = SecondText.Length

@@ -277,7 +277,7 @@ ErrorCode:
 
         drw = dcLabelFields.DT.NewRow
         drw.Item("LabelID") = nLabelID
-        drw.Item("FieldName") = "FAMESET|FRAMENAME"
+        drw.Item("FieldName") = "FRAMESET|FRAMENAME"
         drw.Item("Horizontal") = 25
         drw.Item("Vertical") = 30
         drw.Item("Rotation") = 0

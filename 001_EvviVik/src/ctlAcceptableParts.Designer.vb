@@ -32,6 +32,8 @@ Partial Class ctlAcceptableParts
         Me.ctlMainMenuButton1 = New EvviVik.ctlMainMenuButton()
         Me.dgvAcceptItems = New System.Windows.Forms.DataGridView()
         Me.btnSave = New System.Windows.Forms.Button()
+        Me.btnDeleteRow = New System.Windows.Forms.Button()
+        Me.btnAddRow = New System.Windows.Forms.Button()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
         Me.Panel1.SuspendLayout()
@@ -86,6 +88,8 @@ Partial Class ctlAcceptableParts
         Me.Panel1.BackColor = System.Drawing.Color.Silver
         Me.Panel1.Controls.Add(Me.dgvAcceptItems)
         Me.Panel1.Controls.Add(Me.btnSave)
+        Me.Panel1.Controls.Add(Me.btnDeleteRow)
+        Me.Panel1.Controls.Add(Me.btnAddRow)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(3, 36)
         Me.Panel1.Name = "Panel1"
@@ -95,8 +99,9 @@ Partial Class ctlAcceptableParts
         'dgvAcceptItems
         '
         Me.dgvAcceptItems.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.dgvAcceptItems.AllowUserToAddRows = True
+        Me.dgvAcceptItems.AllowUserToAddRows = False
         Me.dgvAcceptItems.AllowUserToDeleteRows = True
+        Me.dgvAcceptItems.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
         Me.dgvAcceptItems.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvAcceptItems.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dgvAcceptItems.Location = New System.Drawing.Point(10, 10)
@@ -116,6 +121,32 @@ Partial Class ctlAcceptableParts
         Me.btnSave.TabIndex = 2
         Me.btnSave.Text = "SAVE"
         Me.btnSave.UseVisualStyleBackColor = False
+        '
+        'btnDeleteRow
+        '
+        Me.btnDeleteRow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnDeleteRow.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnDeleteRow.Font = New System.Drawing.Font("Arial Rounded MT Bold", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnDeleteRow.ForeColor = System.Drawing.Color.White
+        Me.btnDeleteRow.Location = New System.Drawing.Point(611, 590)
+        Me.btnDeleteRow.Name = "btnDeleteRow"
+        Me.btnDeleteRow.Size = New System.Drawing.Size(190, 65)
+        Me.btnDeleteRow.TabIndex = 3
+        Me.btnDeleteRow.Text = "DELETE ROW"
+        Me.btnDeleteRow.UseVisualStyleBackColor = False
+        '
+        'btnAddRow
+        '
+        Me.btnAddRow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAddRow.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnAddRow.Font = New System.Drawing.Font("Arial Rounded MT Bold", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnAddRow.ForeColor = System.Drawing.Color.White
+        Me.btnAddRow.Location = New System.Drawing.Point(406, 590)
+        Me.btnAddRow.Name = "btnAddRow"
+        Me.btnAddRow.Size = New System.Drawing.Size(190, 65)
+        Me.btnAddRow.TabIndex = 4
+        Me.btnAddRow.Text = "ADD ROW"
+        Me.btnAddRow.UseVisualStyleBackColor = False
         '
         'Panel2
         '
@@ -194,4 +225,6 @@ Partial Class ctlAcceptableParts
     Friend WithEvents ctlMainMenuButton1 As ctlMainMenuButton
     Friend WithEvents dgvAcceptItems As DataGridView
     Friend WithEvents btnSave As Button
+    Friend WithEvents btnDeleteRow As Button
+    Friend WithEvents btnAddRow As Button
 End Class

@@ -10,7 +10,8 @@ Public Class ctlAcceptableParts
 
     ''' <summary>
     ''' Shows which parts and finishes each rack accepts (AcceptRackItems).
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Edits, added and deleted rows stay in the grid until SAVE; showing the screen again reloads
+    ''' the table.
     ''' </summary>
     Private Sub LoadItems()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlAcceptableParts
         dcItems = New DataCls("SELECT * FROM AcceptRackItems", DataDB, True, True, True)
         dgvAcceptItems.DataSource = dcItems.DT
         If dgvAcceptItems.Columns.Contains("PKey") Then dgvAcceptItems.Columns("PKey").Visible = False
+        If dgvAcceptItems.Columns.Contains("ID") Then dgvAcceptItems.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcItems.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvAcceptItems)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvAcceptItems.EndEdit()
+        CommitGridEdits(dgvAcceptItems, dcItems.DT)
         dcItems.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call LoadItems()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -95,8 +95,9 @@ Partial Class ctlAxisParameter1
         'dgvMotors
         '
         Me.dgvMotors.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.dgvMotors.AllowUserToAddRows = True
+        Me.dgvMotors.AllowUserToAddRows = False
         Me.dgvMotors.AllowUserToDeleteRows = True
+        Me.dgvMotors.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
         Me.dgvMotors.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvMotors.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dgvMotors.Location = New System.Drawing.Point(10, 10)

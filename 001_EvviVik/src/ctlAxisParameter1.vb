@@ -34,7 +34,7 @@ ErrHandler:
     ''' </summary>
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvMotors.EndEdit()
+        CommitGridEdits(dgvMotors, dcMotors.DT)
         dcMotors.UpdateTable()
         Load_Defaults()
         Exit Sub

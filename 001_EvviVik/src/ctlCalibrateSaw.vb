@@ -16,8 +16,13 @@ Public Class ctlCalibrateSaw
     ''' which the saw cycle takes its stroke length from (less the blade radius).
     ''' </summary>
     Public Sub LoadScreen()
+        On Error GoTo ErrHandler
+        If mStroke = -1 Then Exit Sub
         lblToolIndex.Text = Format(ToolIndex(mStroke), UoMformat)
         tmrPosition.Enabled = True
+        Exit Sub
+ErrHandler:
+        SafelyDisplayError(Err.Description, "")
     End Sub
 
     Private Sub btnJogPlus_MouseDown(sender As Object, e As MouseEventArgs) Handles btnJogPlus.MouseDown

@@ -31,9 +31,9 @@ Partial Class ctlCalibrationMenu
         Me.ctlBackButton1 = New EvviVik.ctlBackButton()
         Me.ctlMainMenuButton1 = New EvviVik.ctlMainMenuButton()
         Me.btnCalibratePusher = New System.Windows.Forms.Button()
-        Me.btnCalibrateDrills = New System.Windows.Forms.Button()
-        Me.btnCalibrateSaw = New System.Windows.Forms.Button()
         Me.btnCalibratePlunger = New System.Windows.Forms.Button()
+        Me.btnCalibrateSaw = New System.Windows.Forms.Button()
+        Me.btnCalibrateDrills = New System.Windows.Forms.Button()
         Me.btnCalibrationTorque = New System.Windows.Forms.Button()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
@@ -87,9 +87,9 @@ Partial Class ctlCalibrationMenu
         '
         Me.Panel1.BackColor = System.Drawing.Color.Silver
         Me.Panel1.Controls.Add(Me.btnCalibratePusher)
-        Me.Panel1.Controls.Add(Me.btnCalibrateDrills)
-        Me.Panel1.Controls.Add(Me.btnCalibrateSaw)
         Me.Panel1.Controls.Add(Me.btnCalibratePlunger)
+        Me.Panel1.Controls.Add(Me.btnCalibrateSaw)
+        Me.Panel1.Controls.Add(Me.btnCalibrateDrills)
         Me.Panel1.Controls.Add(Me.btnCalibrationTorque)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(3, 36)
@@ -109,17 +109,17 @@ Partial Class ctlCalibrationMenu
         Me.btnCalibratePusher.Text = "CALIBRATE MEASURING"
         Me.btnCalibratePusher.UseVisualStyleBackColor = False
         '
-        'btnCalibrateDrills
+        'btnCalibratePlunger
         '
-        Me.btnCalibrateDrills.BackColor = System.Drawing.SystemColors.ControlDarkDark
-        Me.btnCalibrateDrills.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.btnCalibrateDrills.ForeColor = System.Drawing.Color.White
-        Me.btnCalibrateDrills.Location = New System.Drawing.Point(413, 90)
-        Me.btnCalibrateDrills.Name = "btnCalibrateDrills"
-        Me.btnCalibrateDrills.Size = New System.Drawing.Size(190, 96)
-        Me.btnCalibrateDrills.TabIndex = 2
-        Me.btnCalibrateDrills.Text = "CALIBRATE DRILLS"
-        Me.btnCalibrateDrills.UseVisualStyleBackColor = False
+        Me.btnCalibratePlunger.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnCalibratePlunger.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnCalibratePlunger.ForeColor = System.Drawing.Color.White
+        Me.btnCalibratePlunger.Location = New System.Drawing.Point(413, 90)
+        Me.btnCalibratePlunger.Name = "btnCalibratePlunger"
+        Me.btnCalibratePlunger.Size = New System.Drawing.Size(190, 96)
+        Me.btnCalibratePlunger.TabIndex = 2
+        Me.btnCalibratePlunger.Text = "CALIBRATE PLUNGER"
+        Me.btnCalibratePlunger.UseVisualStyleBackColor = False
         '
         'btnCalibrateSaw
         '
@@ -133,17 +133,17 @@ Partial Class ctlCalibrationMenu
         Me.btnCalibrateSaw.Text = "CALIBRATE SAW"
         Me.btnCalibrateSaw.UseVisualStyleBackColor = False
         '
-        'btnCalibratePlunger
+        'btnCalibrateDrills
         '
-        Me.btnCalibratePlunger.BackColor = System.Drawing.SystemColors.ControlDarkDark
-        Me.btnCalibratePlunger.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.btnCalibratePlunger.ForeColor = System.Drawing.Color.White
-        Me.btnCalibratePlunger.Location = New System.Drawing.Point(198, 211)
-        Me.btnCalibratePlunger.Name = "btnCalibratePlunger"
-        Me.btnCalibratePlunger.Size = New System.Drawing.Size(190, 96)
-        Me.btnCalibratePlunger.TabIndex = 4
-        Me.btnCalibratePlunger.Text = "CALIBRATE PLUNGER"
-        Me.btnCalibratePlunger.UseVisualStyleBackColor = False
+        Me.btnCalibrateDrills.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnCalibrateDrills.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnCalibrateDrills.ForeColor = System.Drawing.Color.White
+        Me.btnCalibrateDrills.Location = New System.Drawing.Point(198, 211)
+        Me.btnCalibrateDrills.Name = "btnCalibrateDrills"
+        Me.btnCalibrateDrills.Size = New System.Drawing.Size(190, 96)
+        Me.btnCalibrateDrills.TabIndex = 4
+        Me.btnCalibrateDrills.Text = "CALIBRATE DRILLS"
+        Me.btnCalibrateDrills.UseVisualStyleBackColor = False
         '
         'btnCalibrationTorque
         '
@@ -232,8 +232,8 @@ Partial Class ctlCalibrationMenu
     Friend WithEvents ctlBackButton1 As ctlBackButton
     Friend WithEvents ctlMainMenuButton1 As ctlMainMenuButton
     Friend WithEvents btnCalibratePusher As Button
-    Friend WithEvents btnCalibrateDrills As Button
-    Friend WithEvents btnCalibrateSaw As Button
     Friend WithEvents btnCalibratePlunger As Button
+    Friend WithEvents btnCalibrateSaw As Button
+    Friend WithEvents btnCalibrateDrills As Button
     Friend WithEvents btnCalibrationTorque As Button
 End Class

@@ -2,7 +2,9 @@ Public Class ctlCalibrationMenu
 
     Private Sub ctlCalibrationMenu_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         BottomMenu = tlpBottomMenu
-        ' The drill calibrations only apply to machines with drill heads.
+        ' The saw calibration sets the saw stroke, and the drill calibrations only apply to
+        ' machines with drill heads.
+        btnCalibrateSaw.Visible = (mStroke <> -1)
         btnCalibrateDrills.Visible = bHasDrills
         btnCalibrationTorque.Visible = bHasDrills
     End Sub

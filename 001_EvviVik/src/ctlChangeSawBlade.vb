@@ -6,9 +6,11 @@ Public Class ctlChangeSawBlade
     End Sub
 
     ''' <summary>
-    ''' Runs the saw stroke out to its far end, where the blade can be reached.
+    ''' Runs the saw stroke out to its far end, where the blade can be reached (saws without a
+    ''' stroke axis have no such move).
     ''' </summary>
     Private Sub btnChangePosition_Click(sender As Object, e As EventArgs) Handles btnChangePosition.Click
+        If mStroke = -1 Then Exit Sub
         Me.Enabled = False
         Stop_Button(0) = False
         SMMove(MaxDim(mStroke) - 0.125, mStroke)
@@ -30,7 +32,7 @@ Public Class ctlChangeSawBlade
         Me.Enabled = False
         SawDia = Val(txtSawDia.Text)
         Update_defaults()
-        SMMove(0.25, mStroke)
+        If mStroke <> -1 Then SMMove(0.25, mStroke)
         Me.Enabled = True
     End Sub
 

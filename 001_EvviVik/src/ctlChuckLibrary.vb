@@ -9,8 +9,9 @@ Public Class ctlChuckLibrary
     End Sub
 
     ''' <summary>
-    ''' Shows the chuck library (ChuckLibrary2); IsDefault marks the chuck the drill calibration starts with.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Shows the chuck library (ChuckLibrary2); IsDefault marks the chuck the drill calibration
+    ''' starts with. Edits, added and deleted rows stay in the grid until SAVE; showing the screen
+    ''' again reloads the table.
     ''' </summary>
     Public Sub BindData()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlChuckLibrary
         dcChucks = New DataCls("SELECT * FROM ChuckLibrary2", DataDB, True, True, True)
         dgvChucks.DataSource = dcChucks.DT
         If dgvChucks.Columns.Contains("PKey") Then dgvChucks.Columns("PKey").Visible = False
+        If dgvChucks.Columns.Contains("ID") Then dgvChucks.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcChucks.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvChucks)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvChucks.EndEdit()
+        CommitGridEdits(dgvChucks, dcChucks.DT)
         dcChucks.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call BindData()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

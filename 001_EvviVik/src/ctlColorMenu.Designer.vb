@@ -96,9 +96,9 @@ Partial Class ctlColorMenu
         Me.lstColors.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lstColors.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lstColors.FormattingEnabled = True
-        Me.lstColors.Location = New System.Drawing.Point(258, 20)
+        Me.lstColors.Location = New System.Drawing.Point(10, 10)
         Me.lstColors.Name = "lstColors"
-        Me.lstColors.Size = New System.Drawing.Size(500, 540)
+        Me.lstColors.Size = New System.Drawing.Size(580, 560)
         Me.lstColors.TabIndex = 1
         '
         'btnSelect

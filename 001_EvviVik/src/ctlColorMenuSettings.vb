@@ -10,7 +10,8 @@ Public Class ctlColorMenuSettings
 
     ''' <summary>
     ''' Shows the color menu (ColorMenu): the color and caption each part and finish is run under.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Edits, added and deleted rows stay in the grid until SAVE; showing the screen again reloads
+    ''' the table.
     ''' </summary>
     Public Sub LoadScreen()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlColorMenuSettings
         dcColorMenu = New DataCls("SELECT * FROM ColorMenu", DataDB, True, True, True)
         dgvColorMenu.DataSource = dcColorMenu.DT
         If dgvColorMenu.Columns.Contains("PKey") Then dgvColorMenu.Columns("PKey").Visible = False
+        If dgvColorMenu.Columns.Contains("ID") Then dgvColorMenu.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcColorMenu.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvColorMenu)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvColorMenu.EndEdit()
+        CommitGridEdits(dgvColorMenu, dcColorMenu.DT)
         dcColorMenu.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call LoadScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

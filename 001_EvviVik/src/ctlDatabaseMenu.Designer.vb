@@ -36,9 +36,9 @@ Partial Class ctlDatabaseMenu
         Me.btnRacks = New System.Windows.Forms.Button()
         Me.btnAcceptableParts = New System.Windows.Forms.Button()
         Me.btnColorMenuSettings = New System.Windows.Forms.Button()
+        Me.btnReports = New System.Windows.Forms.Button()
         Me.btnToolLibrary = New System.Windows.Forms.Button()
         Me.btnChuckLibrary = New System.Windows.Forms.Button()
-        Me.btnReports = New System.Windows.Forms.Button()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
         Me.Panel1.SuspendLayout()
@@ -96,9 +96,9 @@ Partial Class ctlDatabaseMenu
         Me.Panel1.Controls.Add(Me.btnRacks)
         Me.Panel1.Controls.Add(Me.btnAcceptableParts)
         Me.Panel1.Controls.Add(Me.btnColorMenuSettings)
+        Me.Panel1.Controls.Add(Me.btnReports)
         Me.Panel1.Controls.Add(Me.btnToolLibrary)
         Me.Panel1.Controls.Add(Me.btnChuckLibrary)
-        Me.Panel1.Controls.Add(Me.btnReports)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(3, 36)
         Me.Panel1.Name = "Panel1"
@@ -177,15 +177,27 @@ Partial Class ctlDatabaseMenu
         Me.btnColorMenuSettings.Text = "COLOR MENU"
         Me.btnColorMenuSettings.UseVisualStyleBackColor = False
         '
+        'btnReports
+        '
+        Me.btnReports.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnReports.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnReports.ForeColor = System.Drawing.Color.White
+        Me.btnReports.Location = New System.Drawing.Point(198, 332)
+        Me.btnReports.Name = "btnReports"
+        Me.btnReports.Size = New System.Drawing.Size(190, 96)
+        Me.btnReports.TabIndex = 7
+        Me.btnReports.Text = "REPORTS"
+        Me.btnReports.UseVisualStyleBackColor = False
+        '
         'btnToolLibrary
         '
         Me.btnToolLibrary.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.btnToolLibrary.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnToolLibrary.ForeColor = System.Drawing.Color.White
-        Me.btnToolLibrary.Location = New System.Drawing.Point(198, 332)
+        Me.btnToolLibrary.Location = New System.Drawing.Point(413, 332)
         Me.btnToolLibrary.Name = "btnToolLibrary"
         Me.btnToolLibrary.Size = New System.Drawing.Size(190, 96)
-        Me.btnToolLibrary.TabIndex = 7
+        Me.btnToolLibrary.TabIndex = 8
         Me.btnToolLibrary.Text = "TOOL LIBRARY"
         Me.btnToolLibrary.UseVisualStyleBackColor = False
         '
@@ -194,24 +206,12 @@ Partial Class ctlDatabaseMenu
         Me.btnChuckLibrary.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.btnChuckLibrary.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnChuckLibrary.ForeColor = System.Drawing.Color.White
-        Me.btnChuckLibrary.Location = New System.Drawing.Point(413, 332)
+        Me.btnChuckLibrary.Location = New System.Drawing.Point(628, 332)
         Me.btnChuckLibrary.Name = "btnChuckLibrary"
         Me.btnChuckLibrary.Size = New System.Drawing.Size(190, 96)
-        Me.btnChuckLibrary.TabIndex = 8
+        Me.btnChuckLibrary.TabIndex = 9
         Me.btnChuckLibrary.Text = "CHUCK LIBRARY"
         Me.btnChuckLibrary.UseVisualStyleBackColor = False
-        '
-        'btnReports
-        '
-        Me.btnReports.BackColor = System.Drawing.SystemColors.ControlDarkDark
-        Me.btnReports.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.btnReports.ForeColor = System.Drawing.Color.White
-        Me.btnReports.Location = New System.Drawing.Point(628, 332)
-        Me.btnReports.Name = "btnReports"
-        Me.btnReports.Size = New System.Drawing.Size(190, 96)
-        Me.btnReports.TabIndex = 9
-        Me.btnReports.Text = "REPORTS"
-        Me.btnReports.UseVisualStyleBackColor = False
         '
         'Panel2
         '
@@ -293,7 +293,7 @@ Partial Class ctlDatabaseMenu
     Friend WithEvents btnRacks As Button
     Friend WithEvents btnAcceptableParts As Button
     Friend WithEvents btnColorMenuSettings As Button
+    Friend WithEvents btnReports As Button
     Friend WithEvents btnToolLibrary As Button
     Friend WithEvents btnChuckLibrary As Button
-    Friend WithEvents btnReports As Button
 End Class

@@ -10,7 +10,8 @@ Public Class ctlDropInventory
 
     ''' <summary>
     ''' Shows the stored drops (Drops) that the optimiser uses before new stock.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Edits, added and deleted rows stay in the grid until SAVE; showing the screen again reloads
+    ''' the table.
     ''' </summary>
     Public Sub SetupScreen()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlDropInventory
         dcDrops = New DataCls("SELECT * FROM Drops", DataDB, True, True, True)
         dgvDrops.DataSource = dcDrops.DT
         If dgvDrops.Columns.Contains("PKey") Then dgvDrops.Columns("PKey").Visible = False
+        If dgvDrops.Columns.Contains("ID") Then dgvDrops.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcDrops.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvDrops)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvDrops.EndEdit()
+        CommitGridEdits(dgvDrops, dcDrops.DT)
         dcDrops.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call SetupScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -34,9 +34,9 @@ Partial Public Class ctlFab1JobSelect
         If ofd.ShowDialog() = DialogResult.OK Then
             frmMain.Cursor = Cursors.WaitCursor
             My.Application.DoEvents()
-            ' Encoding.Default is the system ANSI code page, the same one Chr uses, so the
-            ' Chr(250), Chr(252) and Chr(255) separators below match the bytes in the file.
-            Data = My.Computer.FileSystem.ReadAllText(ofd.FileName, System.Text.Encoding.Default)
+            ' The culture's ANSI code page is the one Chr uses, so the Chr(250), Chr(252) and
+            ' Chr(255) separators below match the bytes in the file.
+            Data = My.Computer.FileSystem.ReadAllText(ofd.FileName, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
 
             Dim tempString As String = ofd.FileName.ToString
             Dim TempGuid As Guid
@@ -52,7 +52,7 @@ Partial Public Class ctlFab1JobSelect
             Dim Record_Data() As String
             ' Takes the file name without its folder and without the last four characters:
             ' A123.DAT gives A123. This assumes a four-character extension including the dot.
-            RowData = tempString.Split("\")
+            RowData = tempString.Split("\"c, "/"c)
             fileName = RowData(RowData.Count - 1)
             fileName = fileName.Substring(0, fileName.Length - 4)
             SourceOrderName = fileName
@@ -200,6 +200,8 @@ Partial Public Class ctlFab1JobSelect
                 DRV("OrderLineWindow") = Fields(0)
                 DRV("barcode") = Fields(7)
                 DRV("PROJECTNAME") = Fields(0)
+                DRV("IsRecut") = False
+                DRV("Skipped") = False
 
                 ' Lines with fewer than 16 stick fields keep only the basic cut data and get no
                 ' fab operations. StickFields(6) and (8) above are read before this check.
@@ -342,8 +344,6 @@ Partial Public Class ctlFab1JobSelect
                 ' UPDATE swaps it for the real CutList key.
                 oGuid = System.Guid.NewGuid()
                 DRV("TempID") = oGuid.ToString
-                DRV("IsRecut") = False
-                DRV("Skipped") = False
                 DRV.EndEdit()
 
                 'FAB DATA

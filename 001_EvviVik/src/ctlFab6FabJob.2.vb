@@ -18,7 +18,7 @@ Partial Public Class ctlFab6FabJob
     Public Shared bGetNextPart As Boolean = False
 
     ''' <summary>
-    ''' The pull list button opens the CutLists screen type.
+    ''' The pull list button opens the pull list (Fab5PullList) of the part being run.
     ''' </summary>
     Private Sub btnPullList_Click(sender As Object, e As EventArgs) Handles btnPullList.Click
         ' The button is disabled only while ShowScreen runs and is enabled again when the call

@@ -15,6 +15,14 @@ Public Class ctlHomeAxisLR
         Call ShowAxes()
     End Sub
 
+    ''' <summary>
+    ''' Shown again from the screen cache, the list shows the homing done elsewhere meanwhile (JOG
+    ''' AXIS, calibration); modScreens.LoadCustomScreenOptions refreshes only ctlHomeMultiThreading.
+    ''' </summary>
+    Private Sub ctlHomeAxisLR_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        If Visible Then Call ShowAxes()
+    End Sub
+
     Private Sub ShowAxes()
         Dim idx As Integer = lstAxes.SelectedIndex
         lstAxes.Items.Clear()

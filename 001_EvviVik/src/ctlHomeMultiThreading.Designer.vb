@@ -100,9 +100,9 @@ Partial Class ctlHomeMultiThreading
         Me.lstAxes.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lstAxes.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lstAxes.FormattingEnabled = True
-        Me.lstAxes.Location = New System.Drawing.Point(258, 20)
+        Me.lstAxes.Location = New System.Drawing.Point(10, 10)
         Me.lstAxes.Name = "lstAxes"
-        Me.lstAxes.Size = New System.Drawing.Size(500, 540)
+        Me.lstAxes.Size = New System.Drawing.Size(580, 560)
         Me.lstAxes.TabIndex = 1
         '
         'btnHomeAxis

@@ -35,10 +35,10 @@ Partial Class ctlMachineSetupMenu
         Me.btnIOTesting = New System.Windows.Forms.Button()
         Me.btnAxisParameters = New System.Windows.Forms.Button()
         Me.btnCalibration = New System.Windows.Forms.Button()
-        Me.btnFabTest = New System.Windows.Forms.Button()
         Me.btnMachineTest = New System.Windows.Forms.Button()
         Me.btnChangeSawBlade = New System.Windows.Forms.Button()
         Me.btnSecurity = New System.Windows.Forms.Button()
+        Me.btnFabTest = New System.Windows.Forms.Button()
         Me.btnBevelCut = New System.Windows.Forms.Button()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
@@ -96,10 +96,10 @@ Partial Class ctlMachineSetupMenu
         Me.Panel1.Controls.Add(Me.btnIOTesting)
         Me.Panel1.Controls.Add(Me.btnAxisParameters)
         Me.Panel1.Controls.Add(Me.btnCalibration)
-        Me.Panel1.Controls.Add(Me.btnFabTest)
         Me.Panel1.Controls.Add(Me.btnMachineTest)
         Me.Panel1.Controls.Add(Me.btnChangeSawBlade)
         Me.Panel1.Controls.Add(Me.btnSecurity)
+        Me.Panel1.Controls.Add(Me.btnFabTest)
         Me.Panel1.Controls.Add(Me.btnBevelCut)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(3, 36)
@@ -167,27 +167,15 @@ Partial Class ctlMachineSetupMenu
         Me.btnCalibration.Text = "CALIBRATION"
         Me.btnCalibration.UseVisualStyleBackColor = False
         '
-        'btnFabTest
-        '
-        Me.btnFabTest.BackColor = System.Drawing.SystemColors.ControlDarkDark
-        Me.btnFabTest.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.btnFabTest.ForeColor = System.Drawing.Color.White
-        Me.btnFabTest.Location = New System.Drawing.Point(305, 211)
-        Me.btnFabTest.Name = "btnFabTest"
-        Me.btnFabTest.Size = New System.Drawing.Size(190, 96)
-        Me.btnFabTest.TabIndex = 6
-        Me.btnFabTest.Text = "FAB TEST"
-        Me.btnFabTest.UseVisualStyleBackColor = False
-        '
         'btnMachineTest
         '
         Me.btnMachineTest.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.btnMachineTest.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnMachineTest.ForeColor = System.Drawing.Color.White
-        Me.btnMachineTest.Location = New System.Drawing.Point(520, 211)
+        Me.btnMachineTest.Location = New System.Drawing.Point(305, 211)
         Me.btnMachineTest.Name = "btnMachineTest"
         Me.btnMachineTest.Size = New System.Drawing.Size(190, 96)
-        Me.btnMachineTest.TabIndex = 7
+        Me.btnMachineTest.TabIndex = 6
         Me.btnMachineTest.Text = "MACHINE TEST"
         Me.btnMachineTest.UseVisualStyleBackColor = False
         '
@@ -196,10 +184,10 @@ Partial Class ctlMachineSetupMenu
         Me.btnChangeSawBlade.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.btnChangeSawBlade.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnChangeSawBlade.ForeColor = System.Drawing.Color.White
-        Me.btnChangeSawBlade.Location = New System.Drawing.Point(735, 211)
+        Me.btnChangeSawBlade.Location = New System.Drawing.Point(520, 211)
         Me.btnChangeSawBlade.Name = "btnChangeSawBlade"
         Me.btnChangeSawBlade.Size = New System.Drawing.Size(190, 96)
-        Me.btnChangeSawBlade.TabIndex = 8
+        Me.btnChangeSawBlade.TabIndex = 7
         Me.btnChangeSawBlade.Text = "CHANGE SAW BLADE"
         Me.btnChangeSawBlade.UseVisualStyleBackColor = False
         '
@@ -208,12 +196,24 @@ Partial Class ctlMachineSetupMenu
         Me.btnSecurity.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.btnSecurity.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnSecurity.ForeColor = System.Drawing.Color.White
-        Me.btnSecurity.Location = New System.Drawing.Point(90, 332)
+        Me.btnSecurity.Location = New System.Drawing.Point(735, 211)
         Me.btnSecurity.Name = "btnSecurity"
         Me.btnSecurity.Size = New System.Drawing.Size(190, 96)
-        Me.btnSecurity.TabIndex = 9
+        Me.btnSecurity.TabIndex = 8
         Me.btnSecurity.Text = "SECURITY"
         Me.btnSecurity.UseVisualStyleBackColor = False
+        '
+        'btnFabTest
+        '
+        Me.btnFabTest.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnFabTest.Font = New System.Drawing.Font("Arial Rounded MT Bold", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnFabTest.ForeColor = System.Drawing.Color.White
+        Me.btnFabTest.Location = New System.Drawing.Point(90, 332)
+        Me.btnFabTest.Name = "btnFabTest"
+        Me.btnFabTest.Size = New System.Drawing.Size(190, 96)
+        Me.btnFabTest.TabIndex = 9
+        Me.btnFabTest.Text = "FAB TEST"
+        Me.btnFabTest.UseVisualStyleBackColor = False
         '
         'btnBevelCut
         '
@@ -306,9 +306,9 @@ Partial Class ctlMachineSetupMenu
     Friend WithEvents btnIOTesting As Button
     Friend WithEvents btnAxisParameters As Button
     Friend WithEvents btnCalibration As Button
-    Friend WithEvents btnFabTest As Button
     Friend WithEvents btnMachineTest As Button
     Friend WithEvents btnChangeSawBlade As Button
     Friend WithEvents btnSecurity As Button
+    Friend WithEvents btnFabTest As Button
     Friend WithEvents btnBevelCut As Button
 End Class

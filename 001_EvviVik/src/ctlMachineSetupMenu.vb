@@ -2,7 +2,8 @@ Public Class ctlMachineSetupMenu
 
     Private Sub ctlMachineSetupMenu_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         BottomMenu = tlpBottomMenu
-        ' Only the 1350 has the bevel saw.
+        ' The fab test drills, and only the 1350 has the bevel saw.
+        btnFabTest.Visible = bHasDrills
         btnBevelCut.Visible = (RhinoVersion = RV.v1350)
     End Sub
 

@@ -9,8 +9,9 @@ Public Class ctlMergeFormat
     End Sub
 
     ''' <summary>
-    ''' Shows the merge formats (MergeInfo): for each file extension, the delimiter and the field number of each cut-list column.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Shows the merge formats (MergeInfo): for each file extension, the delimiter and the field
+    ''' number of each cut-list column. Edits, added and deleted rows stay in the grid until SAVE;
+    ''' showing the screen again reloads the table.
     ''' </summary>
     Public Sub LoadScreen()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlMergeFormat
         dcMergeInfo = New DataCls("SELECT * FROM MergeInfo", DataDB, True, True, True)
         dgvMergeInfo.DataSource = dcMergeInfo.DT
         If dgvMergeInfo.Columns.Contains("PKey") Then dgvMergeInfo.Columns("PKey").Visible = False
+        If dgvMergeInfo.Columns.Contains("ID") Then dgvMergeInfo.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcMergeInfo.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvMergeInfo)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvMergeInfo.EndEdit()
+        CommitGridEdits(dgvMergeInfo, dcMergeInfo.DT)
         dcMergeInfo.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call LoadScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

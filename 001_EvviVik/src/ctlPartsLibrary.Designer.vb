@@ -32,6 +32,8 @@ Partial Class ctlPartsLibrary
         Me.ctlMainMenuButton1 = New EvviVik.ctlMainMenuButton()
         Me.dgvParts = New System.Windows.Forms.DataGridView()
         Me.btnSave = New System.Windows.Forms.Button()
+        Me.btnDeleteRow = New System.Windows.Forms.Button()
+        Me.btnAddRow = New System.Windows.Forms.Button()
         Me.btnSelect = New System.Windows.Forms.Button()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
@@ -87,6 +89,8 @@ Partial Class ctlPartsLibrary
         Me.Panel1.BackColor = System.Drawing.Color.Silver
         Me.Panel1.Controls.Add(Me.dgvParts)
         Me.Panel1.Controls.Add(Me.btnSave)
+        Me.Panel1.Controls.Add(Me.btnDeleteRow)
+        Me.Panel1.Controls.Add(Me.btnAddRow)
         Me.Panel1.Controls.Add(Me.btnSelect)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(3, 36)
@@ -97,8 +101,9 @@ Partial Class ctlPartsLibrary
         'dgvParts
         '
         Me.dgvParts.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.dgvParts.AllowUserToAddRows = True
+        Me.dgvParts.AllowUserToAddRows = False
         Me.dgvParts.AllowUserToDeleteRows = True
+        Me.dgvParts.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
         Me.dgvParts.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvParts.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dgvParts.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
@@ -121,16 +126,42 @@ Partial Class ctlPartsLibrary
         Me.btnSave.Text = "SAVE"
         Me.btnSave.UseVisualStyleBackColor = False
         '
+        'btnDeleteRow
+        '
+        Me.btnDeleteRow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnDeleteRow.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnDeleteRow.Font = New System.Drawing.Font("Arial Rounded MT Bold", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnDeleteRow.ForeColor = System.Drawing.Color.White
+        Me.btnDeleteRow.Location = New System.Drawing.Point(611, 590)
+        Me.btnDeleteRow.Name = "btnDeleteRow"
+        Me.btnDeleteRow.Size = New System.Drawing.Size(190, 65)
+        Me.btnDeleteRow.TabIndex = 3
+        Me.btnDeleteRow.Text = "DELETE ROW"
+        Me.btnDeleteRow.UseVisualStyleBackColor = False
+        '
+        'btnAddRow
+        '
+        Me.btnAddRow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAddRow.BackColor = System.Drawing.SystemColors.ControlDarkDark
+        Me.btnAddRow.Font = New System.Drawing.Font("Arial Rounded MT Bold", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnAddRow.ForeColor = System.Drawing.Color.White
+        Me.btnAddRow.Location = New System.Drawing.Point(406, 590)
+        Me.btnAddRow.Name = "btnAddRow"
+        Me.btnAddRow.Size = New System.Drawing.Size(190, 65)
+        Me.btnAddRow.TabIndex = 4
+        Me.btnAddRow.Text = "ADD ROW"
+        Me.btnAddRow.UseVisualStyleBackColor = False
+        '
         'btnSelect
         '
         Me.btnSelect.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnSelect.BackColor = System.Drawing.SystemColors.ControlDarkDark
         Me.btnSelect.Font = New System.Drawing.Font("Arial Rounded MT Bold", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnSelect.ForeColor = System.Drawing.Color.White
-        Me.btnSelect.Location = New System.Drawing.Point(611, 590)
+        Me.btnSelect.Location = New System.Drawing.Point(201, 590)
         Me.btnSelect.Name = "btnSelect"
         Me.btnSelect.Size = New System.Drawing.Size(190, 65)
-        Me.btnSelect.TabIndex = 3
+        Me.btnSelect.TabIndex = 5
         Me.btnSelect.Text = "SELECT PART"
         Me.btnSelect.UseVisualStyleBackColor = False
         '
@@ -211,5 +242,7 @@ Partial Class ctlPartsLibrary
     Friend WithEvents ctlMainMenuButton1 As ctlMainMenuButton
     Friend WithEvents dgvParts As DataGridView
     Friend WithEvents btnSave As Button
+    Friend WithEvents btnDeleteRow As Button
+    Friend WithEvents btnAddRow As Button
     Friend WithEvents btnSelect As Button
 End Class

@@ -10,7 +10,8 @@ Public Class ctlPartsLibrary
 
     ''' <summary>
     ''' Shows the parts library (Extrusion). SELECT PART is offered only when a screen opened the
-    ''' library to pick a part (SelectPartBool). Edits stay in the grid until SAVE.
+    ''' library to pick a part (SelectPartBool). Edits, added and deleted rows stay in the grid
+    ''' until SAVE.
     ''' </summary>
     Public Sub SetupScreen()
         On Error GoTo ErrHandler
@@ -22,15 +23,26 @@ Public Class ctlPartsLibrary
         dcParts = New DataCls("SELECT * FROM Extrusion", DataDB, True, True, True)
         dgvParts.DataSource = dcParts.DT
         If dgvParts.Columns.Contains("PKey") Then dgvParts.Columns("PKey").Visible = False
+        If dgvParts.Columns.Contains("ID") Then dgvParts.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcParts.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvParts)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvParts.EndEdit()
+        CommitGridEdits(dgvParts, dcParts.DT)
         dcParts.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call SetupScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -10,7 +10,8 @@ Public Class ctlRacks
 
     ''' <summary>
     ''' Shows the racks (RackNames) that stock and drops are stored in.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Edits, added and deleted rows stay in the grid until SAVE; showing the screen again reloads
+    ''' the table.
     ''' </summary>
     Public Sub SetupScreen()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlRacks
         dcRacks = New DataCls("SELECT * FROM RackNames", DataDB, True, True, True)
         dgvRacks.DataSource = dcRacks.DT
         If dgvRacks.Columns.Contains("PKey") Then dgvRacks.Columns("PKey").Visible = False
+        If dgvRacks.Columns.Contains("ID") Then dgvRacks.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcRacks.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvRacks)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvRacks.EndEdit()
+        CommitGridEdits(dgvRacks, dcRacks.DT)
         dcRacks.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call SetupScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -9,7 +9,8 @@ Public Class ctlSecurity
 
     ''' <summary>
     ''' Shows the users (Users) with their passwords and clearance levels.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Edits, added and deleted rows stay in the grid until SAVE; showing the screen again reloads
+    ''' the table.
     ''' </summary>
     Private Sub LoadUsers()
         On Error GoTo ErrHandler
@@ -20,15 +21,26 @@ Public Class ctlSecurity
         dcUsers = New DataCls("SELECT * FROM Users", DataDB, True, True, True)
         dgvUsers.DataSource = dcUsers.DT
         If dgvUsers.Columns.Contains("PKey") Then dgvUsers.Columns("PKey").Visible = False
+        If dgvUsers.Columns.Contains("ID") Then dgvUsers.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcUsers.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvUsers)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvUsers.EndEdit()
+        CommitGridEdits(dgvUsers, dcUsers.DT)
         dcUsers.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call LoadUsers()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -10,7 +10,8 @@ Public Class ctlStockInventory
 
     ''' <summary>
     ''' Shows the stock lengths in the racks (Stock) that the optimiser cuts from.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Edits, added and deleted rows stay in the grid until SAVE; showing the screen again reloads
+    ''' the table.
     ''' </summary>
     Public Sub SetupScreen()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlStockInventory
         dcStock = New DataCls("SELECT * FROM Stock", DataDB, True, True, True)
         dgvStock.DataSource = dcStock.DT
         If dgvStock.Columns.Contains("PKey") Then dgvStock.Columns("PKey").Visible = False
+        If dgvStock.Columns.Contains("ID") Then dgvStock.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcStock.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvStock)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvStock.EndEdit()
+        CommitGridEdits(dgvStock, dcStock.DT)
         dcStock.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call SetupScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -430,7 +430,7 @@ Partial Public Class ctlSystemSettings
             End If
         End If
 
-        If bFishMouth Then
+        If FishMouth Then
             tsFishMouth.Checked = True
         Else
             tsFishMouth.Checked = False

@@ -55,14 +55,15 @@ Partial Public Class ctlSystemSettings
         End Select
 
         ' Sigma7 drives get the new jog velocity on every version. Without Sigma7, v545, v145,
-        ' v100 and the four Pusher/Stop versions get no velocity write from this screen.
+        ' v100, the four Pusher/Stop versions and a machine with no saw axis (SAW_MOTOR -1, and no
+        ' second controller without drills) get no velocity write from this screen.
         If bIsSigma7 Then
             YASKAWA.YasControlSigma7.xWriteMotionSetVelocityJog(SAW_MOTOR, Saw_Hertz)
         Else
             If RhinoVersion <> RV.v545 And RhinoVersion <> RV.v145 Then
                 If RhinoVersion = RV.v100 Then
                 ElseIf RhinoVersion <> RV.vRhinoPusher_1 And RhinoVersion <> RV.vRhinoStop_1 _
-                    And RhinoVersion <> RV.vRhinoPusher_2 And RhinoVersion <> RV.vRhinoStop_2 Then
+                    And RhinoVersion <> RV.vRhinoPusher_2 And RhinoVersion <> RV.vRhinoStop_2 And SAW_MOTOR <> -1 Then
                     YASKAWA.YasControl2.xWriteMotionSetVelocityJog(SAW_MOTOR, Saw_Hertz)
                 End If
             End If
@@ -170,9 +171,9 @@ Partial Public Class ctlSystemSettings
         End If
 
         If tsFishMouth.Checked Then
-            bFishMouth = True
+            FishMouth = True
         Else
-            bFishMouth = False
+            FishMouth = False
         End If
 
         If tsMotionLog.Checked Then

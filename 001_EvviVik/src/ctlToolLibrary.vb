@@ -9,8 +9,9 @@ Public Class ctlToolLibrary
     End Sub
 
     ''' <summary>
-    ''' Shows the drill library (DrillLib) that the fab runs and the drill calibration read their tools from.
-    ''' Edits stay in the grid until SAVE; showing the screen again reloads the table.
+    ''' Shows the drill library (DrillLib) that the fab runs and the drill calibration read their
+    ''' tools from. Edits, added and deleted rows stay in the grid until SAVE; showing the screen
+    ''' again reloads the table.
     ''' </summary>
     Public Sub SetupScreen()
         On Error GoTo ErrHandler
@@ -21,15 +22,26 @@ Public Class ctlToolLibrary
         dcTools = New DataCls("SELECT * FROM DrillLib", DataDB, True, True, True)
         dgvTools.DataSource = dcTools.DT
         If dgvTools.Columns.Contains("PKey") Then dgvTools.Columns("PKey").Visible = False
+        If dgvTools.Columns.Contains("ID") Then dgvTools.Columns("ID").Visible = False
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")
     End Sub
 
+    Private Sub btnAddRow_Click(sender As Object, e As EventArgs) Handles btnAddRow.Click
+        AddGridRow(dcTools.DT)
+    End Sub
+
+    Private Sub btnDeleteRow_Click(sender As Object, e As EventArgs) Handles btnDeleteRow.Click
+        DeleteGridRow(dgvTools)
+    End Sub
+
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
         On Error GoTo ErrHandler
-        dgvTools.EndEdit()
+        CommitGridEdits(dgvTools, dcTools.DT)
         dcTools.UpdateTable()
+        ' Reloaded so rows just added carry the keys the table gave them.
+        Call SetupScreen()
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -32,10 +32,13 @@ Partial Class frmMain
         'C1TabCenter
         '
         Me.C1TabCenter.Controls.Add(Me.C1DockingTabPage2)
+        Me.C1TabCenter.Appearance = System.Windows.Forms.TabAppearance.FlatButtons
         Me.C1TabCenter.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.C1TabCenter.ItemSize = New System.Drawing.Size(0, 1)
         Me.C1TabCenter.Location = New System.Drawing.Point(0, 0)
         Me.C1TabCenter.Name = "C1TabCenter"
         Me.C1TabCenter.Size = New System.Drawing.Size(1024, 768)
+        Me.C1TabCenter.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
         Me.C1TabCenter.TabIndex = 0
         '
         'C1DockingTabPage2

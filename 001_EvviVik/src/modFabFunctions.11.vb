@@ -165,7 +165,7 @@ Partial Module modFabFunctions
 
                         ' Get Calculated travel time with a valid distance does not account for Shift travel times
 
-                        dvStatusDetails = New DataView(dvStatusData.Table, "IsComplete = 1", "Pattern, PatternItem", DataViewRowState.CurrentRows)
+                        dvStatusDetails = New DataView(dvStatusData.Table, "IsComplete = 1", "ID", DataViewRowState.CurrentRows)
                         nPatternItem = 0
                         'Going to assume that the first Move item is not useful as it starts the drive by requiring drive time.
                         For dv As Integer = 1 To dvStatusDetails.Count - 1
@@ -202,11 +202,11 @@ Partial Module modFabFunctions
                             travelTime = 0
 
                             dvStatusDetails = New DataView(dvStatusData.Table, "Type = '" & FabList(nFabLine).Item("Type") & "' AND IsComplete = 1 " &
-                                                           "AND Angle = " & FabList(nFabLine).Item("Angle"), "Pattern, PatternItem", DataViewRowState.CurrentRows)
+                                                           "AND Angle = " & FabList(nFabLine).Item("Angle"), "ID", DataViewRowState.CurrentRows)
                             ' With three or fewer logged cuts at this angle, the average falls
                             ' back to all completed cuts of this type at any angle.
                             If dvStatusDetails.Count <= 3 Then
-                                dvStatusDetails = New DataView(dvStatusData.Table, "Type = '" & FabList(nFabLine).Item("Type") & "' AND IsComplete = 1", "Pattern, PatternItem", DataViewRowState.CurrentRows)
+                                dvStatusDetails = New DataView(dvStatusData.Table, "Type = '" & FabList(nFabLine).Item("Type") & "' AND IsComplete = 1", "ID", DataViewRowState.CurrentRows)
                             End If
                             ' The Double bound is rounded to an Integer with banker's rounding.
                             ' With 7 rows, 6 * 0.5 = 3, so indexes 0 to 3 are summed.

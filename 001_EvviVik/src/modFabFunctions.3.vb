@@ -25,8 +25,7 @@ Partial Module modFabFunctions
             strSQL = "UPDATE CUTLIST SET QTY_CUT = QTY_CUT + " & 1 & " WHERE PKey = " & NullCheckLong(CurctlFab6FabJob.fgPatternDetails.Item(CurctlFab6FabJob.fgPatternDetails.Row, "CutListID")).ToString
             ExecuteSQL(strSQL, DataDB)
         Else
-            strSQL = "UPDATE CUTLIST SET QTY_CUT = QTY_CUT + 1 WHERE PKey = " & NullCheckLong(CurctlFab6FabJob.fgPatternDetails.Item(CurctlFab6FabJob.fgPatternDetails.Row, "CutListID")).ToString
-            ExecuteSQL(strSQL, DataDB)
+            Return True
         End If
 
         CurctlFab6FabJob.lblStatus.Text = ""

@@ -447,7 +447,7 @@ Err_:
             GuiGenerator = Guid.Parse(dvSettings(0)("UMID").ToString)
         End If
         Dim cellData As New List(Of Object)
-        cellData.Add(dvSettings(0)("UMID"))
+        cellData.Add(GuiGenerator.ToString)
         cellData.Add(Mfg)
         ' The leading "v" is stripped so only the machine number reaches the sheet.
         cellData.Add(RhinoVersion.ToString.Replace("v", ""))

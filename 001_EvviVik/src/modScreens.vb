@@ -477,6 +477,44 @@ ErrHand:
     End Sub
 
     ''' <summary>
+    ''' Commits what is being edited in a screen's grid to its table before the table is saved: the
+    ''' cell and the row (a row's edit otherwise stays pending until the grid leaves the row). Rows
+    ''' added and left empty are dropped.
+    ''' </summary>
+    Public Sub CommitGridEdits(ByVal Grid As DataGridView, ByVal DT As DataTable)
+        Grid.EndEdit()
+        If Grid.DataSource IsNot Nothing Then Grid.BindingContext(Grid.DataSource, Grid.DataMember).EndCurrentEdit()
+        For Each dr As DataRow In DT.Select("", "", DataViewRowState.Added)
+            If DT.Columns.Cast(Of DataColumn)().All(Function(c) c.AutoIncrement OrElse IsDBNull(dr(c)) OrElse dr(c).Equals(c.DefaultValue)) Then dr.Delete()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Adds an empty row, at the end of the grid, to the table a screen's grid shows. The screens'
+    ''' grids leave the grid's own new-row line off: under Mono, typing into it and tabbing on
+    ''' ends in an exception inside DataGridView.
+    ''' </summary>
+    Public Sub AddGridRow(ByVal DT As DataTable)
+        On Error GoTo ErrHand
+        DT.Rows.Add(DT.NewRow())
+        Exit Sub
+ErrHand:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    ''' <summary>
+    ''' Marks the grid's current row deleted in its table; the screen's SAVE deletes it.
+    ''' </summary>
+    Public Sub DeleteGridRow(ByVal Grid As DataGridView)
+        On Error GoTo ErrHand
+        If Grid.CurrentRow Is Nothing OrElse Grid.CurrentRow.DataBoundItem Is Nothing Then Exit Sub
+        CType(Grid.CurrentRow.DataBoundItem, DataRowView).Delete()
+        Exit Sub
+ErrHand:
+        SafelyDisplayError(Err.Description, "")
+    End Sub
+
+    ''' <summary>
     ''' Fills a view from a query whose values are passed as the parameters @p0, @p1, ... in the
     ''' order given.
     ''' </summary>

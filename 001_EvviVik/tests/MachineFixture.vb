@@ -18,6 +18,7 @@ Public Class MachineFixture
     Public ReadOnly Root As String
     Public ReadOnly Folder As String
     Private ReadOnly Processes As New List(Of Process)
+    Private Controllers As Process
 
     Public Sub New()
         Root = AppDomain.CurrentDomain.BaseDirectory
@@ -36,16 +37,28 @@ Public Class MachineFixture
         Start("YaskawaController", "--quiet", "--moxa", "127.0.0.3", "--io", "127.0.0.1:8=!0",
               "--io", "127.0.0.1:9=0@300", "--io", "127.0.0.1:10=0@300", "--io", "127.0.0.1:11=0@300",
               "127.0.0.1", "127.0.0.2")
+        Controllers = Processes.Last
 
         RunStartup()
     End Sub
 
     ''' <summary>Starts a stand-in and waits for its first line, which it prints once it listens.</summary>
     Private Sub Start(ByVal Name As String, ByVal ParamArray Args() As String)
-        Dim p As Process = Process.Start(New ProcessStartInfo("dotnet", Path.Combine(Root, "stubs", Name, "bin", "Debug", "net10.0", Name & ".dll") & " " & String.Join(" ", Args)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim p As Process = Process.Start(New ProcessStartInfo("dotnet", Path.Combine(Root, "stubs", Name, "bin", "Debug", "net10.0", Name & ".dll") & " " & String.Join(" ", Args)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
         Processes.Add(p)
         p.StandardOutput.ReadLine()
         p.StandardOutput.BaseStream.CopyToAsync(Stream.Null)
+    End Sub
+
+    ''' <summary>
+    ''' Sets input Input (0-based, as Input_Array counts) of the controller or Moxa at Address as the
+    ''' machine's eyes and switches would, through the stand-in's side channel; Nothing hands it back
+    ''' to the --io rules.
+    ''' </summary>
+    Public Sub SetInput(ByVal Address As String, ByVal Input As Integer, ByVal Value As Boolean?)
+        Controllers.StandardInput.WriteLine("in " & Address & " " & Input.ToString & " " & If(Value.HasValue, If(Value.Value, "1", "0"), "-"))
+        Controllers.StandardInput.Flush()
+        Threading.Thread.Sleep(100)
     End Sub
 
     ''' <summary>The program's own start, as My.Application raises it.</summary>

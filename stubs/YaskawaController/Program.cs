@@ -30,7 +30,8 @@
 // Inputs follow outputs by rules given on the command line, the wiring of the machine:
 //    --io ADDR:IN=OUT[@MS]     input IN follows output OUT (after MS milliseconds)
 //    --io ADDR:IN=!OUT[@MS]    input IN follows NOT output OUT
-// and can be forced from standard input: "in ADDR IN 1", "in ADDR IN 0", "in ADDR IN -" (release).
+// and can be forced from standard input: "in ADDR IN 1", "in ADDR IN 0", "in ADDR IN -" (release: back
+// to its rule, or off without one).
 // Usage: YaskawaController [--port N] [--version N] [--quiet] [--moxa ADDR] [--io RULE]... ADDR...
 namespace YaskawaController
 {
@@ -323,6 +324,7 @@ namespace YaskawaController
             {
                 this.forced[bit] = value;
                 Program.Log(this.Address + ": input " + bit + (value == null ? " released" : " forced " + (value.Value ? "on" : "off")));
+                if (value == null) this.SetInput(bit, false);
                 this.UpdateInputs();
             }
         }
@@ -439,7 +441,18 @@ namespace YaskawaController
             int start = Word(pdu, 1), count = Word(pdu, 3);
             CheckRange(start, count, 123);
             if (pdu[5] != 2 * count || pdu.Length < 6 + 2 * count) throw new ModbusException(3);
-            for (int i = 0; i < count; i++) this.holding[start + i] = (ushort) Word(pdu, 6 + 2 * i);
+            for (int i = 0; i < count; i++)
+            {
+                int value = Word(pdu, 6 + 2 * i);
+                if (start + i < 2 && !Program.Quiet)
+                {
+                    for (int bit = 0; bit < 16; bit++)
+                    {
+                        if (((this.holding[start + i] ^ value) & (1 << bit)) != 0) Program.Log(this.Address + ": output " + (16 * (start + i) + bit) + ((value & (1 << bit)) != 0 ? " on" : " off"));
+                    }
+                }
+                this.holding[start + i] = (ushort) value;
+            }
             for (int s = 0; s < Slots; s++)
             {
                 int b = this.slots[s].Base;

@@ -88,6 +88,12 @@ INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 11,
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 12, 'SAW_HIGH', 0)
 GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 13, 'EYE_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 14, 'EYE_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 15, 'MOTOR_ON', 0)
+GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 1, 'CONTINUE', 0)
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 2, 'ADVANCE', 0)
@@ -111,6 +117,12 @@ GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 11, 'SAW_MID', 0)
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 12, 'SAW_HIGH', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 13, 'EYE_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 14, 'EYE_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 15, 'MOTOR_ON', 0)
 GO
 
 -- Outputs, model 4.

@@ -1,0 +1,131 @@
+Imports System.IO
+
+''' <summary>
+''' What the native stand-ins (stubs/native) carry: MachineSettings.ini, read at the start, and the
+''' labels a fab job prints (TPSUTIL.3-6.vb), called as RemovePart, the fab job's PRINT TAG and
+''' Store_Drop call them, read back from the printer folder ($EVVIVIK_PRINTER_DIR) the stand-in
+''' writes each raw label into.
+''' </summary>
+<Collection("Machine")>
+Public Class LabelTests
+    Private ReadOnly Machine As MachineFixture
+
+    Public Sub New(ByVal Machine As MachineFixture)
+        Me.Machine = Machine
+    End Sub
+
+    ''' <summary>
+    ''' The start reads the model from MachineSettings.ini's Type: edited from 4 to 10 it runs as the
+    ''' v1100, and back as the v600_2.
+    ''' </summary>
+    <Fact>
+    Public Sub Type_in_MachineSettings_ini_is_the_model_it_runs_as()
+        Dim Ini As String = Path.Combine(EvviVik.modAlnoviaUtils.GetAppPath(), "MachineSettings.ini")
+        Dim Kept As String = File.ReadAllText(Ini)
+        Try
+            File.WriteAllText(Ini, Kept.Replace("Type=4", "Type=10"))
+            EvviVik.PID_TPS.ReadMachineSettings()
+            Assert.Equal(EvviVik.modTPSGlobals.RV.v1100, EvviVik.modTPSGlobals.RhinoVersion)
+        Finally
+            File.WriteAllText(Ini, Kept)
+            EvviVik.PID_TPS.ReadMachineSettings()
+        End Try
+        Assert.Equal(EvviVik.modTPSGlobals.RV.v600_2, EvviVik.modTPSGlobals.RhinoVersion)
+    End Sub
+
+    ''' <summary>
+    ''' Runs a print and returns the text of the one label it sent to the printer, with no printer
+    ''' error shown on the way.
+    ''' </summary>
+    Private Function Printed(ByVal Printer As String, ByVal Print As Action) As String
+        Dim Folder As String = Environment.GetEnvironmentVariable("EVVIVIK_PRINTER_DIR")
+        Dim Before As New HashSet(Of String)(Directory.GetFiles(Folder))
+        Dim Prompts As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Prompts)
+        Try
+            Print()
+        Finally
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Prompts)
+        Dim Labels As String() = Directory.GetFiles(Folder).Where(Function(f) Not Before.Contains(f)).ToArray
+        Assert.Equal(1, Labels.Length)
+        Assert.StartsWith(Printer & "_", Path.GetFileName(Labels(0)))
+        Return File.ReadAllText(Labels(0))
+    End Function
+
+    ''' <summary>Adds a cut list row the way the order import saves one and returns its PKey.</summary>
+    Private Shared Function AddCutlistRow(ByVal OrderName As String, ByVal PartName As String, ByVal Length As Single) As Integer
+        Dim dc As New EvviVik.DataCls("SELECT * FROM CUTLIST WHERE PKey = -1", EvviVik.modAlnoviaUtils.DataDB, True, True, False)
+        AddHandler dc.DA.RowUpdated, AddressOf EvviVik.modAlnoviaUtils.OnRowUpdated_PKey
+        Dim dr As DataRow = dc.DT.NewRow
+        dr("OrderName") = OrderName
+        dr("NAME") = PartName
+        dr("FINISH") = "WHITE"
+        dr("QTY") = 2
+        dr("QTY_CUT") = 0
+        dr("LENGTH") = Length
+        dr("CutLength") = Length
+        dr("FRAMESET") = "SET1"
+        dr("FRAMENAME") = "FRAME2"
+        dr("STICKID") = "7"
+        dr("PartFunction") = "HEAD"
+        dr("Barcode") = "BC123"
+        dc.AddRow(dr)
+        AddCutlistRow = CInt(dr("PKey"))
+        dc.Dispose()
+    End Function
+
+    ''' <summary>
+    ''' RemovePart's tag for a cut part: FabRun's part and order, the row's length, the
+    ''' "Order^Set^Frame^0^0^Function^Stick^^" text and the "Stick_Barcode" bin text it builds.
+    ''' </summary>
+    <Fact>
+    Public Sub Tag_of_a_cut_part_names_its_order_part_and_length()
+        Dim PKey As Integer = AddCutlistRow("ORD-77", "TEST-200", 36.5)
+        EvviVik.modTPSGlobals.FabRun.PartName = "TEST-200"
+        EvviVik.modTPSGlobals.FabRun.OrderName = "ORD-77"
+
+        Dim Label As String = Printed("TPS1", Sub() EvviVik.TPSUTIL.PrintZebraTag(EvviVik.modTPSGlobals.FabRun.PartName, EvviVik.modTPSGlobals.FabRun.OrderName, "36.5", "7_BC123", "ORD-77^SET1^FRAME2^0^0^HEAD^7^^", "WHITE", "1", 2, 0, PKey))
+
+        Assert.Contains("A25,0,0,4,1,1,N,""ORD-77", Label)
+        Assert.Contains("""TEST-200""", Label)
+        Assert.Contains("""36 1/2""", Label)
+        Assert.EndsWith("P1" & vbCrLf, Label)
+    End Sub
+
+    ''' <summary>
+    ''' A part whose extrusion names a custom label prints the layout of the Labels, LabelFields
+    ''' and LabelBarcodes rows: here the start's "Sample Label", whose set and frame field joins two
+    ''' cut list columns with " X ".
+    ''' </summary>
+    <Fact>
+    Public Sub Custom_label_follows_the_sample_label_layout()
+        Dim dc As New EvviVik.DataCls("SELECT * FROM Extrusion WHERE PKey = -1", EvviVik.modAlnoviaUtils.DataDB, True, True, False)
+        Dim dr As DataRow = dc.DT.NewRow
+        dr("PART_NAME") = "CUSTOM-300"
+        dr("CustomLabel") = "Sample Label"
+        dc.AddRow(dr)
+        dc.Dispose()
+        Dim PKey As Integer = AddCutlistRow("ORD-78", "CUSTOM-300", 48.25)
+
+        Dim Label As String = Printed("BELLENO1", Sub() EvviVik.TPSUTIL.PrintZebraTag("CUSTOM-300", "ORD-78", "48.25", "7_BC123", "ORD-78^SET1^FRAME2^0^0^HEAD^7^^", "WHITE", "1", 2, 0, PKey))
+
+        Assert.Contains("A25,0,0,4,1,1,N,""ORD-78""" & vbCrLf, Label)
+        Assert.Contains("A25,55,0,2,1,1,N,""CUSTOM-300""" & vbCrLf, Label)
+        Assert.Contains("A25,90,0,3,1,2,N,""48.25""" & vbCrLf, Label)
+        Assert.Contains("A25,30,0,2,1,1,N,""SET1 X FRAME2""" & vbCrLf, Label)
+        Assert.Contains("B275,105,0,3,2,5,48,N,""BC123""" & vbCrLf, Label)
+    End Sub
+
+    ''' <summary>The label Store_Drop prints for a drop put in a rack's bin.</summary>
+    <Fact>
+    Public Sub Drop_label_names_rack_bin_part_and_length()
+        Dim Label As String = Printed("TPS1", Sub() EvviVik.TPSUTIL.PrintDropLabel("TEST-100", "WHITE", 42.5, "A", 3))
+
+        Assert.Contains("""DROP - A""", Label)
+        Assert.Contains("""TEST-100""", Label)
+        Assert.Contains("""42.5""", Label)
+        Assert.Contains("""BIN: 3""", Label)
+    End Sub
+End Class

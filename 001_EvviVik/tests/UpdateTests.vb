@@ -1,0 +1,134 @@
+Imports System.IO
+Imports EvviVik
+Imports EvviVik.modTPSGlobals
+Imports EvviVik.modScreens
+
+''' <summary>
+''' The main menu's update jobs and the error rows (modGoogle.vb) against the Google Sheets
+''' stand-in, which keeps each sheet in a CSV file under $EVVIVIK_SHEETS_DIR. The service-account
+''' key the program reads is a throwaway one made here, as start.sh makes one for a run.
+''' </summary>
+<Collection("Machine")>
+Public Class UpdateTests
+    Private ReadOnly Machine As MachineFixture
+    Private ReadOnly Sheets As String
+    Private Shared KeyMade As Boolean
+
+    Public Sub New(ByVal Machine As MachineFixture)
+        Me.Machine = Machine
+        Sheets = Path.Combine(Environment.GetEnvironmentVariable("EVVIVIK_SHEETS_DIR"), "YOUR_SPREADSHEET_ID")
+        If Not KeyMade Then
+            Dim p As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Machine.Root, "stubs", "Google.Apis.Sheets.v4", "make-credential.sh") & """ """ & modAlnoviaUtils.GetAppPath() & """ """ & Path.GetDirectoryName(Sheets) & """") With {.UseShellExecute = False})
+            p.WaitForExit()
+            Assert.Equal(0, p.ExitCode)
+            KeyMade = True
+        End If
+    End Sub
+
+    ''' <summary>Puts these rows (CSV lines) under the sheet's header row, in place of its rows.</summary>
+    Private Sub SetRows(ByVal Sheet As String, ByVal ParamArray Rows() As String)
+        Dim sFile As String = Path.Combine(Sheets, Sheet & ".csv")
+        File.WriteAllText(sFile, File.ReadAllLines(sFile)(0) & vbCrLf & String.Concat(Rows.Select(Function(r) r & vbCrLf)))
+    End Sub
+
+    ''' <summary>The main menu on the shown main form, as the operator sees it.</summary>
+    Private Shared Function MainMenu() As ctlMainMenu
+        modScreens.ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
+        If Not Global.EvviVik.My.MyProject.Forms.frmMain.Visible Then Global.EvviVik.My.MyProject.Forms.frmMain.Show()
+        Return Global.EvviVik.My.MyProject.Forms.frmMain.ctlMainMenu1
+    End Function
+
+    Private Shared ReadOnly Property Running As Version
+        Get
+            Return GetType(modGoogle).Assembly.GetName.Version
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Check For Update reads this model's Update Info row: below its minimum version the update
+    ''' is recommended (the minimum is offered), at the minimum but below the latest it is
+    ''' optional, at the latest there is none. Another model's row does not count.
+    ''' </summary>
+    <Fact>
+    Public Sub Check_For_Update_shows_the_urgency_of_this_models_row()
+        Dim Menu As ctlMainMenu = MainMenu()
+        Dim Model As String = CInt(RhinoVersion).ToString
+        Dim Above As New Version(Running.Major, Running.Minor + 1, 0, 0)
+        Dim Prompts As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Prompts)
+        ' SYSTEM SETTINGS' Check For Updates switch
+        bCheckForUpdate = True
+        Try
+            SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x," & Above.ToString & ",9.0.0.0")
+            Menu.btnCheckForUpdate.PerformClick()
+            Assert.Equal("RECOMMENDED", UpdateUrgency)
+            Assert.Equal("Recommended update available: Version " & Above.ToString, Menu.lblUpdate.Text)
+            Assert.True(Menu.btnAutoUpdate.Visible)
+
+            SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x," & Running.ToString & "," & Above.ToString)
+            Menu.btnCheckForUpdate.PerformClick()
+            Assert.Equal("OPTIONAL", UpdateUrgency)
+            Assert.Equal("Optional update available: Version " & Above.ToString, Menu.lblUpdate.Text)
+
+            SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x,1.0," & Running.ToString)
+            Menu.btnCheckForUpdate.PerformClick()
+            Assert.Equal("NONE", UpdateUrgency)
+            Assert.Equal("", Menu.lblUpdate.Text)
+            Assert.False(Menu.btnAutoUpdate.Visible)
+        Finally
+            bCheckForUpdate = False
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Prompts)
+    End Sub
+
+    ''' <summary>VERSION NOTES lists the Version Notes rows, the newest version first.</summary>
+    <Fact>
+    Public Sub Version_Notes_lists_the_notes_newest_first()
+        Dim Menu As ctlMainMenu = MainMenu()
+        Dim Prompts As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Prompts)
+        SetRows("Version Notes", "1.9.2.0,2024-03-01,Faster cuts,4", "1.10.0.0,2024-06-01,Drill speeds,4", "1.0.0.0,2024-01-01,First release,4")
+        bCheckForUpdate = True
+        Try
+            Menu.btnVersionNotes.PerformClick()
+            Assert.Equal(3, modGoogle.dvVersionNotes.Count)
+            Dim Notes As frmVersionNotes = Windows.Forms.Application.OpenForms.OfType(Of frmVersionNotes).Single
+            Assert.Equal({"1.10.0.0", "1.9.2.0", "1.0.0.0"}, Notes.dgvNotes.Rows.Cast(Of Windows.Forms.DataGridViewRow).Select(Function(r) CStr(r.Cells("VersionNumber").Value)).ToArray)
+            Assert.Equal("Drill speeds", CStr(Notes.dgvNotes.Rows(0).Cells("Description").Value))
+            Notes.btnClose.PerformClick()
+        Finally
+            bCheckForUpdate = False
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Prompts)
+    End Sub
+
+    ''' <summary>
+    ''' With SendData on, an error is added to the Errors sheet as a row: the machine's UMID (made
+    ''' on the first error when the machine has none yet), maker, model, version, screen and text.
+    ''' </summary>
+    <Fact>
+    Public Sub An_error_is_added_to_the_Errors_sheet_with_the_machines_UMID()
+        Dim Prompts As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Prompts)
+        ' A machine that has sent nothing yet has no UMID.
+        Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
+        dc.DT.Rows(0)("UMID") = DBNull.Value
+        dc.UpdateTable()
+        dc.Dispose()
+        bSendData = True
+        Try
+            modGoogle.AppendError("Error: TEST FAULT")
+        Finally
+            bSendData = False
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Prompts)
+
+        Dim sUMID As String = CStr(modAlnoviaUtils.GetDataView("SELECT UMID FROM SystemSettings WHERE MachineNumber = " & CInt(RhinoVersion), modAlnoviaUtils.DataDB)(0)("UMID"))
+        Dim Row() As String = File.ReadAllLines(Path.Combine(Sheets, "Errors.csv")).Last.Split(","c)
+        Assert.True(Guid.TryParse(sUMID, Nothing))
+        Assert.Equal({sUMID, Mfg, RhinoVersion.ToString.Replace("v", ""), Running.ToString, CurScreen.ToString, "Error: TEST FAULT"}, Row.Take(6).ToArray)
+    End Sub
+End Class
