@@ -30,7 +30,7 @@ dotnet stubs/YaskawaController/bin/Debug/net10.0/YaskawaController.dll --quiet -
 stubs/AutoUpdate/update-server.sh 8087 2.1.0.0 "$run/updates" > "$run/updates.log" 2>&1 & pids+=($!)
 [ -f "$out/SmartFilter-faed233fe29b.json" ] || stubs/Google.Apis.Sheets.v4/make-credential.sh "$out" "$out/Sheets"
 until grep -q "ready" "$run/sqlserver.log" 2>/dev/null; do sleep 0.2; done
-export MONO_IOMAP=all EVVIVIK_PRINTER_DIR=$run/printer
+export MONO_IOMAP=all EVVIVIK_PRINTER_DIR=$run/printer FONTCONFIG_FILE=$root/fonts.conf
 cd "$out"
 if [ -n "${DISPLAY:-}" ]; then mono ./EvviVik.exe; else xvfb-run -a mono ./EvviVik.exe; fi
 rc=$?
