@@ -8,8 +8,8 @@ Imports EvviVik.modScreens
 ''' <summary>
 ''' The job list (FAB JOB, ctlFab1JobSelect) and the cut list (ctlFab2Cutlist) on the machine the
 ''' fixture started: model 4 of maker TEST, so MERGE LIST imports a *.DAT job file through
-''' DefaultMerge. Each test imports data/JOB.DAT under an order name of its own (the order takes
-''' the file's name) and goes back to the main menu at the end.
+''' DefaultMerge. A test that needs an order imports data/JOB.DAT under an order name of its own
+''' (the order takes the file's name); each goes back to the main menu at the end.
 ''' </summary>
 <Collection("Machine")>
 Public Class JobListTests
@@ -61,6 +61,15 @@ Public Class JobListTests
         Merge(sOrder, "JOB.DAT")
         Return CInt(Rows("SELECT PKey FROM Orders WHERE NAME = @p0", sOrder)(0)("PKey"))
     End Function
+
+    ''' <summary>Types a value into a cell of a grid (a DataGridView underneath), as the operator does.</summary>
+    Private Shared Sub TypeIn(ByVal dgv As DataGridView, ByVal iRow As Integer, ByVal sField As String, ByVal sValue As String)
+        dgv.CurrentCell = dgv.Rows(iRow).Cells(dgv.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = sField).Index)
+        dgv.BeginEdit(True)
+        dgv.EditingControl.Text = sValue
+        dgv.NotifyCurrentCellDirty(True)
+        dgv.EndEdit()
+    End Sub
 
     ''' <summary>Puts the list's cursor on the order, as a click on its row does.</summary>
     Private Shared Sub SelectOrder(ByVal scr As ctlFab1JobSelect, ByVal OrderID As Integer)
@@ -114,16 +123,28 @@ Public Class JobListTests
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
 
+    ''' <summary>
+    ''' CREATE LIST makes an empty custom order and opens its cut list, where a cut typed into the
+    ''' new row gets the order and the defaults of a new row, and is saved on the way out.
+    ''' </summary>
     <Fact>
-    Public Sub Create_list_adds_a_custom_order_and_opens_its_cut_list()
+    Public Sub Create_list_adds_a_custom_order_to_type_cuts_into()
         Dialogs.Answer("OK", "CREATED")
         JobList().btnCreateList.PerformClick()
 
         Dim Order As DataRow = Rows("SELECT * FROM Orders WHERE NAME = 'CREATED'")(0)
         Assert.True(CBool(Order("IsCustom")))
-        Assert.Equal(CInt(Order("PKey")), FabRun.OrderID)
         Assert.Equal(ShowScreenTypes.Fab2CutList, CurScreen)
-        ShowScreen(ShowScreenTypes.MainMenu)
+        Dim cut As ctlFab2Cutlist = CType(ScreenList(ShowScreenTypes.Fab2CutList), ctlFab2Cutlist)
+        Dim dgv As DataGridView = Grid(cut, "fgCutList")
+        TypeIn(dgv, dgv.NewRowIndex, "NAME", "TEST-100")
+        TypeIn(dgv, 0, "LENGTH", "30")
+        Dialogs.Answer("Yes")
+        cut.ctlMainMenuButton1.btnMainMenu.PerformClick()
+
+        Dim Cuts As DataRowCollection = Rows("SELECT * FROM Cutlist WHERE OrderID = @p0", Order("PKey"))
+        Assert.Equal(1, Cuts.Count)
+        Assert.Equal("TEST-100 30 1 0 1 CREATED", Cuts(0)("NAME") & " " & Cuts(0)("LENGTH") & " " & Cuts(0)("QTY") & " " & Cuts(0)("QTY_CUT") & " " & Cuts(0)("STICKID") & " " & Cuts(0)("OrderName"))
     End Sub
 
     <Fact>
@@ -179,12 +200,7 @@ Public Class JobListTests
 
         Dim cut As ctlFab2Cutlist = CType(ScreenList(ShowScreenTypes.Fab2CutList), ctlFab2Cutlist)
         Dim dgv As DataGridView = Grid(cut, "fgCutList")
-        Dim Qty As DataGridViewColumn = dgv.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "QTY")
-        Dim Row As DataGridViewRow = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("NAME")) = "TEST-200")
-        dgv.CurrentCell = Row.Cells(Qty.Index)
-        dgv.BeginEdit(True)
-        dgv.EditingControl.Text = "5"
-        dgv.EndEdit()
+        TypeIn(dgv, dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("NAME")) = "TEST-200").Index, "QTY", "5")
         Dialogs.Answer("Yes")
         cut.ctlMainMenuButton1.btnMainMenu.PerformClick()
 

@@ -8,10 +8,8 @@ Imports System.IO
 ''' </summary>
 <Collection("Machine")>
 Public Class LabelTests
-    Private ReadOnly Machine As MachineFixture
 
     Public Sub New(ByVal Machine As MachineFixture)
-        Me.Machine = Machine
     End Sub
 
     ''' <summary>
@@ -78,7 +76,8 @@ Public Class LabelTests
 
     ''' <summary>
     ''' RemovePart's tag for a cut part: FabRun's part and order, the row's length, the
-    ''' "Order^Set^Frame^0^0^Function^Stick^^" text and the "Stick_Barcode" bin text it builds.
+    ''' "Order^Set^Frame^0^0^Function^Stick^^" text and the "Stick_Barcode" bin text it builds. The
+    ''' order name shares the top line with the maker's name and prints whole while it fits.
     ''' </summary>
     <Fact>
     Public Sub Tag_of_a_cut_part_names_its_order_part_and_length()
@@ -88,7 +87,7 @@ Public Class LabelTests
 
         Dim Label As String = Printed("TPS1", Sub() EvviVik.TPSUTIL.PrintZebraTag(EvviVik.modTPSGlobals.FabRun.PartName, EvviVik.modTPSGlobals.FabRun.OrderName, "36.5", "7_BC123", "ORD-77^SET1^FRAME2^0^0^HEAD^7^^", "WHITE", "1", 2, 0, PKey))
 
-        Assert.Contains("A25,0,0,4,1,1,N,""ORD-77", Label)
+        Assert.Contains("A25,0,0,4,1,1,N,""ORD-77, """, Label)
         Assert.Contains("""TEST-200""", Label)
         Assert.Contains("""36 1/2""", Label)
         Assert.EndsWith("P1" & vbCrLf, Label)

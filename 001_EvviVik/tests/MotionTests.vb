@@ -32,7 +32,7 @@ Public Class MotionTests
     ''' Watches the machine from another thread every 20 ms while a job runs on the test's thread:
     ''' the pusher position, and the pusher positions at which the saw left its down switch.
     ''' </summary>
-    Private Class Watcher
+    Friend Class Watcher
         Public ReadOnly Positions As New List(Of Single)
         Public ReadOnly SawCuts As New List(Of Single)
         ''' <summary>Runs once, on the first sample that finds the pusher moving.</summary>

@@ -169,7 +169,37 @@ Public Class NavigationTests
     ''' </summary>
     <Fact>
     Public Sub Fab_job_leads_through_its_steps_to_the_fab_job_and_back()
-        Dim sFile As String = Path.Combine(Machine.Folder, "WALKED.DAT")
+        Dim Fab6 As ctlFab6FabJob = WalkToFabJob(Machine, "WALKED")
+        ' The first pattern: the part's three pieces from one stick.
+        Assert.Equal("CUT LIST (WALKED)", Fab6.lblCutListName.Text)
+        Assert.Equal({"60", "60", "60"}, Enumerable.Range(1, Fab6.fgPatternDetails.Rows.Count - 1).Select(Function(r) CStr(Fab6.fgPatternDetails(r, "LENGTH"))))
+
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Try
+            For Each s As Tuple(Of ShowScreenTypes, Type) In {Tuple.Create(ShowScreenTypes.Fab5PullList, GetType(ctlFab5PullList)),
+                                                              Tuple.Create(ShowScreenTypes.Fab3SelectPart, GetType(ctlFab3SelectPart)),
+                                                              Tuple.Create(ShowScreenTypes.Fab2CutList, GetType(ctlFab2Cutlist)),
+                                                              Tuple.Create(ShowScreenTypes.Fab1Job, GetType(ctlFab1JobSelect))}
+                BackButton(ScreenList(CurScreen)).btnBack.PerformClick()
+                Shown(s.Item1, s.Item2)
+            Next
+            BackButton(ScreenList(ShowScreenTypes.Fab1Job)).btnBack.PerformClick()
+            AssertMainMenu()
+        Finally
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Seen)
+    End Sub
+
+    ''' <summary>
+    ''' Walks FAB JOB from the main menu on order sName imported from data/JOB.DAT to the fab job of
+    ''' its part TEST-200, answering no prompt on the way, and returns the fab job screen.
+    ''' </summary>
+    Friend Shared Function WalkToFabJob(ByVal Machine As MachineFixture, ByVal sName As String) As ctlFab6FabJob
+        If Not Main.Visible Then Main.Show()
+        ShowScreen(ShowScreenTypes.MainMenu)
+        Dim sFile As String = Path.Combine(Machine.Folder, sName & ".DAT")
         File.Copy(Path.Combine(Machine.Root, "001_EvviVik", "tests", "data", "JOB.DAT"), sFile)
 
         Main.ctlMainMenu1.btnFabJob.PerformClick()
@@ -181,10 +211,10 @@ Public Class NavigationTests
         Dim tmr As Timer = Dialogs.Prompts(Seen)
         Try
             Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
-            fg1.Select(Enumerable.Range(1, fg1.Rows.Count - 1).Single(Function(r) CStr(fg1(r, "NAME")) = "WALKED"), 1)
+            fg1.Select(Enumerable.Range(1, fg1.Rows.Count - 1).Single(Function(r) CStr(fg1(r, "NAME")) = sName), 1)
             Fab1.btnSelectList.PerformClick()
             Dim Fab2 As ctlFab2Cutlist = CType(Shown(ShowScreenTypes.Fab2CutList, GetType(ctlFab2Cutlist)), ctlFab2Cutlist)
-            Assert.Equal("WALKED", FabRun.OrderName)
+            Assert.Equal(sName, FabRun.OrderName)
 
             Fab2.btnFabList.PerformClick()
             Dim Fab3 As ctlFab3SelectPart = CType(Shown(ShowScreenTypes.Fab3SelectPart, GetType(ctlFab3SelectPart)), ctlFab3SelectPart)
@@ -196,25 +226,12 @@ Public Class NavigationTests
             Dim Fab5 As ctlFab5PullList = CType(Shown(ShowScreenTypes.Fab5PullList, GetType(ctlFab5PullList)), ctlFab5PullList)
             Assert.NotEqual(0, Fab5.dgvPullList.Rows.Count)
             Fab5.btnNext.PerformClick()
-            Dim Fab6 As ctlFab6FabJob = CType(Shown(ShowScreenTypes.Fab6FabJob, GetType(ctlFab6FabJob)), ctlFab6FabJob)
-            ' The first pattern: the part's three pieces from one stick.
-            Assert.Equal("CUT LIST (WALKED)", Fab6.lblCutListName.Text)
-            Assert.Equal({"60", "60", "60"}, Enumerable.Range(1, Fab6.fgPatternDetails.Rows.Count - 1).Select(Function(r) CStr(Fab6.fgPatternDetails(r, "LENGTH"))))
-
-            For Each s As Tuple(Of ShowScreenTypes, Type) In {Tuple.Create(ShowScreenTypes.Fab5PullList, GetType(ctlFab5PullList)),
-                                                              Tuple.Create(ShowScreenTypes.Fab3SelectPart, GetType(ctlFab3SelectPart)),
-                                                              Tuple.Create(ShowScreenTypes.Fab2CutList, GetType(ctlFab2Cutlist)),
-                                                              Tuple.Create(ShowScreenTypes.Fab1Job, GetType(ctlFab1JobSelect))}
-                BackButton(ScreenList(CurScreen)).btnBack.PerformClick()
-                Shown(s.Item1, s.Item2)
-            Next
-            BackButton(Fab1).btnBack.PerformClick()
-            AssertMainMenu()
+            Return CType(Shown(ShowScreenTypes.Fab6FabJob, GetType(ctlFab6FabJob)), ctlFab6FabJob)
         Finally
             tmr.Dispose()
+            Assert.Empty(Seen)
         End Try
-        Assert.Empty(Seen)
-    End Sub
+    End Function
 
     ''' <summary>
     ''' The HOME AXIS screen, shown again from the cache, shows the axes' homing as it is now: the

@@ -1,0 +1,76 @@
+Imports System.Data.SqlClient
+Imports EvviVik
+Imports EvviVik.modScreens
+Imports EvviVik.YASKAWA
+
+''' <summary>
+''' The fab job run on the machine the fixture started (model 4): START on the FAB JOB screen of an
+''' order walked there as the operator walks it. The eyes and the saw motor switch are set through
+''' the stand-in as the material and the operator would set them. Each test ends on the main menu
+''' with the inputs handed back.
+''' </summary>
+<Collection("Machine")>
+Public Class FabJobTests
+    Private Const Controller As String = "127.0.0.1"
+    Private ReadOnly Machine As MachineFixture
+
+    Public Sub New(ByVal Machine As MachineFixture)
+        Me.Machine = Machine
+    End Sub
+
+    Private Shared Function Rows(ByVal sSQL As String, ByVal sOrder As String) As DataTable
+        Dim cmd As New SqlCommand(sSQL, modAlnoviaUtils.DataDB)
+        cmd.Parameters.AddWithValue("@p0", sOrder)
+        Dim dt As New DataTable
+        Using da As New SqlDataAdapter(cmd)
+            da.Fill(dt)
+        End Using
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' START on the fab job of part TEST-200 (three pieces of 60 from one stick): the stick is
+    ''' loaded and measured, the saw trims its lead end and cuts each piece a length plus one kerf
+    ''' further on, each piece counts in CUTLIST.QTY_CUT, and FabLog gets a row for
+    ''' the loaded stick, the trim and each cut. The order's other part is still to cut, so no
+    ''' JOB COMPLETED is shown.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_cuts_the_pattern_counts_and_logs_each_part()
+        ' The axes are homed on HOME AXIS.
+        ShowScreen(ShowScreenTypes.HomeAxis)
+        CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeAxisLR).btnHomeAll.PerformClick()
+        Dim Fab6 As ctlFab6FabJob = NavigationTests.WalkToFabJob(Machine, "FABRUN")
+
+        ' The stick is in at the in eye, the saw eye clear; the saw motor is switched on.
+        Machine.SetInput(Controller, EYE_IN, True)
+        Machine.SetInput(Controller, MOTOR_ON, True)
+        Stop_Button(0) = False
+        Dim Seen As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Seen)
+        Dim w As New MotionTests.Watcher
+        ' The pusher's first motion feeds the stick past the saw eye to the out eye.
+        w.OnFirstMotion = Sub()
+                              Machine.SetInput(Controller, EYE_SAW_IN, True)
+                              Machine.SetInput(Controller, EYE_OUT, True)
+                          End Sub
+        Try
+            Fab6.btnStart.PerformClick()
+        Finally
+            w.Finish()
+            tmr.Dispose()
+            For Each i As Integer In {EYE_IN, EYE_OUT, EYE_SAW_IN, MOTOR_ON}
+                Machine.SetInput(Controller, i, Nothing)
+            Next
+        End Try
+
+        Assert.Empty(Seen)
+        Assert.Equal({3}, Rows("SELECT QTY_CUT FROM CUTLIST WHERE OrderName = @p0 AND NAME = 'TEST-200'", "FABRUN").Rows.Cast(Of DataRow).Select(Function(r) CInt(r("QTY_CUT"))))
+        Assert.Equal(4, w.SawCuts.Count)
+        For i As Integer = 1 To 3
+            Assert.Equal(CSng(60 + Saw_Kerf), w.SawCuts(i - 1) - w.SawCuts(i), 2)
+        Next
+        Assert.Equal({"CUT", "CUT", "CUT", "Load Stick", "TRIM"}, Rows("SELECT Type FROM FabLog WHERE JobName = @p0 ORDER BY Type", "FABRUN").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Type"))))
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+End Class
