@@ -1,3 +1,7 @@
+''' <summary>
+''' Nothing builds this screen: the fab job's tool step is ctlFab4LoadToolsNew. modScreens only
+''' declares a Cur variable of this type, which stays Nothing.
+''' </summary>
 Public Class ctlFab4LoadTools
     Inherits BaseUC
 End Class

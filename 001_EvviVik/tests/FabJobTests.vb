@@ -32,11 +32,20 @@ Public Class FabJobTests
     ''' START on the fab job of part TEST-200 (three pieces of 60 from one stick): the stick is
     ''' loaded and measured, the saw trims its lead end and cuts each piece a length plus one kerf
     ''' further on, each piece counts in CUTLIST.QTY_CUT, and FabLog gets a row for
-    ''' the loaded stick, the trim and each cut. The order's other part is still to cut, so no
-    ''' JOB COMPLETED is shown.
+    ''' the loaded stick, the trim and each cut. With Print Labels switched on in SYSTEM SETTINGS
+    ''' each piece prints a tag with its part, length and order (JOB, as its cut list remarks name
+    ''' it). The order's other part is still to cut, so no JOB COMPLETED is shown.
     ''' </summary>
     <Fact>
     Public Sub Start_cuts_the_pattern_counts_and_logs_each_part()
+        ' Print Labels is switched on in SYSTEM SETTINGS and saved with UPDATE.
+        Dim OldTags As Boolean = Print_Tags
+        ShowScreen(ShowScreenTypes.SystemSettings)
+        If Not ScreenList(ShowScreenTypes.SystemSettings).FindForm.Visible Then ScreenList(ShowScreenTypes.SystemSettings).FindForm.Show()
+        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).tsPrintLabels.Checked = True
+        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).btnUpdate.PerformClick()
+        Dim Printer As String = Environment.GetEnvironmentVariable("EVVIVIK_PRINTER_DIR")
+        Dim Before As New HashSet(Of String)(IO.Directory.GetFiles(Printer))
         ' The axes are homed on HOME AXIS.
         ShowScreen(ShowScreenTypes.HomeAxis)
         CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeAxisLR).btnHomeAll.PerformClick()
@@ -62,6 +71,8 @@ Public Class FabJobTests
             For Each i As Integer In {EYE_IN, EYE_OUT, EYE_SAW_IN, MOTOR_ON}
                 Machine.SetInput(Controller, i, Nothing)
             Next
+            Print_Tags = OldTags
+            PID_TPS.Update_defaults()
         End Try
 
         Assert.Empty(Seen)
@@ -69,6 +80,13 @@ Public Class FabJobTests
         Assert.Equal(4, w.SawCuts.Count)
         For i As Integer = 1 To 3
             Assert.Equal(CSng(60 + Saw_Kerf), w.SawCuts(i - 1) - w.SawCuts(i), 2)
+        Next
+        Dim Tags As String() = IO.Directory.GetFiles(Printer).Where(Function(f) Not Before.Contains(f)).Select(Function(f) IO.File.ReadAllText(f)).ToArray
+        Assert.Equal(3, Tags.Length)
+        For Each Tag As String In Tags
+            Assert.Contains("A25,0,0,4,1,1,N,""JOB, """, Tag)
+            Assert.Contains("""TEST-200""", Tag)
+            Assert.Contains("""60""", Tag)
         Next
         Assert.Equal({"CUT", "CUT", "CUT", "Load Stick", "TRIM"}, Rows("SELECT Type FROM FabLog WHERE JobName = @p0 ORDER BY Type", "FABRUN").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Type"))))
         ShowScreen(ShowScreenTypes.MainMenu)
