@@ -1,7 +1,8 @@
 -- EvviVik database: the rows a machine starts with. Run after Schema.sql on an empty database.
--- Two models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
+-- Three models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
 --   4  = RV.v600_2: no drills, pusher only, one controller.
 --   10 = RV.v1100: drills (top, front, bottom heads), two controllers.
+--   20 = RV.vNotcher: pusher, notch and saw outputs, one controller.
 -- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)). Axes routed to the second
 -- controller (topx, topy, frontz, fronty, bottomx, bottomy) take 3, 4, 6, 7, 9, 10, the axis
 -- numbers that controller maps to its slots 0..5; the other axes and the spindles go to the first
@@ -15,6 +16,10 @@ GO
 
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
 VALUES (10, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 30, 10, 12, 20, 40, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
+GO
+
+INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
+VALUES (20, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
 GO
 
 -- MotorSettings, model 4: the pusher.
@@ -63,7 +68,12 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (10, 13, 'drill_bottom', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
 GO
 
--- Inputs, both models.
+-- MotorSettings, model 20 (notcher): the pusher.
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+
+-- Inputs, models 4 and 10.
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 1, 'CONTINUE', 0)
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (4, 2, 'ADVANCE', 0)
@@ -125,6 +135,18 @@ GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 15, 'MOTOR_ON', 0)
 GO
 
+-- Inputs, model 20: the eyes before and after the notch.
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 1, 'CONTINUE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 2, 'ADVANCE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 3, 'EYE_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 4, 'EYE_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 5, 'MOTOR_ON', 0)
+GO
+
 -- Outputs, model 4.
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 1, 'SAW_EXTEND', 0)
 GO
@@ -179,6 +201,14 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 16, 'YELLOW_LIGHT', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 17, 'GREEN_LIGHT', 0)
+GO
+
+-- Outputs, model 20: the notch and the saw in and out.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 1, 'NOTCH', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 2, 'SAW_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 3, 'SAW_IN', 0)
 GO
 
 -- MergeInfo: comma-separated .csv job files, the same columns as the built-in default
