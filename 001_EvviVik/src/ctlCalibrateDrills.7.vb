@@ -6,126 +6,33 @@ Partial Public Class ctlCalibrateDrills
     ''' the keypad opens on the box's value and what it hands back replaces the text. StartCalibration
     ''' reads cut length, quantity, trim and saw setting from these boxes.
     ''' </summary>
-    Private Sub btnCutLength_Click(sender As Object, e As EventArgs) Handles btnCutLength.Click
+    Private Sub KeypadButton_Click(sender As Object, e As EventArgs) Handles btnCutLength.Click, btnQty.Click, btnTrim.Click, btnSawSetting.Click, btnTopIPlane.Click, btnFrontIPlane.Click, btnBottomIPlane.Click, btnBackIPlane.Click
         On Error GoTo ErrorHandler
 
-        frmKeypad.sValue = txtCutLength.Text
+        Dim txtBox As TextBox
+        If sender Is btnCutLength Then
+            txtBox = txtCutLength
+        ElseIf sender Is btnQty Then
+            txtBox = txtQty
+        ElseIf sender Is btnTrim Then
+            txtBox = txtTrim
+        ElseIf sender Is btnSawSetting Then
+            txtBox = txtSawSetting
+        ElseIf sender Is btnTopIPlane Then
+            txtBox = txtTopIPlane
+        ElseIf sender Is btnFrontIPlane Then
+            txtBox = txtFrontIPlane
+        ElseIf sender Is btnBottomIPlane Then
+            txtBox = txtBottomIPlane
+        Else
+            txtBox = txtBackIPlane
+        End If
+
+        frmKeypad.sValue = txtBox.Text
         frmKeypad.bPassCode = False
         frmKeypad.ShowDialog()
-        txtCutLength.Text = frmKeypad.sValue
-        txtCutLength.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnQty_Click(sender As Object, e As EventArgs) Handles btnQty.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtQty.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtQty.Text = frmKeypad.sValue
-        txtQty.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnTrim_Click(sender As Object, e As EventArgs) Handles btnTrim.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtTrim.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtTrim.Text = frmKeypad.sValue
-        txtTrim.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnSawSetting_Click(sender As Object, e As EventArgs) Handles btnSawSetting.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtSawSetting.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtSawSetting.Text = frmKeypad.sValue
-        txtSawSetting.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnTopIPlane_Click(sender As Object, e As EventArgs) Handles btnTopIPlane.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtTopIPlane.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtTopIPlane.Text = frmKeypad.sValue
-        txtTopIPlane.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnFrontIPlane_Click(sender As Object, e As EventArgs) Handles btnFrontIPlane.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtFrontIPlane.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtFrontIPlane.Text = frmKeypad.sValue
-        txtFrontIPlane.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnBottomIPlane_Click(sender As Object, e As EventArgs) Handles btnBottomIPlane.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtBottomIPlane.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtBottomIPlane.Text = frmKeypad.sValue
-        txtBottomIPlane.Focus()
-
-        Exit Sub
-ErrorHandler:
-        SafelyDisplayError(Err.Description, "")
-        Exit Sub
-        Resume
-    End Sub
-
-    Private Sub btnBackIPlane_Click(sender As Object, e As EventArgs) Handles btnBackIPlane.Click
-        On Error GoTo ErrorHandler
-
-        frmKeypad.sValue = txtBackIPlane.Text
-        frmKeypad.bPassCode = False
-        frmKeypad.ShowDialog()
-        txtBackIPlane.Text = frmKeypad.sValue
-        txtBackIPlane.Focus()
+        txtBox.Text = frmKeypad.sValue
+        txtBox.Focus()
 
         Exit Sub
 ErrorHandler:
