@@ -61,10 +61,88 @@ Public Class MachineFixture
         Threading.Thread.Sleep(100)
     End Sub
 
-    ''' <summary>The program's own start, as My.Application raises it.</summary>
+    ''' <summary>True once a start has shown the EULA (frmEULA), which the operator accepted.</summary>
+    Public Shared EULAShown As Boolean
+
+    ''' <summary>
+    ''' The program's own start, as My.Application raises it. A machine that has not answered the
+    ''' EULA shows it there; the operator accepts it.
+    ''' </summary>
     Public Shared Sub RunStartup()
-        Dim Startup As MethodInfo = GetType(EvviVik.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.Instance Or BindingFlags.NonPublic)
-        Startup.Invoke(EvviVik.My.MyProject.Application, {Nothing, New ApplicationServices.StartupEventArgs(New ReadOnlyCollection(Of String)(New String() {}))})
+        Dim tmr As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler tmr.Tick,
+            Sub()
+                Dim dlg As EvviVik.frmEULA = Windows.Forms.Application.OpenForms.OfType(Of EvviVik.frmEULA).FirstOrDefault(Function(f) f.Visible)
+                If dlg Is Nothing Then Exit Sub
+                EULAShown = True
+                dlg.btnAccept.PerformClick()
+            End Sub
+        tmr.Start()
+        Try
+            Dim Startup As MethodInfo = GetType(EvviVik.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Startup.Invoke(EvviVik.My.MyProject.Application, {Nothing, New ApplicationServices.StartupEventArgs(New ReadOnlyCollection(Of String)(New String() {}))})
+        Finally
+            tmr.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the tests of TestClass in a child test process on these stand-ins, with
+    ''' MachineSettings.ini set to Type=Model until it ends, and fails with the child's output if
+    ''' any of them fails. The child starts the program as that model (InModel) and asks for the
+    ''' inputs the material sets on its standard output ("in ADDR IN VALUE", SetModelInput).
+    ''' </summary>
+    Public Sub RunAsModel(ByVal Model As Integer, ByVal TestClass As Type)
+        Dim Ini As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MachineSettings.ini")
+        Dim Settings As String = File.ReadAllText(Ini)
+        Dim Output As New List(Of String)
+        File.WriteAllText(Ini, Text.RegularExpressions.Regex.Replace(Settings, "(?m)^Type=.*$", "Type=" & Model.ToString))
+        Try
+            Dim psi As New ProcessStartInfo("mono", """" & Environment.GetCommandLineArgs()(0) & """ """ & TestClass.Assembly.Location & """ -noshadow -class " & TestClass.FullName) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            psi.EnvironmentVariables("EVVIVIK_MODEL_TESTS") = TestClass.FullName
+            Using p As Process = Process.Start(psi)
+                ' A child that hangs is ended after ten minutes.
+                Dim Deadline As New Threading.Timer(Sub() p.Kill(), Nothing, 600000, Threading.Timeout.Infinite)
+                Do
+                    Dim sLine As String = p.StandardOutput.ReadLine()
+                    If sLine Is Nothing Then Exit Do
+                    Dim Words As String() = sLine.Split(" "c)
+                    If Words.Length = 4 AndAlso Words(0) = "in" Then
+                        SetInput(Words(1), CInt(Words(2)), If(Words(3) = "-", CType(Nothing, Boolean?), Words(3) = "1"))
+                    Else
+                        Output.Add(sLine)
+                    End If
+                Loop
+                p.WaitForExit()
+                Deadline.Dispose()
+                Assert.True(p.ExitCode = 0, String.Join(vbLf, Output))
+                Assert.Matches("Total: [1-9][0-9]*, Errors: 0, Failed: 0, Skipped: 0", String.Join(vbLf, Output))
+            End Using
+        Finally
+            File.WriteAllText(Ini, Settings)
+        End Try
+    End Sub
+
+    Private Shared bModelStarted As Boolean
+
+    ''' <summary>
+    ''' True in the child process RunAsModel started for TestClass, once the program has started
+    ''' there as its model; in any other process the tests of TestClass do nothing.
+    ''' </summary>
+    Public Shared Function InModel(ByVal TestClass As Type) As Boolean
+        If Environment.GetEnvironmentVariable("EVVIVIK_MODEL_TESTS") <> TestClass.FullName Then Return False
+        If Not bModelStarted Then
+            RunStartup()
+            bModelStarted = True
+        End If
+        Return True
+    End Function
+
+    ''' <summary>Sets an input, as SetInput does, from a child test process through its parent.</summary>
+    Public Shared Sub SetModelInput(ByVal Address As String, ByVal Input As Integer, ByVal Value As Boolean?)
+        Console.Out.WriteLine("in " & Address & " " & Input.ToString & " " & If(Value.HasValue, If(Value.Value, "1", "0"), "-"))
+        Console.Out.Flush()
+        Threading.Thread.Sleep(400)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

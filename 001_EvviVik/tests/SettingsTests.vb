@@ -183,38 +183,13 @@ Public Class SettingsTests
 
     ''' <summary>
     ''' Calibrate Drills needs the drill model, which this process did not start: DrillModelTests
-    ''' runs in a child test process on these same stand-ins, with MachineSettings.ini set to
-    ''' Type=10 until it ends. The inputs the child asks for are set on the controller stand-in.
+    ''' runs as model 10 in a child test process on these same stand-ins.
     ''' </summary>
     <Fact>
     Public Sub Calibrate_drills_saves_the_keyed_values_and_runs_on_them_on_the_drill_model()
-        Dim Ini As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MachineSettings.ini")
-        Dim Settings As String = IO.File.ReadAllText(Ini)
-        Dim Output As New List(Of String)
-        IO.File.WriteAllText(Ini, Text.RegularExpressions.Regex.Replace(Settings, "(?m)^Type=.*$", "Type=10"))
         Try
-            Dim psi As New ProcessStartInfo("mono", """" & Environment.GetCommandLineArgs()(0) & """ """ & GetType(DrillModelTests).Assembly.Location & """ -noshadow -class " & GetType(DrillModelTests).FullName) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            psi.EnvironmentVariables("EVVIVIK_DRILL_MODEL") = "1"
-            Using p As Process = Process.Start(psi)
-                ' A child that hangs is ended after five minutes.
-                Dim Deadline As New Threading.Timer(Sub() p.Kill(), Nothing, 300000, Threading.Timeout.Infinite)
-                Do
-                    Dim sLine As String = p.StandardOutput.ReadLine()
-                    If sLine Is Nothing Then Exit Do
-                    Dim Words As String() = sLine.Split(" "c)
-                    If Words.Length = 4 AndAlso Words(0) = "in" Then
-                        Machine.SetInput(Words(1), CInt(Words(2)), If(Words(3) = "-", CType(Nothing, Boolean?), Words(3) = "1"))
-                    Else
-                        Output.Add(sLine)
-                    End If
-                Loop
-                p.WaitForExit()
-                Deadline.Dispose()
-                Assert.True(p.ExitCode = 0, String.Join(vbLf, Output))
-                Assert.Contains("Total: 2, Errors: 0, Failed: 0, Skipped: 0", String.Join(vbLf, Output))
-            End Using
+            Machine.RunAsModel(10, GetType(DrillModelTests))
         Finally
-            IO.File.WriteAllText(Ini, Settings)
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try
     End Sub
@@ -223,31 +198,22 @@ End Class
 ''' <summary>
 ''' Calibrate Drills on the drill model (Type=10: the drill heads on the second controller).
 ''' SettingsTests.Calibrate_drills_saves_the_keyed_values_and_runs_on_them_on_the_drill_model runs
-''' this class in a child test process on the fixture's stand-ins, with MachineSettings.ini set to
-''' Type=10 and EVVIVIK_DRILL_MODEL set; the child starts the program as model 10 and asks the
-''' parent on its standard output for the inputs the material sets ("in ADDR IN VALUE"). Run in
-''' any other process, it does nothing.
+''' this class as model 10 in a child test process (MachineFixture.RunAsModel); run in any other
+''' process, it does nothing.
 ''' </summary>
 Public Class DrillModelTests
     Private Const Controller As String = "127.0.0.1"
-    Private Shared bStarted As Boolean
 
     ''' <summary>True in the child process, once the program has started as the drill model.</summary>
     Private Shared Function Started() As Boolean
-        If Environment.GetEnvironmentVariable("EVVIVIK_DRILL_MODEL") <> "1" Then Return False
-        If Not bStarted Then
-            MachineFixture.RunStartup()
-            bStarted = True
-        End If
+        If Not MachineFixture.InModel(GetType(DrillModelTests)) Then Return False
         Assert.Equal(RV.v1100, RhinoVersion)
         Return True
     End Function
 
     ''' <summary>Sets an input of the controller at 127.0.0.1 through the parent.</summary>
     Private Shared Sub SetInput(ByVal Input As Integer, ByVal Value As Boolean?)
-        Console.Out.WriteLine("in " & Controller & " " & Input.ToString & " " & If(Value.HasValue, If(Value.Value, "1", "0"), "-"))
-        Console.Out.Flush()
-        Threading.Thread.Sleep(400)
+        MachineFixture.SetModelInput(Controller, Input, Value)
     End Sub
 
     ''' <summary>Calibrate Drills, reached from the main menu through MACHINE SETUP and CALIBRATION.</summary>

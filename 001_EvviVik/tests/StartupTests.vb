@@ -17,4 +17,19 @@ Public Class StartupTests
         Assert.Equal(1, dv.Count)
         Assert.True(EvviVik.YASKAWA.YasControl1.xBaseReadConnected)
     End Sub
+
+    ''' <summary>
+    ''' A fresh machine shows the EULA at its first start; ACCEPT records it in SystemSettings, which
+    ''' the next start reads before it would ask again.
+    ''' </summary>
+    <Fact>
+    Public Sub First_start_asks_for_the_EULA_and_records_the_answer()
+        Assert.True(MachineFixture.EULAShown)
+        Dim dv As DataView = EvviVik.modAlnoviaUtils.GetDataView("SELECT AskedEULA FROM SystemSettings WHERE MachineNumber = 4", EvviVik.modAlnoviaUtils.DataDB)
+        Assert.True(CBool(dv(0)("AskedEULA")))
+        ' A restart reads it back before it would ask.
+        EvviVik.modTPSGlobals.bAskedEULA = False
+        EvviVik.PID_TPS.Load_Defaults()
+        Assert.True(EvviVik.modTPSGlobals.bAskedEULA)
+    End Sub
 End Class

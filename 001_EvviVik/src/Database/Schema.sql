@@ -10,7 +10,7 @@
 --   Outputs.MachineNumber (rows of two models side by side; when the column is missing the program
 --   tags every row with the running model), MotorSettings.YOffset (added only together with
 --   MachineNumber, and read by Load_Defaults), SystemSettings.AskedEULA and SendData (added together;
---   AskedEULA = 1 keeps the modal EULA form away) and SystemSettings.CheckForUpdate (when the program
+--   a machine starts at AskedEULA = 0, so its first start shows the EULA) and SystemSettings.CheckForUpdate (when the program
 --   adds it, it sets it to 1 in every row, which starts the update check over the network).
 
 CREATE TABLE SystemSettings (

@@ -11,15 +11,15 @@
 
 -- SystemSettings: one row per model.
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
-VALUES (4, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
+VALUES (4, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
 
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
-VALUES (10, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 30, 10, 12, 20, 40, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
+VALUES (10, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 30, 10, 12, 20, 40, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
 
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
-VALUES (20, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0)
+VALUES (20, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
 
 -- MotorSettings, model 4: the pusher.
