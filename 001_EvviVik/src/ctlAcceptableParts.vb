@@ -20,9 +20,7 @@ Public Class ctlAcceptableParts
             dcItems = Nothing
         End If
         dcItems = New DataCls("SELECT * FROM AcceptRackItems", DataDB, True, True, True)
-        dgvAcceptItems.DataSource = dcItems.DT
-        If dgvAcceptItems.Columns.Contains("PKey") Then dgvAcceptItems.Columns("PKey").Visible = False
-        If dgvAcceptItems.Columns.Contains("ID") Then dgvAcceptItems.Columns("ID").Visible = False
+        BindGrid(dgvAcceptItems, dcItems.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

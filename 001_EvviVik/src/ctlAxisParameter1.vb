@@ -21,9 +21,7 @@ Public Class ctlAxisParameter1
         dcMotors.DT.DefaultView.RowFilter = "MachineNumber = " & CInt(RhinoVersion).ToString
         dgvMotors.AllowUserToAddRows = False
         dgvMotors.AllowUserToDeleteRows = False
-        dgvMotors.DataSource = dcMotors.DT.DefaultView
-        If dgvMotors.Columns.Contains("PKey") Then dgvMotors.Columns("PKey").Visible = False
-        If dgvMotors.Columns.Contains("MachineNumber") Then dgvMotors.Columns("MachineNumber").Visible = False
+        BindGrid(dgvMotors, dcMotors.DT, "PKey", "MachineNumber")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

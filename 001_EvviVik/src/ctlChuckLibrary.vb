@@ -20,9 +20,7 @@ Public Class ctlChuckLibrary
             dcChucks = Nothing
         End If
         dcChucks = New DataCls("SELECT * FROM ChuckLibrary2", DataDB, True, True, True)
-        dgvChucks.DataSource = dcChucks.DT
-        If dgvChucks.Columns.Contains("PKey") Then dgvChucks.Columns("PKey").Visible = False
-        If dgvChucks.Columns.Contains("ID") Then dgvChucks.Columns("ID").Visible = False
+        BindGrid(dgvChucks, dcChucks.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -20,9 +20,7 @@ Public Class ctlColorMenuSettings
             dcColorMenu = Nothing
         End If
         dcColorMenu = New DataCls("SELECT * FROM ColorMenu", DataDB, True, True, True)
-        dgvColorMenu.DataSource = dcColorMenu.DT
-        If dgvColorMenu.Columns.Contains("PKey") Then dgvColorMenu.Columns("PKey").Visible = False
-        If dgvColorMenu.Columns.Contains("ID") Then dgvColorMenu.Columns("ID").Visible = False
+        BindGrid(dgvColorMenu, dcColorMenu.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

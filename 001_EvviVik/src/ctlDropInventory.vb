@@ -20,9 +20,7 @@ Public Class ctlDropInventory
             dcDrops = Nothing
         End If
         dcDrops = New DataCls("SELECT * FROM Drops", DataDB, True, True, True)
-        dgvDrops.DataSource = dcDrops.DT
-        If dgvDrops.Columns.Contains("PKey") Then dgvDrops.Columns("PKey").Visible = False
-        If dgvDrops.Columns.Contains("ID") Then dgvDrops.Columns("ID").Visible = False
+        BindGrid(dgvDrops, dcDrops.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -20,9 +20,7 @@ Public Class ctlMergeFormat
             dcMergeInfo = Nothing
         End If
         dcMergeInfo = New DataCls("SELECT * FROM MergeInfo", DataDB, True, True, True)
-        dgvMergeInfo.DataSource = dcMergeInfo.DT
-        If dgvMergeInfo.Columns.Contains("PKey") Then dgvMergeInfo.Columns("PKey").Visible = False
-        If dgvMergeInfo.Columns.Contains("ID") Then dgvMergeInfo.Columns("ID").Visible = False
+        BindGrid(dgvMergeInfo, dcMergeInfo.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -21,9 +21,7 @@ Public Class ctlPartsLibrary
             dcParts = Nothing
         End If
         dcParts = New DataCls("SELECT * FROM Extrusion", DataDB, True, True, True)
-        dgvParts.DataSource = dcParts.DT
-        If dgvParts.Columns.Contains("PKey") Then dgvParts.Columns("PKey").Visible = False
-        If dgvParts.Columns.Contains("ID") Then dgvParts.Columns("ID").Visible = False
+        BindGrid(dgvParts, dcParts.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

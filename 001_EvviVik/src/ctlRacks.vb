@@ -20,9 +20,7 @@ Public Class ctlRacks
             dcRacks = Nothing
         End If
         dcRacks = New DataCls("SELECT * FROM RackNames", DataDB, True, True, True)
-        dgvRacks.DataSource = dcRacks.DT
-        If dgvRacks.Columns.Contains("PKey") Then dgvRacks.Columns("PKey").Visible = False
-        If dgvRacks.Columns.Contains("ID") Then dgvRacks.Columns("ID").Visible = False
+        BindGrid(dgvRacks, dcRacks.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -19,9 +19,7 @@ Public Class ctlSecurity
             dcUsers = Nothing
         End If
         dcUsers = New DataCls("SELECT * FROM Users", DataDB, True, True, True)
-        dgvUsers.DataSource = dcUsers.DT
-        If dgvUsers.Columns.Contains("PKey") Then dgvUsers.Columns("PKey").Visible = False
-        If dgvUsers.Columns.Contains("ID") Then dgvUsers.Columns("ID").Visible = False
+        BindGrid(dgvUsers, dcUsers.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

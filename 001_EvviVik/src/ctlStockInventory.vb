@@ -20,9 +20,7 @@ Public Class ctlStockInventory
             dcStock = Nothing
         End If
         dcStock = New DataCls("SELECT * FROM Stock", DataDB, True, True, True)
-        dgvStock.DataSource = dcStock.DT
-        If dgvStock.Columns.Contains("PKey") Then dgvStock.Columns("PKey").Visible = False
-        If dgvStock.Columns.Contains("ID") Then dgvStock.Columns("ID").Visible = False
+        BindGrid(dgvStock, dcStock.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

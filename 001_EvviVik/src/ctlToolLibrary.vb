@@ -20,9 +20,7 @@ Public Class ctlToolLibrary
             dcTools = Nothing
         End If
         dcTools = New DataCls("SELECT * FROM DrillLib", DataDB, True, True, True)
-        dgvTools.DataSource = dcTools.DT
-        If dgvTools.Columns.Contains("PKey") Then dgvTools.Columns("PKey").Visible = False
-        If dgvTools.Columns.Contains("ID") Then dgvTools.Columns("ID").Visible = False
+        BindGrid(dgvTools, dcTools.DT, "PKey", "ID")
         Exit Sub
 ErrHandler:
         SafelyDisplayError(Err.Description, "")

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The numeric entry the screens open: the caller puts the current value in sValue, calls
 ''' ShowDialog and reads sValue back. ENTER leaves the keyed value in sValue; CANCEL leaves it
-''' empty, which callers take as cancelled. bPassCode hides the digits.
+''' as the caller set it. bPassCode hides the digits.
 ''' </summary>
 Public Class frmKeypad
 
@@ -21,7 +21,6 @@ Public Class frmKeypad
     End Sub
 
     Private Sub ctlKeypad21_KeyCancel() Handles ctlKeypad21.KeyCancel
-        sValue = ""
         Me.Close()
     End Sub
 

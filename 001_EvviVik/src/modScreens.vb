@@ -490,6 +490,18 @@ ErrHand:
     End Sub
 
     ''' <summary>
+    ''' Shows DT in a screen's grid without the named columns it has (its keys): they are hidden in
+    ''' the table before the grid is bound, so the grid makes no column for them and its first
+    ''' cell, where its editor opens, is one it shows.
+    ''' </summary>
+    Public Sub BindGrid(ByVal Grid As DataGridView, ByVal DT As DataTable, ByVal ParamArray Hidden() As String)
+        For Each sName As String In Hidden
+            If DT.Columns.Contains(sName) Then DT.Columns(sName).ColumnMapping = MappingType.Hidden
+        Next
+        Grid.DataSource = DT
+    End Sub
+
+    ''' <summary>
     ''' Adds an empty row, at the end of the grid, to the table a screen's grid shows. The screens'
     ''' grids leave the grid's own new-row line off: under Mono, typing into it and tabbing on
     ''' ends in an exception inside DataGridView.
@@ -503,12 +515,15 @@ ErrHand:
     End Sub
 
     ''' <summary>
-    ''' Marks the grid's current row deleted in its table; the screen's SAVE deletes it.
+    ''' Marks the grid's current row deleted in its table; the screen's SAVE deletes it. The cell
+    ''' editor is closed first: left open, Mono moves it onto the next row and SAVE writes it there.
     ''' </summary>
     Public Sub DeleteGridRow(ByVal Grid As DataGridView)
         On Error GoTo ErrHand
         If Grid.CurrentRow Is Nothing OrElse Grid.CurrentRow.DataBoundItem Is Nothing Then Exit Sub
-        CType(Grid.CurrentRow.DataBoundItem, DataRowView).Delete()
+        Dim drv As DataRowView = CType(Grid.CurrentRow.DataBoundItem, DataRowView)
+        Grid.CurrentCell = Nothing
+        drv.Delete()
         Exit Sub
 ErrHand:
         SafelyDisplayError(Err.Description, "")
