@@ -1,7 +1,9 @@
 -- EvviVik database: the rows a machine starts with. Run after Schema.sql on an empty database.
--- Three models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
+-- Four models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
 --   4  = RV.v600_2: no drills, pusher only, one controller.
 --   10 = RV.v1100: drills (top, front, bottom heads), two controllers.
+--   13 = RV.vRhinoStop_1: the stop machine; the pusher is a stop the operator cuts against. The
+--        start gives it drills (an unlisted model), so it has model 10's axes and two controllers.
 --   20 = RV.vNotcher: pusher, notch and saw outputs, one controller.
 -- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)). Axes routed to the second
 -- controller (topx, topy, frontz, fronty, bottomx, bottomy) take 3, 4, 6, 7, 9, 10, the axis
@@ -16,6 +18,10 @@ GO
 
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
 VALUES (10, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 30, 10, 12, 20, 40, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
+GO
+
+INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
+VALUES (13, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
 
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
@@ -66,6 +72,48 @@ VALUES (10, 12, 'drill_front', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (10, 13, 'drill_bottom', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+
+-- MotorSettings, model 13 (stop): as model 10, the pusher and the drill axes and spindles that the
+-- start and homing use for a model the start gives drills.
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 2, 'topz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 3, 'topx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 5, 'frontx', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 6, 'frontz', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 8, 'bottomz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 9, 'bottomx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 11, 'drill_top', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 12, 'drill_front', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (13, 13, 'drill_bottom', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
 GO
 
 -- MotorSettings, model 20 (notcher): the pusher.
@@ -135,6 +183,38 @@ GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 15, 'MOTOR_ON', 0)
 GO
 
+-- Inputs, model 13: as model 4; the jobs wait on CONTINUE.
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 1, 'CONTINUE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 2, 'ADVANCE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 3, 'CONVEYOR', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 4, 'OIL_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 5, 'EYE FAB IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 6, 'EYE FAB OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 7, 'EYE_SAW_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 8, 'EYE_SAW_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 9, 'SAW_DOWN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 10, 'SAW_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 11, 'SAW_MID', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 12, 'SAW_HIGH', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 13, 'EYE_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 14, 'EYE_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (13, 15, 'MOTOR_ON', 0)
+GO
+
 -- Inputs, model 20: the eyes before and after the notch.
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 1, 'CONTINUE', 0)
 GO
@@ -201,6 +281,26 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 16, 'YELLOW_LIGHT', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 17, 'GREEN_LIGHT', 0)
+GO
+
+-- Outputs, model 13: as model 4.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 1, 'SAW_EXTEND', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 2, 'CLAMP_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 3, 'ROLL_S_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 4, 'ROLL_S_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 5, 'DUST', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 6, 'OIL_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 7, 'CONV_LIFT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 8, 'YELLOW_LIGHT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 9, 'GREEN_LIGHT', 0)
 GO
 
 -- Outputs, model 20: the notch and the saw in and out.
