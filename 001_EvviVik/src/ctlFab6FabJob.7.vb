@@ -128,6 +128,7 @@ EH:
     Public Function StopEngine()
         On Error GoTo EH
         Dim CutLog As DataCls = New DataCls("SELECT * FROM TotalsLog", DataDB, True, True, True)
+        AddHandler CutLog.DA.RowUpdated, AddressOf OnRowUpdated_ID
         ' Every later update uses Rows(0), so an empty TotalsLog gets a zeroed row first.
         If CutLog.DT.Rows.Count < 1 Then
             Dim newRow As DataRow = CutLog.DT.NewRow
