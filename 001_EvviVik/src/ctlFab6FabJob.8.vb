@@ -375,6 +375,12 @@ CheckPendingCut:
                         dvFabList.Sort = "FabID"
 
                     End If
+                    ' The faces drill after this position's cuts, as in SmarterFab_Engine2, while
+                    ' dvFabList is in the FabID order UpdateFabLog finds their rows by.
+                    RunTopFabs(dvTopDrills)
+                    RunFrontFabs(dvFrontDrills)
+                    RunBottomFabs(dvBottomDrills)
+                    RunBackFabs(dvBackDrills)
                     ' A stop with a completed SMStop retries this position after parking the
                     ' drills; a stop or cancel during SMStop goes to estop; otherwise the loop
                     ' moves on.

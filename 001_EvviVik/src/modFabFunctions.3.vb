@@ -289,15 +289,74 @@ FlagError:
         Resume
     End Sub
 
+    ''' <summary>
+    ''' The fab job's face routines: SmarterFab_Engine2 runs each on its face's thread (and again
+    ''' for the rows flagged HasCollision), SingleThreadEngine one after another. Each drills its
+    ''' face's rows (RunFaceFabs) and clears the face's running flag when it leaves.
+    ''' </summary>
     Public Sub RunTopFabs(ByVal dvTopFabs As DataView)
+        RunFaceFabs(dvTopFabs, "TOP")
+        bTopRunning = False
     End Sub
     Public Sub RunBottomFabs(ByVal dvBottomFabs As DataView)
+        RunFaceFabs(dvBottomFabs, "BOTTOM")
+        bBottomRunning = False
     End Sub
     Public Sub RunFrontFabs(ByVal dvFrontFabs As DataView)
-
+        RunFaceFabs(dvFrontFabs, "FRONT")
+        bFrontRunning = False
     End Sub
     Public Sub RunBackFabs(ByVal dvBackFabs As DataView)
+        RunFaceFabs(dvBackFabs, "BACK")
+        bBackRunning = False
+    End Sub
 
+    ''' <summary>
+    ''' Drills each DRILL row of the face that is not yet IsComplete as the drill calibration
+    ''' drills its holes: the head goes along to its Y tool index plus the row's YShift and across
+    ''' to its tool index plus XPosition (ZPosition on FRONT and BACK); once SmarterFab_Engine2's
+    ''' pusher thread (FabThreads(0)) has brought the part in position, the spindle axis comes to
+    ''' the part surface less PreDrillOffset, drills DrillDepth past the surface at the tool's feed
+    ''' and parks 0.125 inside its minimum. The surface is the spindle axis's tool index less the
+    ''' tool length and the chuck, less ZPosition (TOP) or XPosition (FRONT), plus ZPosition
+    ''' (BOTTOM) or XPosition (BACK). Each row gets its StartTime, and once drilled its EndTime
+    ''' and IsComplete, in the fab list (UpdateFabLog). A stop, cancel or halt leaves at once
+    ''' with the rest open, for the engine to stop or run them again.
+    ''' </summary>
+    Private Sub RunFaceFabs(ByVal dvFabs As DataView, ByVal Location As String)
+        Dim ToolNo As Integer = HeadToolIndex(Location)
+        Dim mAcross, mAlong, mSpindle As Integer
+        Dim sAcross As String = "XPosition"
+        Dim sSurface As String = "ZPosition"
+        Dim Sign As Integer = -1
+        Dim Surface As Single
+
+        On Error GoTo Error_Handler
+        Select Case Location
+            Case "TOP" : mAcross = mTX : mAlong = mTY : mSpindle = mTZ
+            Case "FRONT" : mAcross = mFZ : mAlong = mFY : mSpindle = mFX : sAcross = "ZPosition" : sSurface = "XPosition"
+            Case "BOTTOM" : mAcross = mBX : mAlong = mBY : mSpindle = mBZ : Sign = 1
+            Case "BACK" : mAcross = mBackZ : mAlong = mBackY : mSpindle = mBackX : sAcross = "ZPosition" : sSurface = "XPosition" : Sign = 1
+        End Select
+
+        For i As Integer = 0 To dvFabs.Count - 1
+            If dvFabs(i)("IsComplete") = True Or dvFabs(i)("Type") <> "DRILL" Then Continue For
+            UpdateFabLog(dvFabs(i)("FabID"), Now.ToString("MM/dd/yyyy HH:mm:ss"))
+            Surface = ToolIndex(mSpindle) - tool(ToolNo).DrillLen - chuck(ToolNo).Dim2 + Sign * dvFabs(i)(sSurface)
+            SMDualMove(mAlong, ToolIndex(mAlong) + dvFabs(i)("YShift"), mAcross, ToolIndex(mAcross) + dvFabs(i)(sAcross))
+            If CurctlFab6FabJob.FabThreads.Count > 0 Then CurctlFab6FabJob.FabThreads(0).Join()
+            If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
+            SMMove(Surface - PreDrillOffset, mSpindle)
+            If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
+            SMDrillMove(mSpindle, Surface + dvFabs(i)("DrillDepth"), tool(ToolNo).DrillFeed, tool(ToolNo).DrillRPM)
+            If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
+            SMMove(MinDim(mSpindle) + 0.125, mSpindle)
+            UpdateFabLog(dvFabs(i)("FabID"), "", Now.ToString("MM/dd/yyyy HH:mm:ss"))
+        Next
+        Exit Sub
+
+Error_Handler:
+        SafelyDisplayError(Err.Description, "")
     End Sub
     Public Sub FabClampsOn()
         'this routine checks to see if a part is in position under the FabClamp and turns it on
