@@ -1,0 +1,136 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Windows.Forms
+Imports EvviVik
+Imports EvviVik.modScreens
+Imports EvviVik.YASKAWA
+
+''' <summary>
+''' The fab job on the drill model: FabJobDrillTests runs as model 10 in a child test process on
+''' the stand-ins of this collection's fixture.
+''' </summary>
+<Collection("Machine")>
+Public Class FabDrillTests
+    Private ReadOnly Machine As MachineFixture
+
+    Public Sub New(ByVal Machine As MachineFixture)
+        Me.Machine = Machine
+    End Sub
+
+    <Fact>
+    Public Sub Fab_job_drills_the_holes_on_the_drill_model()
+        Machine.RunAsModel(10, GetType(FabJobDrillTests))
+    End Sub
+End Class
+
+''' <summary>
+''' START on the fab job of an order of one part of length 30 with one TOP hole (X 0.75, depth 0.5,
+''' a 0.250 drill; Y 24 from the part's lead end, which the drills reach once the stick is loaded),
+''' walked to as the operator walks it: FAB JOB, SELECT LIST, FAB LIST, the part, the tools, the
+''' pull list. Run in any other process than the one FabDrillTests starts, it does nothing.
+''' </summary>
+Public Class FabJobDrillTests
+    Private Const Controller As String = "127.0.0.1"
+
+    Private Shared Sub SetInput(ByVal Input As Integer, ByVal Value As Boolean?)
+        MachineFixture.SetModelInput(Controller, Input, Value)
+    End Sub
+
+    ''' <summary>
+    ''' The top head comes across to the hole and drills it 0.5 past the part's surface, which lies
+    ''' as the drill calibration finds it, from the head's tool index less the tool and the chuck;
+    ''' the DRILL row lands in FabLog done, with its times; the part is cut and the job ends with
+    ''' JOB COMPLETED. With Multi Threading on (SYSTEM SETTINGS) the face runs on its own thread,
+    ''' with it off the single-thread engine runs it.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Start_drills_the_hole_logs_it_done_and_completes_the_job(ByVal MultiThreading As Boolean)
+        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
+        Dim sName As String = If(MultiThreading, "DRILLMT", "DRILLST")
+        Dim Main As frmMain = EvviVik.My.MyProject.Forms.frmMain
+        If Not Main.Visible Then Main.Show()
+
+        ShowScreen(ShowScreenTypes.SystemSettings)
+        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).tsMultithreading.Checked = MultiThreading
+        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).btnUpdate.PerformClick()
+        ShowScreen(ShowScreenTypes.HomeAxis)
+        CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading).btnHomeAll.PerformClick()
+
+        ' The job file as tests/data/JOB.DAT writes it: the hole's fields split by Chr(250), its
+        ' record ended by Chr(255).
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), sName & ".DAT")
+        File.WriteAllText(sFile, "P300-1,TEST-200,WHITE,1,30,IN,JOB^FS1^FR1^^^SILL^S1^0^0.75ú24ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILLÿ^^0^0^0^^0^,4473,C1,1" & vbCrLf, Text.Encoding.GetEncoding(28591))
+        ShowScreen(ShowScreenTypes.MainMenu)
+        Main.ctlMainMenu1.btnFabJob.PerformClick()
+        Dialogs.Answer("Open", sFile)
+        CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect).btnMergeList.PerformClick()
+        File.Delete(sFile)
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Dim bStop As Boolean
+        Dim Depth As Single
+        Dim AtDepth As New List(Of Single)
+        Try
+            Dim Fab1 As ctlFab1JobSelect = CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect)
+            Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            fg1.Select(Enumerable.Range(1, fg1.Rows.Count - 1).Single(Function(r) CStr(fg1(r, "NAME")) = sName), 1)
+            Fab1.btnSelectList.PerformClick()
+            CType(ScreenList(ShowScreenTypes.Fab2CutList), ctlFab2Cutlist).btnFabList.PerformClick()
+            Dim Fab3 As ctlFab3SelectPart = CType(ScreenList(ShowScreenTypes.Fab3SelectPart), ctlFab3SelectPart)
+            Fab3.dgvParts.CurrentCell = Fab3.dgvParts.Rows(0).Cells("NAME")
+            Fab3.btnSelect.PerformClick()
+            CType(ScreenList(ShowScreenTypes.Fab4LoadTools), ctlFab4LoadToolsNew).btnNext.PerformClick()
+            CType(ScreenList(ShowScreenTypes.Fab5PullList), ctlFab5PullList).btnNext.PerformClick()
+            Dim Fab6 As ctlFab6FabJob = CType(ScreenList(ShowScreenTypes.Fab6FabJob), ctlFab6FabJob)
+            ' The hole's depth: the surface (Z 0) under the top spindle's tool index, less the
+            ' tool length and the chuck, and 0.5 past it.
+            Depth = ToolIndex(mTZ) - tool(1).DrillLen - chuck(1).Dim2 + 0.5F
+            ' The top head's X whenever its spindle axis stands at that depth.
+            Dim thd As New Threading.Thread(
+                Sub()
+                    Do Until bStop
+                        If Math.Abs(YasReadPosition(mTZ) - Depth) < 0.001 Then AtDepth.Add(YasReadPosition(mTX))
+                        Threading.Thread.Sleep(10)
+                    Loop
+                End Sub) With {.IsBackground = True}
+            thd.Start()
+            ' The stick is in at the in eye and the saw motor is switched on; the stick reaches the
+            ' saw and out eyes once the pusher feeds it.
+            SetInput(EYE_IN, True)
+            SetInput(MOTOR_ON, True)
+            Dim w As New MotionTests.Watcher
+            w.OnFirstMotion = Sub()
+                                  SetInput(EYE_SAW_IN, True)
+                                  SetInput(EYE_OUT, True)
+                              End Sub
+            Try
+                Fab6.btnStart.PerformClick()
+            Finally
+                w.Finish()
+                bStop = True
+                thd.Join()
+            End Try
+        Finally
+            tmr.Dispose()
+            For Each i As Integer In {EYE_IN, EYE_OUT, EYE_SAW_IN, MOTOR_ON}
+                SetInput(i, Nothing)
+            Next
+        End Try
+
+        Assert.Equal({"JOB COMPLETED."}, Seen)
+        Assert.NotEmpty(AtDepth)
+        Assert.All(AtDepth, Sub(X) Assert.InRange(X, ToolIndex(mTX) + 0.75 - Tol(mTX), ToolIndex(mTX) + 0.75 + Tol(mTX)))
+        Dim cmd As New SqlCommand("SELECT IsComplete, StartTime, EndTime FROM FabLog WHERE JobName = @p0 AND Type = 'DRILL'", DataDB)
+        cmd.Parameters.AddWithValue("@p0", sName)
+        Dim dt As New DataTable
+        Using da As New SqlDataAdapter(cmd)
+            da.Fill(dt)
+        End Using
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.True(CBool(dt.Rows(0)("IsComplete")))
+        Assert.True(DateTime.Parse(CStr(dt.Rows(0)("StartTime"))) <= DateTime.Parse(CStr(dt.Rows(0)("EndTime"))))
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+End Class
