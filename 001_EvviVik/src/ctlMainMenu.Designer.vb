@@ -137,6 +137,7 @@ Partial Class ctlMainMenu
         Me.btnCheckForUpdate.TabIndex = 39
         Me.btnCheckForUpdate.Text = "Check For Update"
         Me.btnCheckForUpdate.UseVisualStyleBackColor = False
+        Me.btnCheckForUpdate.Visible = False
         '
         'btnReadMe
         '
@@ -152,6 +153,7 @@ Partial Class ctlMainMenu
         Me.btnReadMe.TabIndex = 38
         Me.btnReadMe.Text = "Steps To Update"
         Me.btnReadMe.UseVisualStyleBackColor = False
+        Me.btnReadMe.Visible = False
         '
         'btnDownload
         '
@@ -167,6 +169,7 @@ Partial Class ctlMainMenu
         Me.btnDownload.TabIndex = 37
         Me.btnDownload.Text = "Download"
         Me.btnDownload.UseVisualStyleBackColor = False
+        Me.btnDownload.Visible = False
         '
         'btnVersionNotes
         '
@@ -195,6 +198,7 @@ Partial Class ctlMainMenu
         Me.lblUpdate.Size = New System.Drawing.Size(356, 20)
         Me.lblUpdate.TabIndex = 33
         Me.lblUpdate.Text = "Recommended Update Available: Version 2.1.0.0"
+        Me.lblUpdate.Visible = False
         '
         'fgRawData
         '

@@ -58,7 +58,8 @@ Public Class Dialogs
     ''' <summary>
     ''' Until the timer it returns is disposed, every other modal dialog that opens is recorded in
     ''' Seen by its message and answered: an operator message (frmOPTMSG) with its affirmative
-    ''' button, a message box (the errors SafelyDisplayError shows) with OK.
+    ''' button, a message box (the errors SafelyDisplayError shows) with OK. A modal form with no OK
+    ''' button (the EULA the start answers, a modal screen such as MACHINE TEST) is left alone.
     ''' </summary>
     Public Shared Function Prompts(ByVal Seen As List(Of String)) As Timer
         Dim tmr As New Timer With {.Interval = 200}
@@ -70,10 +71,12 @@ Public Class Dialogs
                     Seen.Add(CType(dlg, EvviVik.frmOPTMSG).lblMessageLabel.Text)
                     CType(dlg, EvviVik.frmOPTMSG).btnAffirmative.PerformClick()
                 Else
+                    Dim btn As Button = dlg.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                    If btn Is Nothing Then Exit Sub
                     ' Mono's message box draws its text itself and keeps it in this field.
                     Dim fText As Reflection.FieldInfo = dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                     Seen.Add(If(fText IsNot Nothing, CStr(fText.GetValue(dlg)), dlg.GetType.Name & " " & dlg.Text))
-                    dlg.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                    btn.PerformClick()
                 End If
             End Sub
         tmr.Start()

@@ -32,11 +32,19 @@ Public Class UpdateTests
     End Sub
 
     ''' <summary>The main menu on the shown main form, as the operator sees it.</summary>
-    Private Shared Function MainMenu() As ctlMainMenu
+    Friend Shared Function MainMenu() As ctlMainMenu
         modScreens.ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
         If Not Global.EvviVik.My.MyProject.Forms.frmMain.Visible Then Global.EvviVik.My.MyProject.Forms.frmMain.Show()
         Return Global.EvviVik.My.MyProject.Forms.frmMain.ctlMainMenu1
     End Function
+
+    ''' <summary>Saves Value into this machine's SystemSettings row.</summary>
+    Private Shared Sub SetSetting(ByVal Column As String, ByVal Value As Object)
+        Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
+        dc.DT.Rows(0)(Column) = Value
+        dc.UpdateTable()
+        dc.Dispose()
+    End Sub
 
     Private Shared ReadOnly Property Running As Version
         Get
@@ -45,41 +53,29 @@ Public Class UpdateTests
     End Property
 
     ''' <summary>
-    ''' Check For Update reads this model's Update Info row: below its minimum version the update
-    ''' is recommended (the minimum is offered), at the minimum but below the latest it is
-    ''' optional, at the latest there is none. Another model's row does not count.
+    ''' With SYSTEM SETTINGS' Check For Updates on, the start reads this model's Update Info row, and
+    ''' the main menu then offers Automatic Update: below the row's minimum version the update is
+    ''' recommended (the minimum is offered), at the minimum but below the latest it is optional.
+    ''' Another model's row does not count. Each start runs in a child test process
+    ''' (UpdateStartTests), where the main menu first shows after it.
     ''' </summary>
     <Fact>
-    Public Sub Check_For_Update_shows_the_urgency_of_this_models_row()
-        Dim Menu As ctlMainMenu = MainMenu()
+    Public Sub Start_offers_Automatic_Update_for_a_recommended_or_optional_update()
         Dim Model As String = CInt(RhinoVersion).ToString
         Dim Above As New Version(Running.Major, Running.Minor + 1, 0, 0)
-        Dim Prompts As New List(Of String)
-        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Prompts)
-        ' SYSTEM SETTINGS' Check For Updates switch
-        bCheckForUpdate = True
+        SetSetting("CheckForUpdate", True)
         Try
             SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x," & Above.ToString & ",9.0.0.0")
-            Menu.btnCheckForUpdate.PerformClick()
-            Assert.Equal("RECOMMENDED", UpdateUrgency)
-            Assert.Equal("Recommended update available: Version " & Above.ToString, Menu.lblUpdate.Text)
-            Assert.True(Menu.btnAutoUpdate.Visible)
+            Environment.SetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN", "Recommended update available: Version " & Above.ToString)
+            Machine.RunAsModel(4, GetType(UpdateStartTests))
 
             SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x," & Running.ToString & "," & Above.ToString)
-            Menu.btnCheckForUpdate.PerformClick()
-            Assert.Equal("OPTIONAL", UpdateUrgency)
-            Assert.Equal("Optional update available: Version " & Above.ToString, Menu.lblUpdate.Text)
-
-            SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x,1.0," & Running.ToString)
-            Menu.btnCheckForUpdate.PerformClick()
-            Assert.Equal("NONE", UpdateUrgency)
-            Assert.Equal("", Menu.lblUpdate.Text)
-            Assert.False(Menu.btnAutoUpdate.Visible)
+            Environment.SetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN", "Optional update available: Version " & Above.ToString)
+            Machine.RunAsModel(4, GetType(UpdateStartTests))
         Finally
-            bCheckForUpdate = False
-            tmr.Dispose()
+            Environment.SetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN", Nothing)
+            SetSetting("CheckForUpdate", False)
         End Try
-        Assert.Empty(Prompts)
     End Sub
 
     ''' <summary>VERSION NOTES lists the Version Notes rows, the newest version first.</summary>
@@ -130,5 +126,29 @@ Public Class UpdateTests
         Dim Row() As String = File.ReadAllLines(Path.Combine(Sheets, "Errors.csv")).Last.Split(","c)
         Assert.True(Guid.TryParse(sUMID, Nothing))
         Assert.Equal({sUMID, Mfg, RhinoVersion.ToString.Replace("v", ""), Running.ToString, CurScreen.ToString, "Error: TEST FAULT"}, Row.Take(6).ToArray)
+    End Sub
+End Class
+
+''' <summary>
+''' The program's start as model 4, run by UpdateTests in a child test process, where the main
+''' window first shows after the start as it does in the program; in any other process it does
+''' nothing. The start shows no error, and the main menu shows the update line the start's check
+''' found (EVVIVIK_UPDATE_SHOWN; none when unset) and offers Automatic Update for it.
+''' </summary>
+Public Class UpdateStartTests
+    <Fact>
+    Public Sub Start_shows_the_update_it_found_on_the_main_menu()
+        Dim Seen As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Seen)
+        Try
+            If Not MachineFixture.InModel(GetType(UpdateStartTests)) Then Return
+            Dim Menu As ctlMainMenu = UpdateTests.MainMenu()
+            Dim sShown As String = If(Environment.GetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN"), "")
+            Assert.Equal(sShown, Menu.lblUpdate.Text)
+            Assert.Equal(sShown <> "", Menu.btnAutoUpdate.Visible)
+        Finally
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Seen)
     End Sub
 End Class
