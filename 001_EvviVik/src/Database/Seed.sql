@@ -1,8 +1,10 @@
 -- EvviVik database: the rows a machine starts with. Run after Schema.sql on an empty database.
--- Three models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
+-- Four models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
 --   4  = RV.v600_2: no drills, pusher only, one controller.
+--   6  = RV.v900_2_5: the notcher with its inputs and outputs on the Moxa; pusher, one controller.
 --   10 = RV.v1100: drills (top, front, bottom heads), two controllers.
---   20 = RV.vNotcher: pusher, notch and saw outputs, one controller.
+--   20 = RV.vNotcher: pusher, saw stroke, notch and saw outputs; the code runs it with drills, so
+--        it has model 10's drill heads and two controllers too.
 -- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)). Axes routed to the second
 -- controller (topx, topy, frontz, fronty, bottomx, bottomy) take 3, 4, 6, 7, 9, 10, the axis
 -- numbers that controller maps to its slots 0..5; the other axes and the spindles go to the first
@@ -20,6 +22,10 @@ GO
 
 INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
 VALUES (20, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
+GO
+
+INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
+VALUES (6, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
 
 -- MotorSettings, model 4: the pusher.
@@ -68,9 +74,55 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (10, 13, 'drill_bottom', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
 GO
 
--- MotorSettings, model 20 (notcher): the pusher.
+-- MotorSettings, model 20 (notcher): the pusher; the drill heads' axes and spindles, as model 10's,
+-- which the code moves on a model it runs with drills (bHasDrills); the saw stroke, whose tool index
+-- MANUAL CUTTING takes as the saw index on this model.
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (20, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 2, 'topz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 3, 'topx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 5, 'frontx', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 6, 'frontz', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 8, 'bottomz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 9, 'bottomx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 11, 'drill_top', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 12, 'drill_front', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 13, 'drill_bottom', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (20, 14, 'stroke', 0, 10, 0, 10, 50, 100, 30, 1, 5, 1, 0.005, 0)
+GO
+
+-- MotorSettings, model 6 (RV.v900_2_5, the notcher on the Moxa): the pusher.
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (6, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 
 -- Inputs, models 4 and 10.
@@ -135,7 +187,8 @@ GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (10, 15, 'MOTOR_ON', 0)
 GO
 
--- Inputs, model 20: the eyes before and after the notch.
+-- Inputs, model 20: the eyes before and after the notch; the fab and saw eyes that homing clears on a
+-- model with drills, and the saw's switches, numbered as on models 4 and 10.
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 1, 'CONTINUE', 0)
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 2, 'ADVANCE', 0)
@@ -145,6 +198,36 @@ GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 4, 'EYE_OUT', 0)
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 5, 'MOTOR_ON', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 6, 'EYE FAB IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 7, 'EYE FAB OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 8, 'EYE_SAW_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 9, 'SAW_DOWN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 10, 'SAW_LOW', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 11, 'SAW_MID', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 12, 'SAW_HIGH', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (20, 13, 'EYE_SAW_OUT', 0)
+GO
+
+-- Inputs, model 6, on the Moxa: the eyes before and after the notch, and the saw eyes homing clears.
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (6, 1, 'CONTINUE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (6, 2, 'ADVANCE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (6, 3, 'EYE_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (6, 4, 'EYE_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (6, 5, 'EYE_SAW_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (6, 6, 'EYE_SAW_OUT', 0)
 GO
 
 -- Outputs, model 4.
@@ -209,6 +292,14 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 2, 'SAW_OUT', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 3, 'SAW_IN', 0)
+GO
+
+-- Outputs, model 6, on the Moxa: the notch and the saw in and out.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (6, 1, 'NOTCH', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (6, 2, 'SAW_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (6, 3, 'SAW_IN', 0)
 GO
 
 -- MergeInfo: comma-separated .csv job files, the same columns as the built-in default
