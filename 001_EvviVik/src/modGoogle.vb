@@ -116,7 +116,7 @@ Err_:
                                                         If row.Count > 11 Then
                                                             rvwCustData("PursuitAccountNumber") = NullCheckNum(row(11), 0)
                                                             If row.Count > 12 Then
-                                                                rvwCustData("MachineIdentifier") = NullCheckNum(row(12), 0)
+                                                                rvwCustData("MachineIdentifier") = row(12)
                                                             End If
                                                         End If
                                                     End If

@@ -78,6 +78,32 @@ Public Class UpdateTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A start after a version change, with Check For Updates on, reads the Customer Data sheet,
+    ''' whose Machine Identifier holds free text as SYSTEM SETTINGS saves it ("LINE2-SAW" on another
+    ''' machine's row), with no error, adds this machine's row and records the running version.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_after_a_version_change_adds_this_machines_customer_row()
+        Dim Other As String = "7d1f6a52-0c1e-4a36-9d53-3b8f1e2a9c40,OTHER,600_2,Right,1,1.0.0.0,2024-01-01,123,,,False,0,LINE2-SAW"
+        SetRows("Customer Data", Other)
+        SetRows("Update Info", CInt(RhinoVersion).ToString & ",x,1.0," & Running.ToString)
+        ' The version the machine last ran.
+        SetSetting("LastVersion", "0.9.0.0")
+        SetSetting("CheckForUpdate", True)
+        Try
+            Machine.RunAsModel(4, GetType(UpdateStartTests))
+        Finally
+            SetSetting("CheckForUpdate", False)
+        End Try
+
+        Dim dr As DataRowView = modAlnoviaUtils.GetDataView("SELECT UMID, LastVersion FROM SystemSettings WHERE MachineNumber = " & CInt(RhinoVersion), modAlnoviaUtils.DataDB)(0)
+        Assert.Equal(Running.ToString, CStr(dr("LastVersion")))
+        Dim Rows() As String = File.ReadAllLines(Path.Combine(Sheets, "Customer Data.csv"))
+        Assert.Equal(Other, Rows(1))
+        Assert.Equal({CStr(dr("UMID")), Mfg, "600_2"}, Rows.Last.Split(","c).Take(3).ToArray)
+    End Sub
+
     ''' <summary>VERSION NOTES lists the Version Notes rows, the newest version first.</summary>
     <Fact>
     Public Sub Version_Notes_lists_the_notes_newest_first()
