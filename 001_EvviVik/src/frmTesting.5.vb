@@ -314,7 +314,8 @@ ErrHandler:
 
     ''' <summary>
     ''' Starts from Load_Defaults, so only boxes holding a nonzero value replace a default. A blank
-    ''' or zero box leaves that axis at its default.
+    ''' or zero box leaves that axis at its default, and so do the drill boxes on a machine without
+    ''' drills, which Load leaves unfilled.
     ''' </summary>
     Private Sub SetTempSettings()
         'they want to save settings
@@ -325,7 +326,7 @@ ErrHandler:
 
         ' One XY value goes to the X axes of top, front and bottom. The Y axes and the back axes
         ' get it only when their index is not -1.
-        If Val(Me.txtXYVel.Text) <> 0 Then
+        If bHasDrills And Val(Me.txtXYVel.Text) <> 0 Then
             Vel(mTX) = Val(Me.txtXYVel.Text)
             Vel(mFX) = Val(Me.txtXYVel.Text)
             Vel(mBX) = Val(Me.txtXYVel.Text)
@@ -342,7 +343,7 @@ ErrHandler:
             End If
         End If
 
-        If Val(Me.txtXYAcc.Text) <> 0 Then
+        If bHasDrills And Val(Me.txtXYAcc.Text) <> 0 Then
             accel(mTX) = Val(Me.txtXYAcc.Text)
             accel(mFX) = Val(Me.txtXYAcc.Text)
             accel(mBX) = Val(Me.txtXYAcc.Text)
@@ -360,7 +361,7 @@ ErrHandler:
         End If
 
         ' The Z value goes to top, front and bottom Z, and to back Z only when that axis exists.
-        If Val(Me.txtZVel.Text) <> 0 Then
+        If bHasDrills And Val(Me.txtZVel.Text) <> 0 Then
             Vel(mTZ) = Val(Me.txtZVel.Text)
             Vel(mFZ) = Val(Me.txtZVel.Text)
             Vel(mBZ) = Val(Me.txtZVel.Text)
@@ -369,7 +370,7 @@ ErrHandler:
             End If
         End If
 
-        If Val(Me.txtZAcc.Text) <> 0 Then
+        If bHasDrills And Val(Me.txtZAcc.Text) <> 0 Then
             accel(mTZ) = Val(Me.txtZAcc.Text)
             accel(mFZ) = Val(Me.txtZAcc.Text)
             accel(mBZ) = Val(Me.txtZAcc.Text)
