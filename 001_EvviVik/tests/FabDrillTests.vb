@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Windows.Forms
 Imports EvviVik
@@ -49,8 +48,7 @@ Public Class FabJobDrillTests
     Public Sub Start_drills_the_hole_logs_it_done_and_completes_the_job(ByVal MultiThreading As Boolean)
         If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
         Dim sName As String = If(MultiThreading, "DRILLMT", "DRILLST")
-        Dim Main As frmMain = EvviVik.My.MyProject.Forms.frmMain
-        If Not Main.Visible Then Main.Show()
+        Dim Main As frmMain = MachineFixture.MainWindow()
 
         ShowScreen(ShowScreenTypes.SystemSettings)
         CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).tsMultithreading.Checked = MultiThreading
@@ -122,12 +120,7 @@ Public Class FabJobDrillTests
         Assert.Equal({"JOB COMPLETED."}, Seen)
         Assert.NotEmpty(AtDepth)
         Assert.All(AtDepth, Sub(X) Assert.InRange(X, ToolIndex(mTX) + 0.75 - Tol(mTX), ToolIndex(mTX) + 0.75 + Tol(mTX)))
-        Dim cmd As New SqlCommand("SELECT IsComplete, StartTime, EndTime FROM FabLog WHERE JobName = @p0 AND Type = 'DRILL'", DataDB)
-        cmd.Parameters.AddWithValue("@p0", sName)
-        Dim dt As New DataTable
-        Using da As New SqlDataAdapter(cmd)
-            da.Fill(dt)
-        End Using
+        Dim dt As DataTable = GetParamDataView("SELECT IsComplete, StartTime, EndTime FROM FabLog WHERE JobName = @p0 AND Type = 'DRILL'", sName).Table
         Assert.Equal(1, dt.Rows.Count)
         Assert.True(CBool(dt.Rows(0)("IsComplete")))
         Assert.True(DateTime.Parse(CStr(dt.Rows(0)("StartTime"))) <= DateTime.Parse(CStr(dt.Rows(0)("EndTime"))))

@@ -126,6 +126,12 @@ Public Class MachineFixture
         End Try
     End Sub
 
+    ''' <summary>The program's main window, shown, as the operator has it after the start.</summary>
+    Public Shared Function MainWindow() As EvviVik.frmMain
+        If Not EvviVik.My.MyProject.Forms.frmMain.Visible Then EvviVik.My.MyProject.Forms.frmMain.Show()
+        Return EvviVik.My.MyProject.Forms.frmMain
+    End Function
+
     Private Shared bModelStarted As Boolean
 
     ''' <summary>

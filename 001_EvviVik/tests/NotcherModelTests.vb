@@ -34,12 +34,6 @@ Public Class NotcherModelTests
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try
     End Sub
-
-    ''' <summary>The main window, shown, as the operator has it after the start.</summary>
-    Friend Shared Function Main() As frmMain
-        If Not EvviVik.My.MyProject.Forms.frmMain.Visible Then EvviVik.My.MyProject.Forms.frmMain.Show()
-        Return EvviVik.My.MyProject.Forms.frmMain
-    End Function
 End Class
 
 ''' <summary>
@@ -59,7 +53,7 @@ Public Class NotcherModel20Tests
         Try
             If Not MachineFixture.InModel(GetType(NotcherModel20Tests)) Then Return
             Assert.Equal(RV.vNotcher, RhinoVersion)
-            Dim Main As frmMain = NotcherModelTests.Main()
+            Dim Main As frmMain = MachineFixture.MainWindow()
             Assert.Equal(ShowScreenTypes.HomeAxis, CurScreen)
             Dim Home As ctlHomeMultiThreading = CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading)
             Home.btnHomeAll.PerformClick()
@@ -101,7 +95,7 @@ Public Class NotcherModel6Tests
             Assert.Equal(RV.v900_2_5, RhinoVersion)
             Assert.True(MoxaIO)
             ShowScreen(ShowScreenTypes.MainMenu)
-            NotcherModelTests.Main().ctlMainMenu1.btnManualCutting.PerformClick()
+            MachineFixture.MainWindow().ctlMainMenu1.btnManualCutting.PerformClick()
             Dim scr As ctlManualnotcher = CType(ScreenList(ShowScreenTypes.Manual), ctlManualnotcher)
             Dialogs.KeyIn("12")
             scr.btnLength.PerformClick()

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Windows.Forms
 Imports EvviVik
@@ -148,12 +147,7 @@ Public Class StopModelTests
         Assert.Equal({"JOB COMPLETED."}, Seen)
         Assert.Equal({50.0F, 50.0F, 30.0F, 30.0F}, op.Waits)
         Assert.Equal(30 + Backup, YasReadPosition(mPusher), 2)
-        Dim cmd As New SqlCommand("SELECT LENGTH, QTY_CUT FROM CUTLIST WHERE OrderName = @p0 ORDER BY LENGTH", DataDB)
-        cmd.Parameters.AddWithValue("@p0", "STOPJOB")
-        Dim dt As New DataTable
-        Using da As New SqlDataAdapter(cmd)
-            da.Fill(dt)
-        End Using
+        Dim dt As DataTable = GetParamDataView("SELECT LENGTH, QTY_CUT FROM CUTLIST WHERE OrderName = @p0 ORDER BY LENGTH", "STOPJOB").Table
         Assert.Equal({"30:1", "50:1"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CSng(r(0)) & ":" & CInt(r(1))))
         Assert.Equal({1, 2, 2, 0}, Totals())
         Assert.True(CBool(GetParamDataView("SELECT IsComplete FROM ORDERS WHERE Name = @p0", "STOPJOB")(0)(0)))

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports EvviVik
@@ -27,17 +26,6 @@ Public Class TableEditTests
         If Not Main.Visible Then Main.Show()
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
-
-    Private Shared Function Sql(ByVal sQuery As String, ByVal ParamArray Values() As Object) As DataTable
-        Dim cmd As New SqlCommand(sQuery, modAlnoviaUtils.DataDB)
-        For i As Integer = 0 To Values.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i.ToString, Values(i))
-        Next
-        Sql = New DataTable
-        Using da As New SqlDataAdapter(cmd)
-            da.Fill(Sql)
-        End Using
-    End Function
 
     ''' <summary>The table of Stock Inventory and of Parts Library, with its part-name column.</summary>
     Private Shared ReadOnly Tables As New Dictionary(Of ShowScreenTypes, String()) From {
@@ -95,9 +83,9 @@ Public Class TableEditTests
                 Dim sField As String = If(Screen = ShowScreenTypes.StockInventory, "FINISH", "HEIGHT")
                 Try
                     For i As Integer = 1 To 3
-                        Sql("INSERT INTO " & sTable & " (" & sName & ", " & sField & ") VALUES (@p0, @p1)", "DEL-" & i, If(sField = "FINISH", CObj("F" & i), CObj(i + 0.5)))
+                        GetParamDataView("INSERT INTO " & sTable & " (" & sName & ", " & sField & ") VALUES (@p0, @p1)", "DEL-" & i, If(sField = "FINISH", CObj("F" & i), CObj(i + 0.5)))
                     Next
-                    Dim Before As DataRowCollection = Sql("SELECT * FROM " & sTable & " WHERE " & sName & " IN ('DEL-2', 'DEL-3') ORDER BY PKey").Rows
+                    Dim Before As DataRowCollection = GetParamDataView("SELECT * FROM " & sTable & " WHERE " & sName & " IN ('DEL-2', 'DEL-3') ORDER BY PKey").Table.Rows
                     Dim scr As BaseUC = Nothing
                     Dim dgv As DataGridView = OpenTable(Screen, scr)
                     Dim iRow As Integer = dgv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(Column(dgv, sName).Index).Value) = "DEL-1").Index
@@ -105,10 +93,10 @@ Public Class TableEditTests
                     Press(scr, "btnDeleteRow")
                     Press(scr, "btnSave")
 
-                    Dim After As DataRowCollection = Sql("SELECT * FROM " & sTable & " WHERE " & sName & " LIKE 'DEL-%' ORDER BY PKey").Rows
+                    Dim After As DataRowCollection = GetParamDataView("SELECT * FROM " & sTable & " WHERE " & sName & " LIKE 'DEL-%' ORDER BY PKey").Table.Rows
                     Assert.Equal(Before.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)), After.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
                 Finally
-                    Sql("DELETE FROM " & sTable & " WHERE " & sName & " LIKE 'DEL-%'")
+                    GetParamDataView("DELETE FROM " & sTable & " WHERE " & sName & " LIKE 'DEL-%'")
                     ShowScreen(ShowScreenTypes.MainMenu)
                 End Try
             Next
@@ -131,7 +119,7 @@ Public Class TableEditTests
                 Dim sTable As String = Tables(Screen)(0), sName As String = Tables(Screen)(1)
                 Dim scr As BaseUC = Nothing
                 Dim dgv As DataGridView = OpenTable(Screen, scr)
-                Dim First As DataRow = Sql("SELECT * FROM " & sTable & " ORDER BY PKey").Rows(0)
+                Dim First As DataRow = GetParamDataView("SELECT * FROM " & sTable & " ORDER BY PKey").Table.Rows(0)
                 Try
                     Dim FirstColumn As DataGridViewColumn = dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First
                     Assert.Equal(sName, FirstColumn.DataPropertyName)
@@ -140,9 +128,9 @@ Public Class TableEditTests
                     Type(dgv, "TYPED-1")
                     Press(scr, "btnSave")
 
-                    Assert.Equal("TYPED-1", Sql("SELECT " & sName & " FROM " & sTable & " WHERE PKey = @p0", First("PKey")).Rows(0)(0))
+                    Assert.Equal("TYPED-1", GetParamDataView("SELECT " & sName & " FROM " & sTable & " WHERE PKey = @p0", First("PKey"))(0)(0))
                 Finally
-                    Sql("UPDATE " & sTable & " SET " & sName & " = @p0 WHERE PKey = @p1", First(sName), First("PKey"))
+                    GetParamDataView("UPDATE " & sTable & " SET " & sName & " = @p0 WHERE PKey = @p1", First(sName), First("PKey"))
                     ShowScreen(ShowScreenTypes.MainMenu)
                 End Try
             Next
@@ -173,7 +161,7 @@ Public Class TableEditTests
         Dialogs.Answer("Yes")
         cut.ctlMainMenuButton1.btnMainMenu.PerformClick()
 
-        Dim Cuts As DataRowCollection = Sql("SELECT * FROM Cutlist WHERE OrderName = 'TWOROWS' ORDER BY PKey").Rows
+        Dim Cuts As DataRowCollection = GetParamDataView("SELECT * FROM Cutlist WHERE OrderName = 'TWOROWS' ORDER BY PKey").Table.Rows
         Assert.Equal({"TEST-100 30 1 0 1", "TEST-200 45 1 0 2"}, Cuts.Cast(Of DataRow).Select(Function(r) r("NAME") & " " & r("LENGTH") & " " & r("QTY") & " " & r("QTY_CUT") & " " & r("STICKID")))
     End Sub
 

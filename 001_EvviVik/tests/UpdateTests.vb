@@ -34,8 +34,7 @@ Public Class UpdateTests
     ''' <summary>The main menu on the shown main form, as the operator sees it.</summary>
     Friend Shared Function MainMenu() As ctlMainMenu
         modScreens.ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
-        If Not Global.EvviVik.My.MyProject.Forms.frmMain.Visible Then Global.EvviVik.My.MyProject.Forms.frmMain.Show()
-        Return Global.EvviVik.My.MyProject.Forms.frmMain.ctlMainMenu1
+        Return MachineFixture.MainWindow().ctlMainMenu1
     End Function
 
     ''' <summary>Saves Value into this machine's SystemSettings row.</summary>
