@@ -103,8 +103,9 @@ FilterAndCheckForDrills:
 
                 Dim index As Integer
                 ' Every feed move is the distance from CurrentFeedPos, the position of the last
-                ' cut, to the new target; e.g. 100 to 60 moves 40.
-                CurrentFeedPos = MASTER_POSITION(0)
+                ' cut, to the new target; e.g. 100 to 60 moves 40. Before the first cut it is the
+                ' stick as loaded, its lead end at the in eye, from which the trim feeds.
+                CurrentFeedPos = Val(txtStockSize.Text) + Eye_to_SawOUT
                 ' View row 0 is never cut here, and a row within 0.001 of the current feed
                 ' position is skipped as already at the saw.
                 For SubForLoop As Integer = 1 To dvFabList.Count - 1
@@ -371,6 +372,9 @@ CheckPendingCut:
                         Next   'increments through each gain on profile
 
                     Else
+                        ' A position with fabs only is fed to as a cut is; no cut sets home here,
+                        ' so CurrentFeedPos stays at the last cut.
+                        SMMove(CurrentFeedPos - MASTER_POSITION(0), mPusher, False, False, 0, False)
                         'go to next angle or length
                         dvFabList.Sort = "FabID"
 

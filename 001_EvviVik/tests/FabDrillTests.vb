@@ -23,8 +23,8 @@ Public Class FabDrillTests
 End Class
 
 ''' <summary>
-''' START on the fab job of an order of one part of length 30 with one TOP hole (X 0.75, depth 0.5,
-''' a 0.250 drill; Y 24 from the part's lead end, which the drills reach once the stick is loaded),
+''' START on the fab job of an order of one part of length 60 with one TOP hole (X 0.75, depth 0.5,
+''' a 0.250 drill; Y 48 from the part's lead end, which the drills reach after the trim),
 ''' walked to as the operator walks it: FAB JOB, SELECT LIST, FAB LIST, the part, the tools, the
 ''' pull list. Run in any other process than the one FabDrillTests starts, it does nothing.
 ''' </summary>
@@ -40,7 +40,8 @@ Public Class FabJobDrillTests
     ''' as the drill calibration finds it, from the head's tool index less the tool and the chuck;
     ''' the DRILL row lands in FabLog done, with its times; the part is cut and the job ends with
     ''' JOB COMPLETED. With Multi Threading on (SYSTEM SETTINGS) the face runs on its own thread,
-    ''' with it off the single-thread engine runs it.
+    ''' with it off the single-thread engine runs it, which feeds the stick from the trim, where it
+    ''' sets the pusher's home, to the hole's Pusher Position, and fires the saw at each cut.
     ''' </summary>
     <Theory>
     <InlineData(True)>
@@ -59,7 +60,7 @@ Public Class FabJobDrillTests
         ' The job file as tests/data/JOB.DAT writes it: the hole's fields split by Chr(250), its
         ' record ended by Chr(255).
         Dim sFile As String = Path.Combine(Path.GetTempPath(), sName & ".DAT")
-        File.WriteAllText(sFile, "P300-1,TEST-200,WHITE,1,30,IN,JOB^FS1^FR1^^^SILL^S1^0^0.75ú24ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILLÿ^^0^0^0^^0^,4473,C1,1" & vbCrLf, Text.Encoding.GetEncoding(28591))
+        File.WriteAllText(sFile, "P300-1,TEST-200,WHITE,1,60,IN,JOB^FS1^FR1^^^SILL^S1^0^0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILLÿ^^0^0^0^^0^,4473,C1,1" & vbCrLf, Text.Encoding.GetEncoding(28591))
         ShowScreen(ShowScreenTypes.MainMenu)
         Main.ctlMainMenu1.btnFabJob.PerformClick()
         Dialogs.Answer("Open", sFile)
@@ -70,6 +71,8 @@ Public Class FabJobDrillTests
         Dim bStop As Boolean
         Dim Depth As Single
         Dim AtDepth As New List(Of Single)
+        Dim w As MotionTests.Watcher
+        Dim PusherAtDepth As New List(Of Single)
         Try
             Dim Fab1 As ctlFab1JobSelect = CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect)
             Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
@@ -89,7 +92,7 @@ Public Class FabJobDrillTests
             Dim thd As New Threading.Thread(
                 Sub()
                     Do Until bStop
-                        If Math.Abs(YasReadPosition(mTZ) - Depth) < 0.001 Then AtDepth.Add(YasReadPosition(mTX))
+                        If Math.Abs(YasReadPosition(mTZ) - Depth) < 0.001 Then AtDepth.Add(YasReadPosition(mTX)) : PusherAtDepth.Add(YasReadPosition(mPusher))
                         Threading.Thread.Sleep(10)
                     Loop
                 End Sub) With {.IsBackground = True}
@@ -98,7 +101,7 @@ Public Class FabJobDrillTests
             ' saw and out eyes once the pusher feeds it.
             SetInput(EYE_IN, True)
             SetInput(MOTOR_ON, True)
-            Dim w As New MotionTests.Watcher
+            w = New MotionTests.Watcher
             w.OnFirstMotion = Sub()
                                   SetInput(EYE_SAW_IN, True)
                                   SetInput(EYE_OUT, True)
@@ -124,6 +127,15 @@ Public Class FabJobDrillTests
         Assert.Equal(1, dt.Rows.Count)
         Assert.True(CBool(dt.Rows(0)("IsComplete")))
         Assert.True(DateTime.Parse(CStr(dt.Rows(0)("StartTime"))) <= DateTime.Parse(CStr(dt.Rows(0)("EndTime"))))
+        ' The pusher stands at the hole's Pusher Position as it drills, and the saw rises at the trim
+        ' and at the cut's (with Multi Threading off SAW_OUT fires it). The default engine's pusher
+        ' reads the positions as they are, the single-thread engine's from the trim (row 0), where
+        ' it sets the pusher's home.
+        Dim Pos As DataTable = GetParamDataView("SELECT [Pusher Position] FROM FabLog WHERE JobName = @p0 AND Type IN ('TRIM', 'DRILL', 'CUT') ORDER BY [Pusher Position] DESC", sName).Table
+        Dim At As Func(Of Integer, Single) = Function(Row) If(MultiThreading, CSng(Pos.Rows(Row)(0)), CSng(Pos.Rows(0)(0)) - CSng(Pos.Rows(Row)(0)))
+        Assert.All(PusherAtDepth, Sub(P) Assert.InRange(P, At(1) - Tol(mPusher), At(1) + Tol(mPusher)))
+        Assert.Equal(2, w.SawCuts.Count)
+        Assert.InRange(w.SawCuts(1), At(2) - Tol(mPusher), At(2) + Tol(mPusher))
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
 End Class

@@ -329,6 +329,12 @@ INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 9, 'GREEN_LIGHT', 0)
 GO
+-- The saw out and in that the single-thread engine fires (Multi Threading off) are the one saw,
+-- output 1 as SAW_EXTEND, which the stand-in's saw switches follow (start.sh, the tests' fixture).
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 1, 'SAW_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 1, 'SAW_IN', 0)
+GO
 
 -- Outputs, model 10: adds the fab clamps and rollers, the head oilers and the plunger.
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 1, 'SAW_EXTEND', 0)
@@ -364,6 +370,11 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 16, 'YELLOW_LIGHT', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 17, 'GREEN_LIGHT', 0)
+GO
+-- The saw out and in, as on model 4.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 1, 'SAW_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 1, 'SAW_IN', 0)
 GO
 
 -- Outputs, model 13: as model 4.
