@@ -73,6 +73,8 @@ Public Class FabJobDrillTests
         Dim AtDepth As New List(Of Single)
         Dim w As MotionTests.Watcher
         Dim PusherAtDepth As New List(Of Single)
+        Dim SawOuts As New List(Of Single)
+        Dim bSawOut As Boolean
         Try
             Dim Fab1 As ctlFab1JobSelect = CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect)
             Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
@@ -93,6 +95,8 @@ Public Class FabJobDrillTests
                 Sub()
                     Do Until bStop
                         If Math.Abs(YasReadPosition(mTZ) - Depth) < 0.001 Then AtDepth.Add(YasReadPosition(mTX)) : PusherAtDepth.Add(YasReadPosition(mPusher))
+                        If Output_Array(SAW_OUT) And Not bSawOut Then SawOuts.Add(YasReadPosition(mPusher))
+                        bSawOut = Output_Array(SAW_OUT)
                         Threading.Thread.Sleep(10)
                     Loop
                 End Sub) With {.IsBackground = True}
@@ -127,15 +131,16 @@ Public Class FabJobDrillTests
         Assert.Equal(1, dt.Rows.Count)
         Assert.True(CBool(dt.Rows(0)("IsComplete")))
         Assert.True(DateTime.Parse(CStr(dt.Rows(0)("StartTime"))) <= DateTime.Parse(CStr(dt.Rows(0)("EndTime"))))
-        ' The pusher stands at the hole's Pusher Position as it drills, and the saw rises at the trim
-        ' and at the cut's (with Multi Threading off SAW_OUT fires it). The default engine's pusher
+        ' The pusher stands at the hole's Pusher Position as it drills, and the saw fires at the trim
+        ' and at the cut's (with Multi Threading off through SAW_OUT). The default engine's pusher
         ' reads the positions as they are, the single-thread engine's from the trim (row 0), where
         ' it sets the pusher's home.
         Dim Pos As DataTable = GetParamDataView("SELECT [Pusher Position] FROM FabLog WHERE JobName = @p0 AND Type IN ('TRIM', 'DRILL', 'CUT') ORDER BY [Pusher Position] DESC", sName).Table
         Dim At As Func(Of Integer, Single) = Function(Row) If(MultiThreading, CSng(Pos.Rows(Row)(0)), CSng(Pos.Rows(0)(0)) - CSng(Pos.Rows(Row)(0)))
         Assert.All(PusherAtDepth, Sub(P) Assert.InRange(P, At(1) - Tol(mPusher), At(1) + Tol(mPusher)))
-        Assert.Equal(2, w.SawCuts.Count)
-        Assert.InRange(w.SawCuts(1), At(2) - Tol(mPusher), At(2) + Tol(mPusher))
+        Dim Cuts As List(Of Single) = If(MultiThreading, w.SawCuts, SawOuts)
+        Assert.Equal(2, Cuts.Count)
+        Assert.InRange(Cuts(1), At(2) - Tol(mPusher), At(2) + Tol(mPusher))
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
 End Class

@@ -329,11 +329,11 @@ INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 9, 'GREEN_LIGHT', 0)
 GO
--- The saw out and in that the single-thread engine fires (Multi Threading off) are the one saw,
--- output 1 as SAW_EXTEND, which the stand-in's saw switches follow (start.sh, the tests' fixture).
-INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 1, 'SAW_OUT', 0)
+-- The saw out and in that the single-thread engine fires (Multi Threading off), as models 6 and 20
+-- have them; numbered on from the others, as IO TESTING lists the outputs by their order.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 10, 'SAW_OUT', 0)
 GO
-INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 1, 'SAW_IN', 0)
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (4, 11, 'SAW_IN', 0)
 GO
 
 -- Outputs, model 10: adds the fab clamps and rollers, the head oilers and the plunger.
@@ -372,9 +372,9 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 17, 'GREEN_LIGHT', 0)
 GO
 -- The saw out and in, as on model 4.
-INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 1, 'SAW_OUT', 0)
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 18, 'SAW_OUT', 0)
 GO
-INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 1, 'SAW_IN', 0)
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (10, 19, 'SAW_IN', 0)
 GO
 
 -- Outputs, model 13: as model 4.
