@@ -444,6 +444,8 @@ Catch_Error:
             Saw_Kerf = NullCheckSingle(dv_systemsettings.Item(iCount)("Saw_Kerf"))
             SawDia = NullCheckSingle(dv_systemsettings.Item(iCount)("SawDia"))
             SawRPM = NullCheckSingle(dv_systemsettings.Item(iCount)("SawRPM"))
+            ' The saw motor's speed check and jog take Saw_Hertz, set by System Settings as it saves.
+            Saw_Hertz = SawRPM / 60 * (117 / 395)
             STrim = NullCheckSingle(dv_systemsettings.Item(iCount)("TotalTrim"))
             LeadTrim = NullCheckSingle(dv_systemsettings.Item(iCount)("LeadTrim"))
             TrailTrim = NullCheckSingle(dv_systemsettings.Item(iCount)("TrailTrim"))

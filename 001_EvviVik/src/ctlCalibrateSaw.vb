@@ -41,11 +41,14 @@ ErrHandler:
     ''' <summary>
     ''' With the blade edge touching the table the blade centre is one radius past it, so the
     ''' tool index is the stroke position plus half the saw diameter. Saved with the defaults.
+    ''' A bevel, set square to the stock, takes 90 as its origin: the angle SMBevelAngleMove and
+    ''' GetBevelStrokePos turn about (its park at 180 lies a quarter turn on).
     ''' </summary>
     Private Sub btnSet_Click(sender As Object, e As EventArgs) Handles btnSet.Click
         On Error GoTo ErrHandler
         If mStroke = -1 Then Exit Sub
         ToolIndex(mStroke) = SMPosition(mStroke) + SawDia / 2
+        YasSetOrigin(mBevel, 90)
         Update_defaults()
         Call LoadScreen()
         Exit Sub

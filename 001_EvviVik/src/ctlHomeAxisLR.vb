@@ -2,14 +2,15 @@ Public Class ctlHomeAxisLR
 
     ''' <summary>
     ''' Motor number of each line of lstAxes, in the order HOME ALL homes them: each drill head
-    ''' plunge axis before its other axes, then the pusher and the saw.
+    ''' plunge axis before its other axes, then the pusher and the saw. The bevel angle is not
+    ''' homed (no home trigger reaches it): CALIBRATE SAW sets its origin.
     ''' </summary>
     Private Motors As New List(Of Integer)
 
     Private Sub ctlHomeAxisLR_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         BottomMenu = tlpBottomMenu
         Motors.Clear()
-        For Each m As Integer In New Integer() {mTZ, mTX, mTY, mBZ, mBX, mBY, mFX, mFZ, mFY, mBackX, mBackZ, mBackY, mPusher, mStroke, mMiter, mBevelStroke, mBevel}
+        For Each m As Integer In New Integer() {mTZ, mTX, mTY, mBZ, mBX, mBY, mFX, mFZ, mFY, mBackX, mBackZ, mBackY, mPusher, mStroke, mMiter, mBevelStroke}
             If m <> -1 And Not Motors.Contains(m) Then Motors.Add(m)
         Next
         Call ShowAxes()

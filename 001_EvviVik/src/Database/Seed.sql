@@ -1,5 +1,5 @@
 -- EvviVik database: the rows a machine starts with. Run after Schema.sql on an empty database.
--- Five models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
+-- Six models, chosen by MachineSettings.ini Type (= MachineNumber, the RV value):
 --   4  = RV.v600_2: no drills, pusher only, one controller.
 --   6  = RV.v900_2_5: the notcher with its inputs and outputs on the Moxa; pusher, one controller.
 --   10 = RV.v1100: drills (top, front, bottom heads), two controllers.
@@ -7,6 +7,8 @@
 --        start gives it drills (an unlisted model), so it has model 10's axes and two controllers.
 --   20 = RV.vNotcher: pusher, saw stroke, notch and saw outputs; the code runs it with drills, so
 --        it has model 10's drill heads and two controllers too.
+--   18 = RV.v1350: the miter saw (stroke, angle, saw motor) and the bevel saw (bevel stroke, angle and
+--        drive); one Sigma7 controller, no drills.
 -- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)). Axes routed to the second
 -- controller (topx, topy, frontz, fronty, bottomx, bottomy) take 3, 4, 6, 7, 9, 10, the axis
 -- numbers that controller maps to its slots 0..5; the other axes and the spindles go to the first
@@ -400,6 +402,75 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (6, 2, 'SAW_OUT', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (6, 3, 'SAW_IN', 0)
+GO
+
+-- Model 18 (RV.v1350): its own block. One Sigma7 controller: the motor numbers give each axis a
+-- slot of its own (3, 4 and 9 would share the slots of 0, 2 and 5).
+INSERT INTO SystemSettings (MachineNumber, Mfg_Name, Main_Passkey, NetAddress, Demo, Metric, Conveyor_Enabled, PulseOil, Optimize, Inventory_Control, Drop_Tracking, Drops_First, Enable_Reporting, Print_Tags, Canibalize, Canibal_Max_Len, Canibal_Min_Yield, BackupDim, Tolerance, Jigtool, Saw_Kerf, SawDia, SawRPM, TotalTrim, LeadTrim, TrailTrim, PlungerOffset, PreDrillOffset, PreSawOffset, Saw_to_Drill, Saw_to_Eye, SAFE_ZONE, Drill_Safe_Zone, Mid_Roller_Zone, FenceOffset, Saw_to_Eye_Out, MeasureStock, ZONEADJUST1, ZONEADJUST2, ZONEADJUST3, ZONEADJUST4, ZONEADJUST5, ZONEADJUST6, extencoder, AskedEULA, SendData, CheckForUpdate)
+VALUES (18, 'TEST', 0, '', 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 100, 0.9, 6, 0.005, 0, 0.125, 14, 3000, 1, 0.5, 0.5, 0, 0.5, 0.5, 0, 10, 12, 0, 0, 0, 10, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
+GO
+
+-- MotorSettings, model 18: the pusher; the miter saw's stroke, angle (parked at 90) and saw motor
+-- (jogged at Saw_Hertz); the bevel saw's stroke (tool index: the full stroke that GetBevelStrokePos
+-- counts back from), angle (0-360 degrees, 90 square) and drive (jogged at RPM / 60).
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 2, 'stroke', 0, 10, 0, 10, 50, 100, 30, 1, 5, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 5, 'angle', 45, 135, 0, 30, 50, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 8, 'saw_motor', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 11, 'bevelstroke', 0, 24, 0, 10, 50, 100, 30, 1, 20, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 12, 'bevelangle', 0, 360, 0, 30, 50, 100, 30, 5, 0, 1, 0.005, 0)
+GO
+INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
+VALUES (18, 13, 'beveldrive', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
+GO
+
+-- Inputs, model 18: as model 4's eyes and buttons; the saw motors report their speed.
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 1, 'CONTINUE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 2, 'ADVANCE', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 7, 'EYE_SAW_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 8, 'EYE_SAW_OUT', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 13, 'EYE_IN', 0)
+GO
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 14, 'EYE_OUT', 0)
+GO
+
+-- Outputs, model 18: the saw clamps and rollers, the miter and bevel blow-offs and oilers.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 1, 'CLAMP_SAW_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 2, 'CLAMP_SAW_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 3, 'ROLL_S_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 4, 'ROLL_S_OUT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 5, 'DUST', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 6, 'BLOW OFF MITER', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 7, 'BLOW OFF BEVEL', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 8, 'OIL_SAW', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 9, 'OIL_BEVEL', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 10, 'YELLOW_LIGHT', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (18, 11, 'GREEN_LIGHT', 0)
 GO
 
 -- MergeInfo: comma-separated .csv job files, the same columns as the built-in default

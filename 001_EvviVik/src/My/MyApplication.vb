@@ -58,6 +58,13 @@ Partial Friend Class MyApplication
                 modTPSGlobals.bHasDrills = False
                 modTPSGlobals.bIsSigma7 = False
                 modTPSGlobals.NOTCHER = True
+            ' The bevel axes are driven only through the Sigma7 controller (YasSetOrigin and the
+            ' bevel cases of the Yas* calls).
+            Case modTPSGlobals.RV.v1350
+                modTPSGlobals.bHasMiter = True
+                modTPSGlobals.bIs1400 = False
+                modTPSGlobals.bHasDrills = False
+                modTPSGlobals.bIsSigma7 = True
         End Select
 
         ' The computer name is upper-cased before matching, so the names compare without regard to

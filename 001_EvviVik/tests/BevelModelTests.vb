@@ -1,0 +1,140 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports EvviVik
+Imports EvviVik.modAlnoviaUtils
+Imports EvviVik.modScreens
+Imports EvviVik.modTPSGlobals
+Imports EvviVik.YASKAWA
+
+''' <summary>
+''' The bevel saw's machine, model 18 (RV.v1350), run in a child test process on the fixture's
+''' stand-ins (MachineFixture.RunAsModel): its axes are on the one controller at 127.0.0.1.
+''' </summary>
+<Collection("Machine")>
+Public Class BevelModelTests
+    Private ReadOnly Machine As MachineFixture
+
+    Public Sub New(ByVal Machine As MachineFixture)
+        Me.Machine = Machine
+    End Sub
+
+    <Fact>
+    Public Sub Bevel_model_calibrates_its_bevel_and_cuts_bevels()
+        Try
+            Machine.RunAsModel(18, GetType(BevelModel18Tests))
+        Finally
+            ShowScreen(ShowScreenTypes.MainMenu)
+        End Try
+    End Sub
+End Class
+
+''' <summary>
+''' Model 18 (Type=18), run by BevelModelTests in a child test process; in any other process it
+''' does nothing.
+''' </summary>
+Public Class BevelModel18Tests
+    Private Shared Main As frmMain
+    Private Shared bStarted As Boolean
+
+    ''' <summary>
+    ''' True in the child process, once the program has started as model 18, HOME ALL on the HOME
+    ''' AXIS screen it opens on has homed every axis listed, and SET on CALIBRATE SAW (MACHINE SETUP,
+    ''' CALIBRATION) has set the bevel's origin at 90, with no prompt on the way.
+    ''' </summary>
+    Private Shared Function Started() As Boolean
+        If Not MachineFixture.InModel(GetType(BevelModel18Tests)) Then Return False
+        Main = MachineFixture.MainWindow()
+        If bStarted Then
+            ShowScreen(ShowScreenTypes.MainMenu)
+            Return True
+        End If
+        bStarted = True
+        Assert.Equal(RV.v1350, RhinoVersion)
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Try
+            Dim Home As ctlHomeAxisLR = CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeAxisLR)
+            Home.btnHomeAll.PerformClick()
+            Assert.Equal({"PUSHER", "STROKE", "ANGLE", "BEVELSTROKE"}.Select(Function(s) s & " - HOMED"), Home.lstAxes.Items.Cast(Of String))
+
+            ShowScreen(ShowScreenTypes.MainMenu)
+            Main.ctlMainMenu1.btnMachineSetup.PerformClick()
+            CType(ScreenList(ShowScreenTypes.MachineSetupMenu), ctlMachineSetupMenu).btnCalibration.PerformClick()
+            CType(ScreenList(ShowScreenTypes.CalibrationMenu), ctlCalibrationMenu).btnCalibrateSaw.PerformClick()
+            CType(ScreenList(ShowScreenTypes.CalibrateSaw), ctlCalibrateSaw).btnSet.PerformClick()
+        Finally
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Seen)
+        Assert.True(home_complete(mBevel))
+        Assert.Equal(90.0F, YasReadPosition(mBevel), 2)
+        ShowScreen(ShowScreenTypes.MainMenu)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A cut list whose part has a BEVEL trail end (45) goes on from the cut list to the fab list.
+    ''' </summary>
+    <Fact>
+    Public Sub Bevel_cut_list_goes_on_to_the_fab_list()
+        If Not Started() Then Return
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), "BEVELJOB.DAT")
+        File.WriteAllText(sFile, "B1,TEST-100,WHITE,1,50,IN,JOB^FS1^FR1^^^HEAD^S1^2^^^0^0^45^^2^BEVEL,4471,C1,1" & vbCrLf)
+        Main.ctlMainMenu1.btnFabJob.PerformClick()
+        Dim Fab1 As ctlFab1JobSelect = CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect)
+        Dialogs.Answer("Open", sFile)
+        Fab1.btnMergeList.PerformClick()
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Try
+            Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+            fg1.Select(Enumerable.Range(1, fg1.Rows.Count - 1).Single(Function(r) CStr(fg1(r, "NAME")) = "BEVELJOB"), 1)
+            Fab1.btnSelectList.PerformClick()
+            Assert.Equal("BEVEL", CStr(GetParamDataView("SELECT TrailAngleType FROM CUTLIST WHERE OrderName = @p0", "BEVELJOB")(0)(0)))
+            CType(ScreenList(ShowScreenTypes.Fab2CutList), ctlFab2Cutlist).btnFabList.PerformClick()
+        Finally
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Seen)
+        Assert.Equal(ShowScreenTypes.Fab3SelectPart, CurScreen)
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+
+    ''' <summary>
+    ''' BEVEL CUT (MACHINE SETUP) at 45 on a part 2 high and at 30 on one 1.5 high: while the bevel
+    ''' stroke is at its deepest, the bevel stands at the angle, its drive turns at 3000 RPM (50 rev/s)
+    ''' and the stroke is where the stroke table puts it (3.2 short of the tool index at 2 high; the
+    ''' full tool index at 40 degrees or less); each cut ends with CUT COMPLETE.
+    ''' </summary>
+    <Fact>
+    Public Sub Bevel_cut_turns_the_bevel_runs_its_drive_and_strokes_to_the_height_s_position()
+        If Not Started() Then Return
+        Main.ctlMainMenu1.btnMachineSetup.PerformClick()
+        CType(ScreenList(ShowScreenTypes.MachineSetupMenu), ctlMachineSetupMenu).btnBevelCut.PerformClick()
+        Dim scr As ctlBevelCut = CType(ScreenList(ShowScreenTypes.BevelCut), ctlBevelCut)
+        For Each c As Single() In {New Single() {45, 2, ToolIndex(mBevelStroke) - 3.2F}, New Single() {30, 1.5, ToolIndex(mBevelStroke)}}
+            scr.txtAngle.Text = c(0).ToString
+            scr.txtHeight.Text = c(1).ToString
+            ' The stroke's deepest point, with the bevel's angle and its drive's speed there.
+            Dim Deepest As Single() = {0, 0, 0}
+            Dim bDone As Boolean = False
+            Dim thd As New Threading.Thread(
+                Sub()
+                    Do Until bDone
+                        Dim Stroke As Single = YasReadPosition(mBevelStroke)
+                        If Stroke > Deepest(2) Then Deepest = {YasReadPosition(mBevel), YasReadVelocity(mBevelDrive), Stroke}
+                        Threading.Thread.Sleep(20)
+                    Loop
+                End Sub) With {.IsBackground = True}
+            thd.Start()
+            scr.btnCut.PerformClick()
+            bDone = True
+            thd.Join()
+            Assert.Equal("CUT COMPLETE", scr.lblStatusBar.Text)
+            Assert.Equal(c(0), Deepest(0), 2)
+            Assert.Equal(50.0F, Deepest(1), 2)
+            Assert.Equal(c(2), Deepest(2), 2)
+        Next
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+End Class
