@@ -455,7 +455,7 @@ BadexitRunMiterSaw:
                 End If
                 SAW_MOTOR_IS_ON = True
 
-            Case RV.v100, RV.v1135, RV.v600, RV.v600_2, RV.v600_3, RV.v1100
+            Case RV.v100, RV.v1135, RV.v600, RV.v600_2, RV.v600_3, RV.v1100, RV.vNotcher
                 Call Read_Inputs()
                 SAW_MOTOR_IS_ON = Input_Array(MOTOR_ON)
             Case RV.zenritro1400, RV.zenritro1500

@@ -74,7 +74,7 @@ Public Class MotionTests
     ''' box (frmOPTMSG) with its negative button (NO, EXIT), any other box by closing it; with bStop
     ''' the operator then also presses the machine's stop button. Stop it with Dispose.
     ''' </summary>
-    Private Shared Function AnswerPrompts(ByVal Seen As List(Of String), Optional ByVal bStop As Boolean = False) As Windows.Forms.Timer
+    Friend Shared Function AnswerPrompts(ByVal Seen As List(Of String), Optional ByVal bStop As Boolean = False) As Windows.Forms.Timer
         Dim tmr As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler tmr.Tick,
             Sub()

@@ -41,6 +41,33 @@ End Class
 ''' does nothing.
 ''' </summary>
 Public Class NotcherModel20Tests
+    Private Shared bHomed As Boolean
+
+    ''' <summary>
+    ''' True in the child process, once the program has started as model 20 and HOME ALL on the HOME
+    ''' AXIS screen it opens on has homed the drill heads, the pusher and the saw stroke, with no
+    ''' error shown from the start on.
+    ''' </summary>
+    Private Shared Function Started() As Boolean
+        If bHomed Then Return True
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Try
+            If Not MachineFixture.InModel(GetType(NotcherModel20Tests)) Then Return False
+            bHomed = True
+            Assert.Equal(RV.vNotcher, RhinoVersion)
+            MachineFixture.MainWindow()
+            Assert.Equal(ShowScreenTypes.HomeAxis, CurScreen)
+            Dim Home As ctlHomeMultiThreading = CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading)
+            Home.btnHomeAll.PerformClick()
+            Assert.Equal({"TOPZ", "TOPX", "TOPY", "BOTTOMZ", "BOTTOMX", "BOTTOMY", "FRONTX", "FRONTZ", "FRONTY", "PUSHER", "STROKE"}.Select(Function(s) s & " - HOMED"), Home.lstAxes.Items.Cast(Of String))
+        Finally
+            tmr.Dispose()
+        End Try
+        Assert.Empty(Seen)
+        Return True
+    End Function
+
     ''' <summary>
     ''' The start shows HOME AXIS, where HOME ALL homes the drill heads, the pusher and the saw
     ''' stroke; MANUAL CUTTING then opens from the main menu and BACK leaves it. No error is shown
@@ -51,13 +78,8 @@ Public Class NotcherModel20Tests
         Dim Seen As New List(Of String)
         Dim tmr As Timer = Dialogs.Prompts(Seen)
         Try
-            If Not MachineFixture.InModel(GetType(NotcherModel20Tests)) Then Return
-            Assert.Equal(RV.vNotcher, RhinoVersion)
+            If Not Started() Then Return
             Dim Main As frmMain = MachineFixture.MainWindow()
-            Assert.Equal(ShowScreenTypes.HomeAxis, CurScreen)
-            Dim Home As ctlHomeMultiThreading = CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading)
-            Home.btnHomeAll.PerformClick()
-            Assert.Equal({"TOPZ", "TOPX", "TOPY", "BOTTOMZ", "BOTTOMX", "BOTTOMY", "FRONTX", "FRONTZ", "FRONTY", "PUSHER", "STROKE"}.Select(Function(s) s & " - HOMED"), Home.lstAxes.Items.Cast(Of String))
 
             ShowScreen(ShowScreenTypes.MainMenu)
             Main.ctlMainMenu1.btnManualCutting.PerformClick()
@@ -68,6 +90,47 @@ Public Class NotcherModel20Tests
             tmr.Dispose()
         End Try
         Assert.Empty(Seen)
+    End Sub
+
+    ''' <summary>
+    ''' MANUAL CUTTING of 2 × 20 from a 120 stick, the saw motor switched on: the stick loads to the
+    ''' out eye, and the saw trims the lead end and cuts each part, 20 plus one kerf apart (the
+    ''' saw's down switch follows SAW_EXTEND); nothing is asked (a prompt is refused and the machine
+    ''' stopped, as MotionTests does).
+    ''' </summary>
+    <Fact>
+    Public Sub Manual_cut_trims_and_cuts_both_parts()
+        If Not Started() Then Return
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = MotionTests.AnswerPrompts(Seen, True)
+        Try
+            ShowScreen(ShowScreenTypes.MainMenu)
+            MachineFixture.MainWindow().ctlMainMenu1.btnManualCutting.PerformClick()
+            Dim scr As ctlManualCutting = CType(ScreenList(ShowScreenTypes.Manual), ctlManualCutting)
+            Dialogs.KeyIn("20")
+            scr.btnCutLen.PerformClick()
+            scr.txtStkLen.Text = "120"
+            scr.txtRepeat.Text = "2"
+            For Each i As Integer In {EYE_IN, EYE_FAB_IN, EYE_SAW_IN, MOTOR_ON}
+                MachineFixture.SetModelInput("127.0.0.1", i, True)
+            Next
+            ' The pusher's first motion feeds the stick to the out eye.
+            Dim w As New MotionTests.Watcher With {.OnFirstMotion = Sub() MachineFixture.SetModelInput("127.0.0.1", EYE_OUT, True)}
+            Try
+                scr.btnStart.PerformClick()
+            Finally
+                w.Finish()
+                For Each i As Integer In {EYE_IN, EYE_FAB_IN, EYE_OUT, EYE_SAW_IN, MOTOR_ON}
+                    MachineFixture.SetModelInput("127.0.0.1", i, Nothing)
+                Next
+            End Try
+            Assert.Empty(Seen)
+            Assert.Equal("CUTS COMPLETE -- EMPTY MACHINE", scr.lblStatusBar.Text)
+            Assert.Equal(3, w.SawCuts.Count)
+            Assert.All({w.SawCuts(0) - w.SawCuts(1), w.SawCuts(1) - w.SawCuts(2)}, Sub(d) Assert.Equal(CSng(20 + Saw_Kerf), d, 2))
+        Finally
+            tmr.Dispose()
+        End Try
     End Sub
 End Class
 

@@ -386,12 +386,15 @@ GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (13, 9, 'GREEN_LIGHT', 0)
 GO
 
--- Outputs, model 20: the notch and the saw in and out.
-INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 1, 'NOTCH', 0)
+-- Outputs, model 20: SAW_EXTEND, which RunUpcutSaw switches to cut, on output 1 as on models 4 and 10
+-- (the saw's switches, inputs 9 to 12, follow it); the saw in and out; the notch.
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 1, 'SAW_EXTEND', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 2, 'SAW_OUT', 0)
 GO
 INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 3, 'SAW_IN', 0)
+GO
+INSERT INTO Outputs (MachineNumber, OutputNumber, OutputName, State) VALUES (20, 4, 'NOTCH', 0)
 GO
 
 -- Outputs, model 6, on the Moxa: the notch and the saw in and out.
