@@ -63,10 +63,11 @@ SkipLoad:
         If dvManualPattern IsNot Nothing Then dvManualPattern.Dispose() : dvManualPattern = Nothing
         dvManualPattern = CreateDataView("CutListID, Length, LeadAngle, TrailAngle, LeadAngleType, TrailAngleType", "I,D,D,D,S,S")
         ' One pattern row is added per repeat. Val gives 0 for blank or non-numeric text, so no
-        ' rows are added then.
+        ' rows are added then. The IDs are negative, so CalculateFabRun finds no cut list's FabData
+        ' for these parts.
         For x As Integer = 1 To Val(txtRepeat.Text)
             Dim drv As DataRowView = dvManualPattern.AddNew
-            drv.Item("CutlistID") = x
+            drv.Item("CutlistID") = -x
             drv.Item("Length") = Val(txtCutLength.Text)
             drv.Item("LeadAngle") = Val(txtLAngle.Text)
             drv.Item("TrailAngle") = Val(txtTAngle.Text)
