@@ -13,8 +13,8 @@ Partial Module modFabFunctions
 
 
         dvReturn = CreateDataView("FabID,Pusher Position,Type,Location,Angle,XPosition,YPosition,ZPosition,YShift,Height,Width," &
-                                  "C-Diameter,DrillDepth,StickEnd,FabCode,IsComplete,HasCollision,StartTime,EndTime,T-Diameter,CutlistID,Remarks",
-                                  "I,D,S,S,S,D,D,D,D,D,D,D,D,S,S,B,B,S,S,D,I,T")
+                                  "C-Diameter,DrillDepth,StickEnd,FabCode,IsComplete,HasCollision,StartTime,EndTime,T-Diameter,CutlistID,Remarks,PatternData",
+                                  "I,D,S,S,S,D,D,D,D,D,D,D,D,S,S,B,B,S,S,D,I,T,T")
 
         'Load Stick
         dr = dvReturn.AddNew()
@@ -86,6 +86,7 @@ Partial Module modFabFunctions
                 dr("C-Diameter") = NullCheckNum(Faberdata(SearchSuccess)("Diameter"), 3)
                 dr("DrillDepth") = NullCheckNum(Faberdata(SearchSuccess)("Depth"), 3)
                 dr("FabCode") = Faberdata(SearchSuccess)("FabCode")
+                dr("PatternData") = NullCheckStr(Faberdata(SearchSuccess)("PatternData"))
 
                 ' Zero sizes fall back to the tool diameter of that face, and T-Diameter is set
                 ' only for these four faces.

@@ -312,16 +312,19 @@ FlagError:
     End Sub
 
     ''' <summary>
-    ''' Drills each DRILL row of the face that is not yet IsComplete as the drill calibration
-    ''' drills its holes: the head goes along to its Y tool index plus the row's YShift and across
-    ''' to its tool index plus XPosition (ZPosition on FRONT and BACK); once SmarterFab_Engine2's
-    ''' pusher thread (FabThreads(0)) has brought the part in position, the spindle axis comes to
-    ''' the part surface less PreDrillOffset, drills DrillDepth past the surface at the tool's feed
-    ''' and parks 0.125 inside its minimum. The surface is the spindle axis's tool index less the
-    ''' tool length and the chuck, less ZPosition (TOP) or XPosition (FRONT), plus ZPosition
-    ''' (BOTTOM) or XPosition (BACK). Each row gets its StartTime, and once drilled its EndTime
-    ''' and IsComplete, in the fab list (UpdateFabLog). A stop, cancel or halt leaves at once
-    ''' with the rest open, for the engine to stop or run them again.
+    ''' Machines each row of the face that is not yet IsComplete as the drill calibration drills
+    ''' its holes: the head goes along to its Y tool index plus the row's YShift and across to its
+    ''' tool index plus XPosition (ZPosition on FRONT and BACK); once SmarterFab_Engine2's pusher
+    ''' thread (FabThreads(0)) has brought the part in position, the spindle axis comes to the part
+    ''' surface less PreDrillOffset, goes DrillDepth past the surface at the tool's feed (a CTSK
+    ''' to the countersink's depth from the tool's StepLen and CSAngle, as GetExtremePoints takes
+    ''' it), routs a CIRCLE, SLOT or RECTANGLE with the tool's StepFeed round that centre, or runs
+    ''' a PATTERN's path from there (RunPattern), and parks 0.125 inside its minimum. DRILL and
+    ''' STEP rows only plunge. The surface is the spindle axis's tool index less the tool length
+    ''' and the chuck, less ZPosition (TOP) or XPosition (FRONT), plus ZPosition (BOTTOM) or
+    ''' XPosition (BACK). Each row gets its StartTime, and once machined its EndTime and
+    ''' IsComplete, in the fab list (UpdateFabLog). A stop, cancel or halt leaves at once with the
+    ''' rest open, for the engine to stop or run them again.
     ''' </summary>
     Private Sub RunFaceFabs(ByVal dvFabs As DataView, ByVal Location As String)
         Dim ToolNo As Integer = HeadToolIndex(Location)
@@ -329,7 +332,7 @@ FlagError:
         Dim sAcross As String = "XPosition"
         Dim sSurface As String = "ZPosition"
         Dim Sign As Integer = -1
-        Dim Surface As Single
+        Dim Surface, Depth, Across, Along, Radius, HalfHeight, HalfWidth As Single
 
         On Error GoTo Error_Handler
         Select Case Location
@@ -340,15 +343,39 @@ FlagError:
         End Select
 
         For i As Integer = 0 To dvFabs.Count - 1
-            If dvFabs(i)("IsComplete") = True Or dvFabs(i)("Type") <> "DRILL" Then Continue For
+            If dvFabs(i)("IsComplete") = True Then Continue For
             UpdateFabLog(dvFabs(i)("FabID"), Now.ToString("MM/dd/yyyy HH:mm:ss"))
             Surface = ToolIndex(mSpindle) - tool(ToolNo).DrillLen - chuck(ToolNo).Dim2 + Sign * dvFabs(i)(sSurface)
-            SMDualMove(mAlong, ToolIndex(mAlong) + dvFabs(i)("YShift"), mAcross, ToolIndex(mAcross) + dvFabs(i)(sAcross))
+            Depth = dvFabs(i)("DrillDepth")
+            If dvFabs(i)("Type") = "CTSK" Then Depth = tool(ToolNo).StepLen + ((Depth - tool(ToolNo).DrillDia) / 2) / Math.Tan((tool(ToolNo).CSAngle / 2) * (Math.PI / 180))
+            Along = ToolIndex(mAlong) + dvFabs(i)("YShift")
+            Across = ToolIndex(mAcross) + dvFabs(i)(sAcross)
+            SMDualMove(mAlong, Along, mAcross, Across)
             If CurctlFab6FabJob.FabThreads.Count > 0 Then CurctlFab6FabJob.FabThreads(0).Join()
             If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
             SMMove(Surface - PreDrillOffset, mSpindle)
             If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
-            SMDrillMove(mSpindle, Surface + dvFabs(i)("DrillDepth"), tool(ToolNo).DrillFeed, tool(ToolNo).DrillRPM)
+            If dvFabs(i)("Type") = "PATTERN" Then
+                RunPattern(dvFabs(i), Surface - PreDrillOffset, Surface + Depth, Across, Along, 1, 0)
+            Else
+                SMDrillMove(mSpindle, Surface + Depth, tool(ToolNo).DrillFeed, tool(ToolNo).DrillRPM)
+            End If
+            If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
+            Select Case dvFabs(i)("Type")
+                Case "CIRCLE"
+                    ' RoutCircle starts on the circle at 90 degrees, along the co-axis.
+                    Radius = (dvFabs(i)("C-Diameter") - dvFabs(i)("T-Diameter")) / 2
+                    SMDrillMove(mAlong, Along + Radius, tool(ToolNo).StepFeed, tool(ToolNo).DrillRPM)
+                    RoutCircle(mAcross, Radius, tool(ToolNo).StepFeed)
+                Case "SLOT"
+                    ' One pass to each end of the tool-centre slot, Height across and Width along.
+                    HalfHeight = (dvFabs(i)("Height") - dvFabs(i)("T-Diameter")) / 2
+                    HalfWidth = (dvFabs(i)("Width") - dvFabs(i)("T-Diameter")) / 2
+                    RoutSlot(mAcross, Across - HalfHeight, tool(ToolNo).StepFeed, tool(ToolNo).DrillRPM, -1, mAlong, Along - HalfWidth, tool(ToolNo).StepFeed, tool(ToolNo).DrillRPM)
+                    RoutSlot(mAcross, Across + HalfHeight, tool(ToolNo).StepFeed, tool(ToolNo).DrillRPM, -1, mAlong, Along + HalfWidth, tool(ToolNo).StepFeed, tool(ToolNo).DrillRPM)
+                Case "RECTANGLE"
+                    RoutRectangleCenter(Location, dvFabs(i)("Width") - dvFabs(i)("T-Diameter"), dvFabs(i)("Height") - dvFabs(i)("T-Diameter"), tool(ToolNo).StepFeed, tool(ToolNo).DrillRPM, True)
+            End Select
             If Stop_Button(0) Or FabCancel Or SystemHalt Then Exit Sub
             SMMove(MinDim(mSpindle) + 0.125, mSpindle)
             UpdateFabLog(dvFabs(i)("FabID"), "", Now.ToString("MM/dd/yyyy HH:mm:ss"))

@@ -23,9 +23,8 @@ Public Class FabDrillTests
 End Class
 
 ''' <summary>
-''' START on the fab job of an order of one part of length 60 with one TOP hole (X 0.75, depth 0.5,
-''' a 0.250 drill; Y 48 from the part's lead end, which the drills reach after the trim),
-''' walked to as the operator walks it: FAB JOB, SELECT LIST, FAB LIST, the part, the tools, the
+''' START on the fab job of an order of one part of length 60 with one fab (a TOP hole, a TOP
+''' circle), walked to as the operator walks it: FAB JOB, SELECT LIST, FAB LIST, the part, the tools, the
 ''' pull list. Run in any other process than the one FabDrillTests starts, it does nothing.
 ''' </summary>
 Public Class FabJobDrillTests
@@ -36,31 +35,15 @@ Public Class FabJobDrillTests
     End Sub
 
     ''' <summary>
-    ''' The top head comes across to the hole and drills it 0.5 past the part's surface, which lies
-    ''' as the drill calibration finds it, from the head's tool index less the tool and the chuck;
-    ''' the DRILL row lands in FabLog done, with its times; the part is cut and the job ends with
-    ''' JOB COMPLETED. With Multi Threading on (SYSTEM SETTINGS) the face runs on its own thread,
-    ''' with it off the single-thread engine runs it, which feeds the stick from the trim, where it
-    ''' sets the pusher's home, to the hole's Pusher Position, and fires the saw at each cut.
+    ''' Imports a job of one part of length 60 with the one fab record Fab (its fields split by
+    ''' Chr(250), as tests/data/JOB.DAT writes it) as the order Name, and presses START on its fab
+    ''' job with the stick at the in eye and the saw motor on, calling Sample every 10 ms until the
+    ''' job ends; the prompts it met are returned and the pusher's watcher is handed back in w.
     ''' </summary>
-    <Theory>
-    <InlineData(True)>
-    <InlineData(False)>
-    Public Sub Start_drills_the_hole_logs_it_done_and_completes_the_job(ByVal MultiThreading As Boolean)
-        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
-        Dim sName As String = If(MultiThreading, "DRILLMT", "DRILLST")
+    Private Shared Function RunJob(ByVal Name As String, ByVal Fab As String, ByVal Sample As Action, ByRef w As MotionTests.Watcher) As List(Of String)
         Dim Main As frmMain = MachineFixture.MainWindow()
-
-        ShowScreen(ShowScreenTypes.SystemSettings)
-        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).tsMultithreading.Checked = MultiThreading
-        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).btnUpdate.PerformClick()
-        ShowScreen(ShowScreenTypes.HomeAxis)
-        CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading).btnHomeAll.PerformClick()
-
-        ' The job file as tests/data/JOB.DAT writes it: the hole's fields split by Chr(250), its
-        ' record ended by Chr(255).
-        Dim sFile As String = Path.Combine(Path.GetTempPath(), sName & ".DAT")
-        File.WriteAllText(sFile, "P300-1,TEST-200,WHITE,1,60,IN,JOB^FS1^FR1^^^SILL^S1^0^0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILLÿ^^0^0^0^^0^,4473,C1,1" & vbCrLf, Text.Encoding.GetEncoding(28591))
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), Name & ".DAT")
+        File.WriteAllText(sFile, "P300-1,TEST-200,WHITE,1,60,IN,JOB^FS1^FR1^^^SILL^S1^0^" & Fab & "ÿ^^0^0^0^^0^,4473,C1,1" & vbCrLf, Text.Encoding.GetEncoding(28591))
         ShowScreen(ShowScreenTypes.MainMenu)
         Main.ctlMainMenu1.btnFabJob.PerformClick()
         Dialogs.Answer("Open", sFile)
@@ -69,16 +52,10 @@ Public Class FabJobDrillTests
         Dim Seen As New List(Of String)
         Dim tmr As Timer = Dialogs.Prompts(Seen)
         Dim bStop As Boolean
-        Dim Depth As Single
-        Dim AtDepth As New List(Of Single)
-        Dim w As MotionTests.Watcher
-        Dim PusherAtDepth As New List(Of Single)
-        Dim SawOuts As New List(Of Single)
-        Dim bSawOut As Boolean
         Try
             Dim Fab1 As ctlFab1JobSelect = CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect)
             Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
-            fg1.Select(Enumerable.Range(1, fg1.Rows.Count - 1).Single(Function(r) CStr(fg1(r, "NAME")) = sName), 1)
+            fg1.Select(Enumerable.Range(1, fg1.Rows.Count - 1).Single(Function(r) CStr(fg1(r, "NAME")) = Name), 1)
             Fab1.btnSelectList.PerformClick()
             CType(ScreenList(ShowScreenTypes.Fab2CutList), ctlFab2Cutlist).btnFabList.PerformClick()
             Dim Fab3 As ctlFab3SelectPart = CType(ScreenList(ShowScreenTypes.Fab3SelectPart), ctlFab3SelectPart)
@@ -86,17 +63,10 @@ Public Class FabJobDrillTests
             Fab3.btnSelect.PerformClick()
             CType(ScreenList(ShowScreenTypes.Fab4LoadTools), ctlFab4LoadToolsNew).btnNext.PerformClick()
             CType(ScreenList(ShowScreenTypes.Fab5PullList), ctlFab5PullList).btnNext.PerformClick()
-            Dim Fab6 As ctlFab6FabJob = CType(ScreenList(ShowScreenTypes.Fab6FabJob), ctlFab6FabJob)
-            ' The hole's depth: the surface (Z 0) under the top spindle's tool index, less the
-            ' tool length and the chuck, and 0.5 past it.
-            Depth = ToolIndex(mTZ) - tool(1).DrillLen - chuck(1).Dim2 + 0.5F
-            ' The top head's X whenever its spindle axis stands at that depth.
             Dim thd As New Threading.Thread(
                 Sub()
                     Do Until bStop
-                        If Math.Abs(YasReadPosition(mTZ) - Depth) < 0.001 Then AtDepth.Add(YasReadPosition(mTX)) : PusherAtDepth.Add(YasReadPosition(mPusher))
-                        If Output_Array(SAW_OUT) And Not bSawOut Then SawOuts.Add(YasReadPosition(mPusher))
-                        bSawOut = Output_Array(SAW_OUT)
+                        Sample()
                         Threading.Thread.Sleep(10)
                     Loop
                 End Sub) With {.IsBackground = True}
@@ -111,7 +81,7 @@ Public Class FabJobDrillTests
                                   SetInput(EYE_OUT, True)
                               End Sub
             Try
-                Fab6.btnStart.PerformClick()
+                CType(ScreenList(ShowScreenTypes.Fab6FabJob), ctlFab6FabJob).btnStart.PerformClick()
             Finally
                 w.Finish()
                 bStop = True
@@ -123,6 +93,53 @@ Public Class FabJobDrillTests
                 SetInput(i, Nothing)
             Next
         End Try
+        ShowScreen(ShowScreenTypes.MainMenu)
+        Return Seen
+    End Function
+
+    ''' <summary>Sets Multi Threading in SYSTEM SETTINGS and homes every axis.</summary>
+    Private Shared Sub SetUp(ByVal MultiThreading As Boolean)
+        ShowScreen(ShowScreenTypes.SystemSettings)
+        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).tsMultithreading.Checked = MultiThreading
+        CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings).btnUpdate.PerformClick()
+        ShowScreen(ShowScreenTypes.HomeAxis)
+        CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading).btnHomeAll.PerformClick()
+    End Sub
+
+    ''' <summary>The top spindle axis stands 0.5 past the part's surface (Z 0), which lies under its
+    ''' tool index less the tool length and the chuck, as the drill calibration finds it.</summary>
+    Private Shared Function TopAtDepth() As Boolean
+        Return Math.Abs(YasReadPosition(mTZ) - (ToolIndex(mTZ) - tool(1).DrillLen - chuck(1).Dim2 + 0.5F)) < 0.001
+    End Function
+
+    ''' <summary>
+    ''' The top head comes across to the hole (X 0.75, depth 0.5, a 0.250 drill; Y 48 from the
+    ''' part's lead end, which the drills reach after the trim) and drills it 0.5 past the part's
+    ''' surface; the DRILL row lands in FabLog done, with its times; the part is cut and the job
+    ''' ends with JOB COMPLETED. With Multi Threading on (SYSTEM SETTINGS) the face runs on its own
+    ''' thread, with it off the single-thread engine runs it, which feeds the stick from the trim,
+    ''' where it sets the pusher's home, to the hole's Pusher Position, and fires the saw at each
+    ''' cut.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub Start_drills_the_hole_logs_it_done_and_completes_the_job(ByVal MultiThreading As Boolean)
+        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
+        Dim sName As String = If(MultiThreading, "DRILLMT", "DRILLST")
+        SetUp(MultiThreading)
+        ' The top head's X and the pusher whenever the spindle stands at the hole's depth.
+        Dim AtDepth As New List(Of Single)
+        Dim w As MotionTests.Watcher = Nothing
+        Dim PusherAtDepth As New List(Of Single)
+        Dim SawOuts As New List(Of Single)
+        Dim bSawOut As Boolean
+        Dim Seen As List(Of String) = RunJob(sName, "0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILL",
+            Sub()
+                If TopAtDepth() Then AtDepth.Add(YasReadPosition(mTX)) : PusherAtDepth.Add(YasReadPosition(mPusher))
+                If Output_Array(SAW_OUT) And Not bSawOut Then SawOuts.Add(YasReadPosition(mPusher))
+                bSawOut = Output_Array(SAW_OUT)
+            End Sub, w)
 
         Assert.Equal({"JOB COMPLETED."}, Seen)
         Assert.NotEmpty(AtDepth)
@@ -141,6 +158,33 @@ Public Class FabJobDrillTests
         Dim Cuts As List(Of Single) = If(MultiThreading, w.SawCuts, SawOuts)
         Assert.Equal(2, Cuts.Count)
         Assert.InRange(Cuts(1), At(2) - Tol(mPusher), At(2) + Tol(mPusher))
-        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+
+    ''' <summary>
+    ''' A TOP CIRCLE (import field CL; centre X 0.75, Y 48, diameter 0.75, depth 0.5, the 0.250
+    ''' drill) with the default engine: the head comes to the circle's centre, plunges 0.5 past the
+    ''' surface and routs the tool-centre circle (radius 0.25) round it on the controller's path,
+    ''' so that at depth its X reaches both sides; the row lands in FabLog done and the job ends
+    ''' with JOB COMPLETED.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_routs_a_top_circle_round_its_centre()
+        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
+        SetUp(True)
+        Dim AtDepth As New List(Of Drawing.PointF)
+        Dim Seen As List(Of String) = RunJob("CIRCLE", "0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úCLú0ü0ü0ü0ü0.75üúCIRCLE",
+            Sub()
+                If TopAtDepth() Then AtDepth.Add(New Drawing.PointF(YasReadPosition(mTX), YasReadPosition(mTY)))
+            End Sub, Nothing)
+
+        Assert.Equal({"JOB COMPLETED."}, Seen)
+        Dim X As Single = ToolIndex(mTX) + 0.75F
+        Assert.Contains(AtDepth, Function(P) Math.Abs(P.X - X) < Tol(mTX))
+        Assert.Contains(AtDepth, Function(P) Math.Abs(P.X - (X + 0.25F)) < 0.05)
+        Assert.Contains(AtDepth, Function(P) Math.Abs(P.X - (X - 0.25F)) < 0.05)
+        Assert.All(AtDepth, Sub(P) Assert.InRange(P.X, X - 0.25F - Tol(mTX), X + 0.25F + Tol(mTX)))
+        Dim dt As DataTable = GetParamDataView("SELECT IsComplete FROM FabLog WHERE JobName = 'CIRCLE' AND Type = 'CIRCLE'").Table
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.True(CBool(dt.Rows(0)("IsComplete")))
     End Sub
 End Class

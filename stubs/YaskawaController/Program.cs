@@ -19,8 +19,8 @@
 //    bit8 home complete); bit4 rising sets the origin; bit5 rising or bit0 falling stops.
 //    Bit0 (enable), bit12 (jog at +0x1C) and bit14 (torque at +0x16 for 0.5 s, then stalled)
 //    are levels echoed in status. Bits 8/9/10/11 clear, add to and run the path queue (bit13
-//    path busy, then bit10 complete); bit15 answers with status bit11; bit24 latches the aux
-//    encoder origin (+0x10).
+//    path busy, then bit10 complete; slot s and s + 1 follow the path's lines and arcs); bit15
+//    answers with status bit11; bit24 latches the aux encoder origin (+0x10).
 //  * Input registers: slot +0 status, +2 error code (0), +12 position, +14 torque (0), +16
 //    velocity, +18 following error (0), +20 aux encoder (position + aux origin offset).
 //    Register 120 is the onboard version (--version, default 123).
@@ -240,6 +240,7 @@ namespace YaskawaController
         public double Started, Duration, LastTick;
         public float From, To;
         public List<float[]> Queue = new List<float[]>();
+        public List<double[]> Path = new List<double[]>();
 
         public int Base { get { return 0x40 + 0x40 * this.Index; } }
 
@@ -590,6 +591,7 @@ namespace YaskawaController
                 slot.PathBusy = true;
                 slot.PathComplete = false;
                 Note(slot, "running a path of " + slot.Queue.Count + " segments");
+                this.PlanPath(slot);
             }
             if (Rose(before, control, 12))
             {
@@ -630,6 +632,42 @@ namespace YaskawaController
             slot.MoveComplete = false;
             slot.Velocity = (target < slot.Position ? -1 : 1) * Math.Max(speed, 0.05f);
             Note(slot, kind + " move " + slot.From.ToString(CultureInfo.InvariantCulture) + " -> " + target.ToString(CultureInfo.InvariantCulture));
+        }
+
+        /// <summary>
+        /// Lays out the queued path as points that slot s (the path's X) and slot s + 1 (its Y)
+        /// pass through. A line [x, y] goes to the path's start plus (x, y); an arc [radius, start
+        /// angle, sweep] starts where the head is, at the start angle on its circle, and turns by
+        /// the sweep (degrees, negative clockwise), in steps of at most 10 degrees. Each segment's
+        /// end is logged.
+        /// </summary>
+        private void PlanPath(Slot slot)
+        {
+            double x0 = slot.Position, y0 = slot.Index + 1 < Slots ? this.slots[slot.Index + 1].Position : 0;
+            double x = x0, y = y0;
+            slot.Path = new List<double[]> { new[] { x, y } };
+            foreach (float[] segment in slot.Queue)
+            {
+                if (segment.Length == 2)
+                {
+                    x = x0 + segment[0];
+                    y = y0 + segment[1];
+                    slot.Path.Add(new[] { x, y });
+                }
+                else
+                {
+                    double start = segment[1] * Math.PI / 180, sweep = segment[2] * Math.PI / 180;
+                    double cx = x - segment[0] * Math.Cos(start), cy = y - segment[0] * Math.Sin(start);
+                    int steps = Math.Max(1, (int) Math.Ceiling(Math.Abs(segment[2]) / 10));
+                    for (int k = 1; k <= steps; k++)
+                    {
+                        x = cx + segment[0] * Math.Cos(start + sweep * k / steps);
+                        y = cy + segment[0] * Math.Sin(start + sweep * k / steps);
+                        slot.Path.Add(new[] { x, y });
+                    }
+                }
+                Note(slot, "path " + (segment.Length == 2 ? "line" : "arc") + " to " + x.ToString("0.###", CultureInfo.InvariantCulture) + ", " + y.ToString("0.###", CultureInfo.InvariantCulture));
+            }
         }
 
         private void Stop(Slot slot)
@@ -694,11 +732,14 @@ namespace YaskawaController
                             }
                             break;
                         case Slot.Motion.Path:
+                            double along = Math.Min(t / slot.Duration, 1) * (slot.Path.Count - 1);
+                            int point = Math.Min((int) along, slot.Path.Count - 1), next = Math.Min(point + 1, slot.Path.Count - 1);
+                            slot.Position = (float) (slot.Path[point][0] + (slot.Path[next][0] - slot.Path[point][0]) * (along - point));
+                            if (slot.Index + 1 < Slots) this.slots[slot.Index + 1].Position = (float) (slot.Path[point][1] + (slot.Path[next][1] - slot.Path[point][1]) * (along - point));
                             if (t >= slot.Duration)
                             {
                                 this.Stop(slot);
-                                // The co-axis of the path is not known here, so every slot reports
-                                // the interpolated move complete.
+                                // Every slot reports the interpolated move complete.
                                 foreach (Slot other in this.slots) other.PathComplete = true;
                                 Note(slot, "path complete");
                             }

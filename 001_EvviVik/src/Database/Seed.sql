@@ -506,12 +506,13 @@ INSERT INTO Stock (PARTNAME, FINISH, LENGTH, QTY, RACKNAME, BINNO) VALUES ('TEST
 GO
 
 -- Tools for the drill heads. ChuckLibrary2 holds the two chucks the program names; it adds
--- IsDefault itself and picks the default chuck.
+-- IsDefault itself and picks the default chuck. StepFeed is the feed the heads rout at, CSAngle
+-- the angle a countersink (CTSK) is cut with.
 INSERT INTO DrillLib (DrillName, DrillLen, DrillDia, DrillFeed, DrillRPM, StepLength, StepDia, StepFeed, StepRPM, CSAngle, CSOffset, Image, Collet, OILPPM)
-VALUES ('DRILL-0.250', 3, 0.25, 10, 12000, 0, 0, 0, 0, 0, 0, '', 'ER20', 0)
+VALUES ('DRILL-0.250', 3, 0.25, 10, 12000, 0, 0, 0.5, 0, 90, 0, '', 'ER20', 0)
 GO
 INSERT INTO DrillLib (DrillName, DrillLen, DrillDia, DrillFeed, DrillRPM, StepLength, StepDia, StepFeed, StepRPM, CSAngle, CSOffset, Image, Collet, OILPPM)
-VALUES ('DRILL-0.375', 3.5, 0.375, 8, 10000, 0, 0, 0, 0, 0, 0, '', 'ER20', 0)
+VALUES ('DRILL-0.375', 3.5, 0.375, 8, 10000, 0, 0, 0.5, 0, 90, 0, '', 'ER20', 0)
 GO
 INSERT INTO ChuckLibrary2 (ChuckName, ChuckType, ColletSize, Dimension1, Dimension2, Dimension3) VALUES ('HSK4001', 'CIRCLE', 'ER20', 1.575, 2.5, 0)
 GO
