@@ -249,6 +249,20 @@ Catch_Error:
 
 #Region "LOAD DEFAULTS"
 
+    ''' <summary>The saw motor's frequency for RPM on this machine's version.</summary>
+    Public Function SawHertz(ByVal RPM As Single) As Double
+        Select Case RhinoVersion
+            Case RV.v100, RV.v130, RV.v140, RV.vRhinoPusher_1, RV.vRhinoStop_1
+                ' Converts RPM to revolutions per second, so 3000 RPM gives 50 Hz.
+                Return RPM / 60
+            Case Else
+                ' Other versions scale the shaft frequency by 117/395, so 3000 RPM gives 50 Hz
+                ' here but about 14.81 Hz there. Any version added to the list above skips this
+                ' scaling.
+                Return RPM / 60 * (117 / 395)
+        End Select
+    End Function
+
     ''' <summary>
     ''' Loads the global machine settings for RhinoVersion from SystemSettings, then the motor,
     ''' input and output tables. Columns missing from SystemSettings are added first with a fixed
@@ -444,8 +458,9 @@ Catch_Error:
             Saw_Kerf = NullCheckSingle(dv_systemsettings.Item(iCount)("Saw_Kerf"))
             SawDia = NullCheckSingle(dv_systemsettings.Item(iCount)("SawDia"))
             SawRPM = NullCheckSingle(dv_systemsettings.Item(iCount)("SawRPM"))
-            ' The saw motor's speed check and jog take Saw_Hertz, set by System Settings as it saves.
-            Saw_Hertz = SawRPM / 60 * (117 / 395)
+            ' The saw motor's speed check and jog take Saw_Hertz, which System Settings also sets
+            ' as it saves.
+            Saw_Hertz = SawHertz(SawRPM)
             STrim = NullCheckSingle(dv_systemsettings.Item(iCount)("TotalTrim"))
             LeadTrim = NullCheckSingle(dv_systemsettings.Item(iCount)("LeadTrim"))
             TrailTrim = NullCheckSingle(dv_systemsettings.Item(iCount)("TrailTrim"))

@@ -43,16 +43,7 @@ Partial Public Class ctlSystemSettings
         End If
         SawRPM = Val(txtSawRPM.Text)
 
-        Select Case RhinoVersion
-            Case RV.v100, RV.v130, RV.v140, RV.vRhinoPusher_1, RV.vRhinoStop_1
-                ' Converts RPM to revolutions per second, so 3000 RPM gives 50 Hz.
-                Saw_Hertz = SawRPM / 60
-            Case Else
-                ' Other versions scale the shaft frequency by 117/395, so 3000 RPM gives 50 Hz
-                ' here but about 14.81 Hz there. Any version added to the list above skips this
-                ' scaling.
-                Saw_Hertz = SawRPM / 60 * (117 / 395)
-        End Select
+        Saw_Hertz = SawHertz(SawRPM)
 
         ' Sigma7 drives get the new jog velocity on every version. Without Sigma7, v545, v145,
         ' v100, the four Pusher/Stop versions and a machine with no saw axis (SAW_MOTOR -1, and no
