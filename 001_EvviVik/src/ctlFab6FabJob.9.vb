@@ -265,7 +265,9 @@ RetryLoad:
                 mR("XPosition") = NullCheckNum(dv(Idx2)("XLocation"), 3)
                 mR("YPosition") = NullCheckNum(dv(Idx2)("YLocation"), 3)
                 mR("ZPosition") = NullCheckNum(dv(Idx2)("ZLocation"), 3)
-                mR("YShift") = Yshift
+                ' GetFabPositions places a routed row CenterOffset before its centre, so the head is
+                ' shifted on by that much to centre it.
+                mR("YShift") = Yshift + NullCheckNum(dvFabSeq.Item(FabIDX)("CenterOffset"), 0)
                 mR("CutlistID") = dvFabSeq.Item(FabIDX)("CutlistID")
                 If mR("Type") = "SLOT" Then
                     If Math.Abs(dv(Idx2)("Width") - dv(Idx2)("ToolDia")) < 0.002 Then

@@ -52,7 +52,9 @@ Partial Module modFabFunctions
                 dr("XPosition") = NullCheckNum(Faberdata(SearchSuccess)("XLocation"), 3)
                 dr("YPosition") = NullCheckNum(Faberdata(SearchSuccess)("YLocation"), 3)
                 dr("ZPosition") = NullCheckNum(Faberdata(SearchSuccess)("ZLocation"), 3)
-                dr("YShift") = Yshift
+                ' GetFabPositions places a routed row CenterOffset before its centre, so the head is
+                ' shifted on by that much to centre it.
+                dr("YShift") = Yshift + NullCheckNum(dvFabSeq(i)("CenterOffset"), 0)
                 dr("CutlistID") = dvFabSeq(i)("CutlistID")
 
                 If dr("Type") = "SLOT" Then

@@ -137,4 +137,66 @@ Public Class BevelModel18Tests
         Next
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
+
+    ''' <summary>
+    ''' MANUAL CUTTING of 2 × 20 square from a 100 stick, with the stick at the in eye and the saw's
+    ''' in eye: the load sees the stick and feeds it to the out eye without asking, and the miter
+    ''' saw's stroke trims the lead end and cuts each part (a prompt is refused and the machine
+    ''' stopped, as MotionTests does).
+    ''' </summary>
+    <Fact>
+    Public Sub Manual_cut_loads_the_stick_at_the_in_eye_and_cuts_both_parts()
+        If Not Started() Then Return
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = MotionTests.AnswerPrompts(Seen, True)
+        Dim Strokes As New List(Of Single)
+        Dim bDone As Boolean = False
+        Dim thd As New Threading.Thread(
+            Sub()
+                Do Until bDone
+                    Strokes.Add(YasReadPosition(mStroke))
+                    Threading.Thread.Sleep(20)
+                Loop
+            End Sub) With {.IsBackground = True}
+        Try
+            Main.ctlMainMenu1.btnManualCutting.PerformClick()
+            Dim scr As ctlManualCutting = CType(ScreenList(ShowScreenTypes.Manual), ctlManualCutting)
+            Dialogs.KeyIn("20")
+            scr.btnCutLen.PerformClick()
+            scr.txtStkLen.Text = "100"
+            scr.txtRepeat.Text = "2"
+            For Each i As Integer In {EYE_IN, EYE_SAW_IN}
+                MachineFixture.SetModelInput("127.0.0.1", i, True)
+            Next
+            thd.Start()
+            ' The pusher's first motion feeds the stick to the out eye. A load that waits on for the
+            ' in eye is stopped after two minutes.
+            Dim w As New MotionTests.Watcher With {.OnFirstMotion = Sub() MachineFixture.SetModelInput("127.0.0.1", EYE_OUT, True)}
+            Dim bTimedOut As Boolean = False
+            Dim tmrStop As New Threading.Timer(Sub()
+                                                   bTimedOut = True
+                                                   Stop_Button(0) = True
+                                               End Sub, Nothing, 120000, Threading.Timeout.Infinite)
+            Try
+                scr.btnStart.PerformClick()
+            Finally
+                tmrStop.Dispose()
+                w.Finish()
+                bDone = True
+                thd.Join()
+                For Each i As Integer In {EYE_IN, EYE_OUT, EYE_SAW_IN}
+                    MachineFixture.SetModelInput("127.0.0.1", i, Nothing)
+                Next
+            End Try
+            Assert.False(bTimedOut)
+            Assert.Empty(Seen)
+            Assert.Equal("CUTS COMPLETE -- EMPTY MACHINE", scr.lblStatusBar.Text)
+            ' The stroke goes in once for the trim and once for each part.
+            Dim Middle As Single = (Strokes.Min() + Strokes.Max()) / 2
+            Assert.Equal(3, Enumerable.Range(1, Strokes.Count - 1).Count(Function(k) Strokes(k - 1) < Middle And Strokes(k) >= Middle))
+        Finally
+            tmr.Dispose()
+            ShowScreen(ShowScreenTypes.MainMenu)
+        End Try
+    End Sub
 End Class

@@ -23,8 +23,8 @@ Public Class FabDrillTests
 End Class
 
 ''' <summary>
-''' START on the fab job of an order of one part of length 60 with one fab (a TOP hole, a TOP
-''' circle), walked to as the operator walks it: FAB JOB, SELECT LIST, FAB LIST, the part, the tools, the
+''' START on the fab job of an order of one part of length 60 with its fabs (a TOP hole; routed
+''' rows), walked to as the operator walks it: FAB JOB, SELECT LIST, FAB LIST, the part, the tools, the
 ''' pull list. Run in any other process than the one FabDrillTests starts, it does nothing.
 ''' </summary>
 Public Class FabJobDrillTests
@@ -35,10 +35,11 @@ Public Class FabJobDrillTests
     End Sub
 
     ''' <summary>
-    ''' Imports a job of one part of length 60 with the one fab record Fab (its fields split by
-    ''' Chr(250), as tests/data/JOB.DAT writes it) as the order Name, and presses START on its fab
-    ''' job with the stick at the in eye and the saw motor on, calling Sample every 10 ms until the
-    ''' job ends; the prompts it met are returned and the pusher's watcher is handed back in w.
+    ''' Imports a job of one part of length 60 with the fab records Fab (split by Chr(255), their
+    ''' fields by Chr(250), as tests/data/JOB.DAT writes them) as the order Name, and presses START
+    ''' on its fab job with the stick at the in eye and the saw motor on, calling Sample every 10 ms
+    ''' until the job ends; the prompts it met are returned and the pusher's watcher is handed back
+    ''' in w.
     ''' </summary>
     Private Shared Function RunJob(ByVal Name As String, ByVal Fab As String, ByVal Sample As Action, ByRef w As MotionTests.Watcher) As List(Of String)
         Dim Main As frmMain = MachineFixture.MainWindow()
@@ -150,41 +151,78 @@ Public Class FabJobDrillTests
         Assert.True(DateTime.Parse(CStr(dt.Rows(0)("StartTime"))) <= DateTime.Parse(CStr(dt.Rows(0)("EndTime"))))
         ' The pusher stands at the hole's Pusher Position as it drills, and the saw fires at the trim
         ' and at the cut's (with Multi Threading off through SAW_OUT). The default engine's pusher
-        ' reads the positions as they are, the single-thread engine's from the trim (row 0), where
-        ' it sets the pusher's home.
+        ' reads the positions as they are. The single-thread engine sets the pusher's home after
+        ' the trim (row 0), where the pusher then reads MinDim, and feeds it from there the
+        ' positions' distance from the trim.
         Dim Pos As DataTable = GetParamDataView("SELECT [Pusher Position] FROM FabLog WHERE JobName = @p0 AND Type IN ('TRIM', 'DRILL', 'CUT') ORDER BY [Pusher Position] DESC", sName).Table
-        Dim At As Func(Of Integer, Single) = Function(Row) If(MultiThreading, CSng(Pos.Rows(Row)(0)), CSng(Pos.Rows(0)(0)) - CSng(Pos.Rows(Row)(0)))
+        Dim At As Func(Of Integer, Single) = Function(Row) If(MultiThreading, CSng(Pos.Rows(Row)(0)), MinDim(mPusher) + CSng(Pos.Rows(0)(0)) - CSng(Pos.Rows(Row)(0)))
         Assert.All(PusherAtDepth, Sub(P) Assert.InRange(P, At(1) - Tol(mPusher), At(1) + Tol(mPusher)))
         Dim Cuts As List(Of Single) = If(MultiThreading, w.SawCuts, SawOuts)
         Assert.Equal(2, Cuts.Count)
         Assert.InRange(Cuts(1), At(2) - Tol(mPusher), At(2) + Tol(mPusher))
     End Sub
 
+    ''' <summary>The front spindle axis stands 0.5 past the part's front surface (X 0).</summary>
+    Private Shared Function FrontAtDepth() As Boolean
+        Return Math.Abs(YasReadPosition(mFX) - (ToolIndex(mFX) - tool(2).DrillLen - chuck(2).Dim2 + 0.5F)) < 0.001
+    End Function
+
     ''' <summary>
-    ''' A TOP CIRCLE (import field CL; centre X 0.75, Y 48, diameter 0.75, depth 0.5, the 0.250
-    ''' drill) with the default engine: the head comes to the circle's centre, plunges 0.5 past the
-    ''' surface and routs the tool-centre circle (radius 0.25) round it on the controller's path,
-    ''' so that at depth its X reaches both sides; the row lands in FabLog done and the job ends
+    ''' With the default engine, the same part is run in two jobs of one session, so the second (if
+    ''' not the first) has GroupFabs place each routed row CenterOffset before its centre: a TOP
+    ''' DRILL at X 2 and a TOP CIRCLE (import field CL, centre X 0.75, diameter 0.75) at Y 48, and a
+    ''' FRONT SLOT (OR, Width 1 along, Height the 0.250 drill) at Z 0.75, Y 40, all 0.5 deep. The
+    ''' pusher's position plus the head's along position past its tool index is the same for one
+    ''' point of the part, so, taken at depth, the drill's gives the circle's centre, and the slot's
+    ''' lies 8 from it. The circle's centre is plunged and its tool-centre circle (radius 0.25)
+    ''' routed round it, the slot is routed to both its ends (0.375 either side), no along
+    ''' position at depth leaves its axis' travel, the rows land in FabLog done and the job ends
     ''' with JOB COMPLETED.
     ''' </summary>
     <Fact>
-    Public Sub Start_routs_a_top_circle_round_its_centre()
+    Public Sub Start_routs_a_circle_and_a_slot_round_their_centres_in_every_job()
         If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
         SetUp(True)
-        Dim AtDepth As New List(Of Drawing.PointF)
-        Dim Seen As List(Of String) = RunJob("CIRCLE", "0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úCLú0ü0ü0ü0ü0.75üúCIRCLE",
-            Sub()
-                If TopAtDepth() Then AtDepth.Add(New Drawing.PointF(YasReadPosition(mTX), YasReadPosition(mTY)))
-            End Sub, Nothing)
-
-        Assert.Equal({"JOB COMPLETED."}, Seen)
         Dim X As Single = ToolIndex(mTX) + 0.75F
-        Assert.Contains(AtDepth, Function(P) Math.Abs(P.X - X) < Tol(mTX))
-        Assert.Contains(AtDepth, Function(P) Math.Abs(P.X - (X + 0.25F)) < 0.05)
-        Assert.Contains(AtDepth, Function(P) Math.Abs(P.X - (X - 0.25F)) < 0.05)
-        Assert.All(AtDepth, Sub(P) Assert.InRange(P.X, X - 0.25F - Tol(mTX), X + 0.25F + Tol(mTX)))
-        Dim dt As DataTable = GetParamDataView("SELECT IsComplete FROM FabLog WHERE JobName = 'CIRCLE' AND Type = 'CIRCLE'").Table
-        Assert.Equal(1, dt.Rows.Count)
-        Assert.True(CBool(dt.Rows(0)("IsComplete")))
+        For Each sName As String In {"ROUTED1", "ROUTED2"}
+            ' At depth: the top head's X and its along position past its tool index, and the front
+            ' head's, each with the pusher's position added; and the along positions as they are.
+            Dim Top As New List(Of Drawing.PointF)
+            Dim Front As New List(Of Single)
+            Dim Along As New List(Of Single)
+            Dim Seen As List(Of String) = RunJob(sName, "2ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILLÿ" &
+                "0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úCLú0ü0ü0ü0ü0.75üúCIRCLEÿ" &
+                "0ú40ú0.75úFRONTúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úORú0ü0ü1ü0.25ü0üúSLOT",
+                Sub()
+                    Dim A As Single
+                    If TopAtDepth() Then
+                        A = YasReadPosition(mTY)
+                        Top.Add(New Drawing.PointF(YasReadPosition(mTX), YasReadPosition(mPusher) + A - ToolIndex(mTY)))
+                        Along.Add(A)
+                    ElseIf FrontAtDepth() Then
+                        A = YasReadPosition(mFY)
+                        Front.Add(YasReadPosition(mPusher) + A - ToolIndex(mFY))
+                        Along.Add(A)
+                    End If
+                End Sub, Nothing)
+
+            Assert.Equal({"JOB COMPLETED."}, Seen)
+            Dim K As Single = Top.First(Function(T) Math.Abs(T.X - (ToolIndex(mTX) + 2)) < Tol(mTX)).Y
+            Dim Circle As List(Of Drawing.PointF) = Top.Where(Function(T) T.X < X + 0.5F).ToList
+            Assert.Contains(Circle, Function(T) Math.Abs(T.X - X) < Tol(mTX) And Math.Abs(T.Y - K) < Tol(mTY))
+            For Each d As Single In {-0.25F, 0.25F}
+                Assert.Contains(Circle, Function(T) Math.Abs(T.X - (X + d)) < 0.05)
+                Assert.Contains(Circle, Function(T) Math.Abs(T.Y - (K + d)) < 0.05)
+            Next
+            Assert.All(Circle, Sub(T) Assert.InRange(T.Y, K - 0.25F - Tol(mTY), K + 0.25F + Tol(mTY)))
+            For Each d As Single In {-0.375F, 0.375F}
+                Assert.Contains(Front, Function(F) Math.Abs(F - (K + 8 + d)) < Tol(mFY))
+            Next
+            Assert.All(Front, Sub(F) Assert.InRange(F, K + 8 - 0.375F - Tol(mFY), K + 8 + 0.375F + Tol(mFY)))
+            Assert.All(Along, Sub(A) Assert.InRange(A, MinDim(mTY), MaxDim(mTY)))
+            Dim dt As DataTable = GetParamDataView("SELECT IsComplete FROM FabLog WHERE JobName = @p0 AND Type IN ('DRILL', 'CIRCLE', 'SLOT')", sName).Table
+            Assert.Equal(3, dt.Rows.Count)
+            Assert.All(dt.Rows.Cast(Of DataRow), Sub(r) Assert.True(CBool(r("IsComplete"))))
+        Next
     End Sub
 End Class

@@ -9,7 +9,8 @@
 --        it has model 10's drill heads and two controllers too.
 --   18 = RV.v1350: the miter saw (stroke, angle, saw motor) and the bevel saw (bevel stroke, angle and
 --        drive); one Sigma7 controller, no drills.
--- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)). Axes routed to the second
+-- Motor numbers: the pusher is motor 0 (MASTER_POSITION(0), MaxDim(0)); its min_dim is 0, where SET_HOME
+-- sets its origin and the single-thread engine feeds each distance from. Axes routed to the second
 -- controller (topx, topy, frontz, fronty, bottomx, bottomy) take 3, 4, 6, 7, 9, 10, the axis
 -- numbers that controller maps to its slots 0..5; the other axes and the spindles go to the first
 -- controller.
@@ -38,12 +39,14 @@ GO
 
 -- MotorSettings, model 4: the pusher.
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (4, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+VALUES (4, 0, 'pusher', 0, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 
 -- MotorSettings, model 10: pusher, the three axes of each drill head, the three spindles.
+-- The heads' along axes (topy, fronty, bottomy) have their tool index 0.75 into their 0 to 6 travel,
+-- so a routed row reaches either side of it, and GroupFabs' 5.25 window past it.
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (10, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+VALUES (10, 0, 'pusher', 0, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (10, 2, 'topz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -52,7 +55,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (10, 3, 'topx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (10, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (10, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (10, 5, 'frontx', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -61,7 +64,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (10, 6, 'frontz', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (10, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (10, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (10, 8, 'bottomz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -70,7 +73,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (10, 9, 'bottomx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (10, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (10, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (10, 11, 'drill_top', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
@@ -85,7 +88,7 @@ GO
 -- MotorSettings, model 13 (stop): as model 10, the pusher and the drill axes and spindles that the
 -- start and homing use for a model the start gives drills.
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (13, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+VALUES (13, 0, 'pusher', 0, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (13, 2, 'topz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -94,7 +97,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (13, 3, 'topx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (13, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (13, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (13, 5, 'frontx', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -103,7 +106,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (13, 6, 'frontz', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (13, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (13, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (13, 8, 'bottomz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -112,7 +115,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (13, 9, 'bottomx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (13, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (13, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (13, 11, 'drill_top', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
@@ -128,7 +131,7 @@ GO
 -- which the code moves on a model it runs with drills (bHasDrills); the saw stroke, whose tool index
 -- MANUAL CUTTING takes as the saw index on this model.
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (20, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+VALUES (20, 0, 'pusher', 0, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (20, 2, 'topz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -137,7 +140,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (20, 3, 'topx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (20, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (20, 4, 'topy', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (20, 5, 'frontx', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -146,7 +149,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (20, 6, 'frontz', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (20, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (20, 7, 'fronty', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (20, 8, 'bottomz', 0, 8, 0, 10, 50, 100, 30, 1, 12, 1, 0.005, 0)
@@ -155,7 +158,7 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (20, 9, 'bottomx', 0, 10, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (20, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0, 1, 0.005, 0)
+VALUES (20, 10, 'bottomy', 0, 6, 0, 10, 50, 100, 30, 1, 0.75, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (20, 11, 'drill_top', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
@@ -172,7 +175,7 @@ GO
 
 -- MotorSettings, model 6 (RV.v900_2_5, the notcher on the Moxa): the pusher.
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (6, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+VALUES (6, 0, 'pusher', 0, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 
 -- Inputs, models 4 and 10.
@@ -428,7 +431,7 @@ GO
 -- (jogged at Saw_Hertz); the bevel saw's stroke (tool index: the full stroke that GetBevelStrokePos
 -- counts back from), angle (0-360 degrees, 90 square) and drive (jogged at RPM / 60).
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
-VALUES (18, 0, 'pusher', 1, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
+VALUES (18, 0, 'pusher', 0, 300, 100000, 40, 100, 100, 30, 5, 0, 1, 0.005, 0)
 GO
 INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max_dim, calibration, move_velocity, acceleration, torque_limit, home_torque, home_velocity, tool_index, motor_direction, Tolerance, YOffset)
 VALUES (18, 2, 'stroke', 0, 10, 0, 10, 50, 100, 30, 1, 5, 1, 0.005, 0)
@@ -449,18 +452,19 @@ INSERT INTO MotorSettings (MachineNumber, motor_number, motor_name, min_dim, max
 VALUES (18, 13, 'beveldrive', 0, 0, 0, 0, 50, 100, 0, 0, 0, 1, 0.005, 0)
 GO
 
--- Inputs, model 18: as model 4's eyes and buttons; the saw motors report their speed.
+-- Inputs, model 18: as model 4's eyes and buttons, numbered on without gaps, since the program reads
+-- inputs 0 .. the row count; the saw motors report their speed.
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 1, 'CONTINUE', 0)
 GO
 INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 2, 'ADVANCE', 0)
 GO
-INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 7, 'EYE_SAW_IN', 0)
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 3, 'EYE_SAW_IN', 0)
 GO
-INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 8, 'EYE_SAW_OUT', 0)
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 4, 'EYE_SAW_OUT', 0)
 GO
-INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 13, 'EYE_IN', 0)
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 5, 'EYE_IN', 0)
 GO
-INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 14, 'EYE_OUT', 0)
+INSERT INTO Inputs (MachineNumber, InputNumber, InputName, State) VALUES (18, 6, 'EYE_OUT', 0)
 GO
 
 -- Outputs, model 18: the saw clamps and rollers, the miter and bevel blow-offs and oilers.
