@@ -107,10 +107,11 @@ Public Class FabJobDrillTests
         CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading).btnHomeAll.PerformClick()
     End Sub
 
-    ''' <summary>The top spindle axis stands 0.5 past the part's surface (Z 0), which lies under its
-    ''' tool index less the tool length and the chuck, as the drill calibration finds it.</summary>
-    Private Shared Function TopAtDepth() As Boolean
-        Return Math.Abs(YasReadPosition(mTZ) - (ToolIndex(mTZ) - tool(1).DrillLen - chuck(1).Dim2 + 0.5F)) < 0.001
+    ''' <summary>The spindle axis Spindle of head Head (1 top, 2 front) stands 0.5 past the part's
+    ''' surface (0 on that face), which lies under its tool index less the head's tool length and
+    ''' chuck, as the drill calibration finds it.</summary>
+    Private Shared Function SpindleAtDepth(ByVal Spindle As Integer, ByVal Head As Integer) As Boolean
+        Return Math.Abs(YasReadPosition(Spindle) - (ToolIndex(Spindle) - tool(Head).DrillLen - chuck(Head).Dim2 + 0.5F)) < 0.001
     End Function
 
     ''' <summary>
@@ -137,7 +138,7 @@ Public Class FabJobDrillTests
         Dim bSawOut As Boolean
         Dim Seen As List(Of String) = RunJob(sName, "0.75ú48ú0úTOPúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úDRúúDRILL",
             Sub()
-                If TopAtDepth() Then AtDepth.Add(YasReadPosition(mTX)) : PusherAtDepth.Add(YasReadPosition(mPusher))
+                If SpindleAtDepth(mTZ, 1) Then AtDepth.Add(YasReadPosition(mTX)) : PusherAtDepth.Add(YasReadPosition(mPusher))
                 If Output_Array(SAW_OUT) And Not bSawOut Then SawOuts.Add(YasReadPosition(mPusher))
                 bSawOut = Output_Array(SAW_OUT)
             End Sub, w)
@@ -161,11 +162,6 @@ Public Class FabJobDrillTests
         Assert.Equal(2, Cuts.Count)
         Assert.InRange(Cuts(1), At(2) - Tol(mPusher), At(2) + Tol(mPusher))
     End Sub
-
-    ''' <summary>The front spindle axis stands 0.5 past the part's front surface (X 0).</summary>
-    Private Shared Function FrontAtDepth() As Boolean
-        Return Math.Abs(YasReadPosition(mFX) - (ToolIndex(mFX) - tool(2).DrillLen - chuck(2).Dim2 + 0.5F)) < 0.001
-    End Function
 
     ''' <summary>
     ''' With the default engine, the same part is run in two jobs of one session, so the second (if
@@ -195,11 +191,11 @@ Public Class FabJobDrillTests
                 "0ú40ú0.75úFRONTúDRILL-0.250ú0.25ú0.5ú0.5ú2.5ú1.5ú0ú0úORú0ü0ü1ü0.25ü0üúSLOT",
                 Sub()
                     Dim A As Single
-                    If TopAtDepth() Then
+                    If SpindleAtDepth(mTZ, 1) Then
                         A = YasReadPosition(mTY)
                         Top.Add(New Drawing.PointF(YasReadPosition(mTX), YasReadPosition(mPusher) + A - ToolIndex(mTY)))
                         Along.Add(A)
-                    ElseIf FrontAtDepth() Then
+                    ElseIf SpindleAtDepth(mFX, 2) Then
                         A = YasReadPosition(mFY)
                         Front.Add(YasReadPosition(mPusher) + A - ToolIndex(mFY))
                         Along.Add(A)
