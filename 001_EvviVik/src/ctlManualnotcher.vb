@@ -23,8 +23,8 @@ Public Class ctlManualnotcher
 
     ''' <summary>
     ''' Loads the stock to the in-eye and sets home there (READ_HOME, SET_HOME), then cuts the
-    ''' pieces one after the other, each a cut length further on from the saw-out position, and
-    ''' ejects the rest.
+    ''' pieces one after the other, the first a cut length past the saw-out position and each
+    ''' later one a cut length and a saw kerf past the cut before, and ejects the rest.
     ''' </summary>
     Private Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
         On Error GoTo ErrHandler
@@ -38,7 +38,7 @@ Public Class ctlManualnotcher
         SET_HOME()
         For i As Integer = 1 To CInt(Val(txtQty.Text))
             lblStatusBar.Text = "CUTTING PIECE " & i.ToString & " OF " & txtQty.Text
-            READ_CUT2(Eye_to_SawOUT + i * CSng(Val(txtLength.Text)))
+            READ_CUT2(Eye_to_SawOUT + i * CSng(Val(txtLength.Text)) + (i - 1) * Saw_Kerf)
             If Stop_Button(0) Or SystemHalt Or FabCancel Then GoTo Done
         Next
         lblStatusBar.Text = "EJECTING MATERIAL"

@@ -162,10 +162,12 @@ Public Class NotcherModel6Tests
             Dim scr As ctlManualnotcher = CType(ScreenList(ShowScreenTypes.Manual), ctlManualnotcher)
             Dialogs.KeyIn("12")
             scr.btnLength.PerformClick()
+            Dialogs.KeyIn("2")
+            scr.btnQty.PerformClick()
 
             MachineFixture.SetModelInput(Moxa, EYE_IN, True)
             ' Watches the pusher and the Moxa's saw-out coil: the first motion feeds the stick to
-            ' the out eye, and the first motion after the cut is the eject, which clears it.
+            ' the out eye, and the first motion after the second cut is the eject, which clears it.
             Dim bStop As Boolean, bFed As Boolean, bOut As Boolean
             Dim thd As New Threading.Thread(
                 Sub()
@@ -177,7 +179,7 @@ Public Class NotcherModel6Tests
                         If bMoving And Not bFed Then
                             MachineFixture.SetModelInput(Moxa, EYE_OUT, True)
                             bFed = True
-                        ElseIf bMoving And Cuts.Count > 0 And Not bOut And Not bEjected Then
+                        ElseIf bMoving And Cuts.Count = 2 And Not bOut And Not bEjected Then
                             MachineFixture.SetModelInput(Moxa, EYE_OUT, False)
                             bEjected = True
                         End If
@@ -199,7 +201,9 @@ Public Class NotcherModel6Tests
             tmr.Dispose()
         End Try
         Assert.Empty(Seen)
-        Assert.Equal(Eye_to_SawOUT + 12.0F, Assert.Single(Cuts), 2)
+        Assert.Equal(2, Cuts.Count)
+        Assert.Equal(Eye_to_SawOUT + 12.0F, Cuts(0), 2)
+        Assert.Equal(12.0F + Saw_Kerf, Cuts(1) - Cuts(0), 2)
         Assert.True(bEjected)
     End Sub
 End Class
