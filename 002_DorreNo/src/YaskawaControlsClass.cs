@@ -557,7 +557,7 @@ namespace DorreNo
 
         public bool xWriteMotionInvertDirection(int vii_AxisNumber, bool vib_InvertDirection)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 7, false);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 7, vib_InvertDirection);
         }
 
         public bool xWriteMotionMaxError(int vii_AxisNumber, int vii_MaxError)
@@ -795,7 +795,7 @@ namespace DorreNo
 
         public bool xWriteMotionTriggerMultiJog(string vis_AxisToTrigger, bool vib_Run)
         {
-            return this.xWriteTriggerMulti(vis_AxisToTrigger, 1, vib_Run);
+            return this.xWriteTriggerMulti(vis_AxisToTrigger, 12, vib_Run);
         }
 
         /// <summary>

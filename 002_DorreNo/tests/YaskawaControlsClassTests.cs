@@ -58,6 +58,15 @@ namespace DorreNo.Tests
         }
 
         [Fact]
+        public void InvertDirectionFollowsItsArgument()
+        {
+            // Axis 4 is slot 1; the invert bit is bit 7 of its control word.
+            Assert.True(this.controls.xWriteMotionInvertDirection(4, true));
+            Assert.True(this.controls.xWriteMotionInvertDirection(4, false));
+            Assert.Equal(new[] { 0x80, 0 }, this.device.WordsWrittenAt(Slot(1)));
+        }
+
+        [Fact]
         public void StatusAndPositionAreDecoded()
         {
             this.device[Slot(3)] = 0x0301;
