@@ -875,6 +875,7 @@ Catch_Error:
                 dr.Item("State") = INPUT_DIR(i)
             Next
         End If
+        datacontrol.UpdateTable()
         datacontrol.Dispose()
         datacontrol = Nothing
 
@@ -886,6 +887,7 @@ Catch_Error:
                 dr.Item("State") = OUTPUT_DIR(i)
             Next
         End If
+        datacontrol.UpdateTable()
         datacontrol.Dispose()
         datacontrol = Nothing
 
@@ -1467,6 +1469,13 @@ EXIT_NOW:
         iReturn = GetPrivateProfileString("MachineSettings", "Controller2IP", "", strInput, strInput.Capacity, GetAppPath() & "\MachineSettings.ini")
         If iReturn > 0 AndAlso strInput.ToString <> "" Then Controller2IP = strInput.ToString
         strInput.Clear()
+
+        strInput = New System.Text.StringBuilder(50)
+        iReturn = GetPrivateProfileString("MachineSettings", "PrideLixUser", "", strInput, strInput.Capacity, GetAppPath() & "\MachineSettings.ini")
+        sPrideLixUser = strInput.ToString
+        strInput = New System.Text.StringBuilder(50)
+        iReturn = GetPrivateProfileString("MachineSettings", "PrideLixPassword", "", strInput, strInput.Capacity, GetAppPath() & "\MachineSettings.ini")
+        sPrideLixPassword = strInput.ToString
 
         Exit Sub
 Catch_Error:

@@ -294,11 +294,10 @@ LT5400000:
 
 5431:
         K2 = VB_FIND_EQ(LST_, -1, -1, C_, 1, NN)
-        ' When instance NN is not found, one extra delimiter is added after the last one and the
-        ' lookup is redone. Each retry grows the list by one empty field.
+        ' When instance NN is not found, one delimiter is added at the end, closing the last
+        ' field, and the lookup is redone. Each retry grows the list by one field.
         If K2 < 1 Then
-            K2 = InStrRev(LST_, C_)
-            LST_ = lef_(LST_, K2 + Len(C_) - 1) & C_ & rit_(LST_, Len(LST_) - (K2 + Len(C_) - 1))
+            LST_ = LST_ & C_
             GoTo 5430
         End If
 5490:

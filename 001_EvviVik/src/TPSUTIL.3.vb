@@ -98,10 +98,10 @@ Partial Module TPSUTIL
 
                     GetLabelSplitParameters(Label1, 4, Manufacturer, 2, nFarLeft, nFontSize, ", ")
 
-                    sLine1 = sLine1 & "A25,0,0,4,1,1,N,""" & Label1 & """" & vbCrLf
+                    sLine1 = sLine1 & "A25,0,0,4,1,1,N,""" & EplText(Label1) & """" & vbCrLf
                     ' nFarLeft, as left by GetLabelSplitParameters, is the x position of the
                     ' manufacturer name on the top row.
-                    sLine1 = sLine1 & "A" & nFarLeft.ToString & ",0,0,2,1,1,N,""" & Manufacturer & """" & vbCrLf
+                    sLine1 = sLine1 & "A" & nFarLeft.ToString & ",0,0,2,1,1,N,""" & EplText(Manufacturer) & """" & vbCrLf
 
                     ' When field 3 of BinID, split on "-", contains "TOP", a left arrow is
                     ' printed. A right arrow is printed only when it contains "BOT" and not "TOP".
@@ -122,12 +122,12 @@ Partial Module TPSUTIL
                         ' 4, 49 to 54 drop to font 3 at y=30, and 55 or more drop to font 2. A
                         ' 50-character line, for example, prints in font 3.
                         If sLine2.Length < 49 Then
-                            sLine1 = sLine1 & "A25,26,0,4,1,1,N,""" & sLine2 & """" & vbCrLf
+                            sLine1 = sLine1 & "A25,26,0,4,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                         Else
                             If sLine2.Length > 48 And sLine2.Length < 55 Then
-                                sLine1 = sLine1 & "A25,30,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,30,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                             Else
-                                sLine1 = sLine1 & "A25,30,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,30,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                             End If
                         End If
                         ' Names of 10 characters or fewer, including empty ones, print double
@@ -136,16 +136,16 @@ Partial Module TPSUTIL
                         ' left of the Finish text at x=275.
                         Select Case True
                             Case PartName.Length > 10 And PartName.Length < 20
-                                sLine1 = sLine1 & "A25,55,0,2,1,2,N,""" & PartName & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,55,0,2,1,2,N,""" & EplText(PartName) & """" & vbCrLf
                             Case PartName.Length > 19
-                                sLine1 = sLine1 & "A25,55,0,1,1,2,N,""" & PartName & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,55,0,1,1,2,N,""" & EplText(PartName) & """" & vbCrLf
                             Case Else
-                                sLine1 = sLine1 & "A25,55,0,2,2,2,N,""" & PartName & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,55,0,2,2,2,N,""" & EplText(PartName) & """" & vbCrLf
                         End Select
                         ' " : " is collapsed to ":" to save width on the Finish text.
-                        sLine1 = sLine1 & "A275,55,0,3,1,1,N,""" & Finish.Replace(" : ", ":") & """" & vbCrLf
+                        sLine1 = sLine1 & "A275,55,0,3,1,1,N,""" & EplText(Finish.Replace(" : ", ":")) & """" & vbCrLf
                         sLine2 = Left(TEXTRACT(RemField, 6, "^"), 18)
-                        sLine1 = sLine1 & "A275,78,0,1,2,2,N,""" & sLine2 & """" & vbCrLf
+                        sLine1 = sLine1 & "A275,78,0,1,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                         If IsNumeric(sPartLen) = True Then
                             'Changed from 0.00 to printout # of inches added on 1/29/2018
                             sLine1 = sLine1 & "A25,90,0,3,2,2,N,""" & Val(sPartLen).ToString("#.###") & """" & vbCrLf
@@ -167,12 +167,12 @@ Partial Module TPSUTIL
                         ' it has a narrower limit. Fewer than 25 characters use font 4, 25 to 27
                         ' use font 3, and 28 or more use font 2.
                         If sLine2.Length < 25 Then
-                            sLine1 = sLine1 & "A275,26,0,4,1,1,N,""" & sLine2 & """" & vbCrLf
+                            sLine1 = sLine1 & "A275,26,0,4,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                         Else
                             If sLine2.Length > 24 And sLine2.Length < 28 Then
-                                sLine1 = sLine1 & "A275,30,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,30,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                             Else
-                                sLine1 = sLine1 & "A275,30,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,30,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                             End If
                         End If
                         sLine2 = "Frm: " & Left(TEXTRACT(RemField, 3, "^"), 20) & " - " & _
@@ -180,15 +180,15 @@ Partial Module TPSUTIL
                         ' Finish is printed in the same font as the Frm line, so the two rows in
                         ' the right column stay aligned.
                         If sLine2.Length < 25 Then
-                            sLine1 = sLine1 & "A275,55,0,4,1,1,N,""" & sLine2 & """" & vbCrLf
-                            sLine1 = sLine1 & "A275,86,0,4,1,1,N,""" & Finish.Replace(" : ", ":") & """" & vbCrLf
+                            sLine1 = sLine1 & "A275,55,0,4,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                            sLine1 = sLine1 & "A275,86,0,4,1,1,N,""" & EplText(Finish.Replace(" : ", ":")) & """" & vbCrLf
                         Else
                             If sLine2.Length > 24 And sLine2.Length < 28 Then
-                                sLine1 = sLine1 & "A275,59,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
-                                sLine1 = sLine1 & "A275,86,0,3,1,1,N,""" & Finish.Replace(" : ", ":") & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,59,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,86,0,3,1,1,N,""" & EplText(Finish.Replace(" : ", ":")) & """" & vbCrLf
                             Else
-                                sLine1 = sLine1 & "A275,59,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
-                                sLine1 = sLine1 & "A275,86,0,2,1,1,N,""" & Finish.Replace(" : ", ":") & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,59,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,86,0,2,1,1,N,""" & EplText(Finish.Replace(" : ", ":")) & """" & vbCrLf
                             End If
                         End If
 
@@ -196,16 +196,16 @@ Partial Module TPSUTIL
                         ' y=80.
                         Select Case True
                             Case PartName.Length > 10 And PartName.Length < 20
-                                sLine1 = sLine1 & "A25,35,0,2,1,2,N,""" & PartName & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,35,0,2,1,2,N,""" & EplText(PartName) & """" & vbCrLf
                             Case PartName.Length > 19
-                                sLine1 = sLine1 & "A25,35,0,1,1,2,N,""" & PartName & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,35,0,1,1,2,N,""" & EplText(PartName) & """" & vbCrLf
                             Case Else
-                                sLine1 = sLine1 & "A25,35,0,2,2,2,N,""" & PartName & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,35,0,2,2,2,N,""" & EplText(PartName) & """" & vbCrLf
                         End Select
                         sLine2 = Left(TEXTRACT(RemField, 6, "^"), 18)
                         ' Field 6 of RemField is cut to 18 characters and printed double size at
                         ' y=118.
-                        sLine1 = sLine1 & "A275,118,0,1,2,2,N,""" & sLine2 & """" & vbCrLf
+                        sLine1 = sLine1 & "A275,118,0,1,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                         If IsNumeric(sPartLen) = True Then
                             'Changed from 0.00 to printout # of inches added on 1/29/2018
                             sLine1 = sLine1 & "A25,80,0,3,2,2,N,""" & Val(sPartLen).ToString("#.###") & """" & vbCrLf
@@ -228,30 +228,30 @@ Partial Module TPSUTIL
                     If nIndex Then
                         TextBarCode = Left(BinID, nIndex - 1)
                         PartialBarcode = Right(BinID, Len(BinID) - nIndex)
-                        sLine1 = sLine1 & "A25,131,0,3,2,2,R,""" & TextBarCode & """" & vbCrLf
+                        sLine1 = sLine1 & "A25,131,0,3,2,2,R,""" & EplText(TextBarCode) & """" & vbCrLf
                         If bPrintBarcode Then
                             If NullCheckStr(PartialBarcode) <> "" Then
                                 ' Code 39 grows with its data, so the narrow and wide bar widths
                                 ' shrink as the text gets longer. Fewer than 6 characters use 4/9,
                                 ' 6 to 10 use 3/7, and 11 or more use 2/5, all 48 dots high.
                                 If PartialBarcode.Length < 6 Then
-                                    sLine1 = sLine1 & "B275,105,0,3,4,9,48,N,""" & PartialBarcode & """" & vbCrLf
+                                    sLine1 = sLine1 & "B275,105,0,3,4,9,48,N,""" & EplText(PartialBarcode) & """" & vbCrLf
                                 Else
                                     If PartialBarcode.Length > 5 And PartialBarcode.Length < 11 Then
-                                        sLine1 = sLine1 & "B275,105,0,3,3,7,48,N,""" & PartialBarcode & """" & vbCrLf
+                                        sLine1 = sLine1 & "B275,105,0,3,3,7,48,N,""" & EplText(PartialBarcode) & """" & vbCrLf
                                     Else
-                                        sLine1 = sLine1 & "B275,105,0,3,2,5,48,N,""" & PartialBarcode & """" & vbCrLf
+                                        sLine1 = sLine1 & "B275,105,0,3,2,5,48,N,""" & EplText(PartialBarcode) & """" & vbCrLf
                                     End If
                                 End If
                                 ' The barcode command above prints no human-readable line (N), so
                                 ' the same text is printed under it at y=155.
-                                sLine1 = sLine1 & "A275,155,0,3,1,1,N,""" & PartialBarcode & """" & vbCrLf
+                                sLine1 = sLine1 & "A275,155,0,3,1,1,N,""" & EplText(PartialBarcode) & """" & vbCrLf
                             End If
                         End If
                     Else
                         ' With no "_" in BinID, the whole BinID is printed reversed, 4 dots lower
                         ' than the split form, and no barcode is printed.
-                        sLine1 = sLine1 & "A25,135,0,3,2,2,R,""" & BinID & """" & vbCrLf
+                        sLine1 = sLine1 & "A25,135,0,3,2,2,R,""" & EplText(BinID) & """" & vbCrLf
                     End If
 
                     ' Qty is forced to 1, so this layout always ends with "P1" and prints one copy
@@ -277,19 +277,19 @@ Partial Module TPSUTIL
                     sLine1 = sLine1 & "D6" & vbCrLf
                     sLine1 = sLine1 & "ZT" & vbCrLf
                     sLine2 = Trim(TEXTRACT(OrderName, 1, "-"))
-                    sLine1 = sLine1 & "A500,150,0,2,2,2,N,""" & OrderName & """" & vbCrLf
-                    sLine1 = sLine1 & "B450,60,0,3,2,5,70,Y,""" & OrderName & """" & vbCrLf
+                    sLine1 = sLine1 & "A500,150,0,2,2,2,N,""" & EplText(OrderName) & """" & vbCrLf
+                    sLine1 = sLine1 & "B450,60,0,3,2,5,70,Y,""" & EplText(OrderName) & """" & vbCrLf
                     sLine2 = "BIN " & BinID
-                    sLine1 = sLine1 & "A575,10,0,2,2,2,R,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A575,10,0,2,2,2,R,""" & EplText(sLine2) & """" & vbCrLf
                     sLine2 = Finish
-                    sLine1 = sLine1 & "A25,60,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
-                    sLine1 = sLine1 & "A25,5,0,4,2,2,N,""" & PartName & """" & vbCrLf
-                    sLine1 = sLine1 & "A325,5,0,3,2,2,N,""" & sPartLen & """" & vbCrLf
-                    sLine1 = sLine1 & "A25,110,0,2,2,2,N,""" & TEXTRACT(RemField, 1, ",") & """" & vbCrLf
+                    sLine1 = sLine1 & "A25,60,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
+                    sLine1 = sLine1 & "A25,5,0,4,2,2,N,""" & EplText(PartName) & """" & vbCrLf
+                    sLine1 = sLine1 & "A325,5,0,3,2,2,N,""" & EplText(sPartLen) & """" & vbCrLf
+                    sLine1 = sLine1 & "A25,110,0,2,2,2,N,""" & EplText(TEXTRACT(RemField, 1, ",")) & """" & vbCrLf
                     sLine2 = Mfg(0) & "  " & _
                             Format(Today, "MM/dd/yy") & "  " & _
                             Format(Now, "HH:mm")
-                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine1 = sLine1 & "P" & Qty & vbCrLf
                     ' This layout family writes to LPT1 through WriteToPrntr rather than to the
                     ' "TPS1" printer.
@@ -308,28 +308,28 @@ Partial Module TPSUTIL
                     sLine1 = sLine1 & "D9" & vbCrLf
                     sLine1 = sLine1 & "ZB" & vbCrLf
                     sLine2 = "Job: " & Left(OrderName, 22)
-                    sLine1 = sLine1 & "A20,10,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A20,10,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine2 = "Elevation: " & Left(TEXTRACT(RemField, 3, "^"), 30)
-                    sLine1 = sLine1 & "A420,10,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A420,10,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine2 = "Profile No: " & PartName
-                    sLine1 = sLine1 & "A20,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A20,40,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine2 = "Length: " & Format(Val(sPartLen), "0.000")
                     sLine1 = sLine1 & "A420,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
                     sLine2 = "Finish: " & Finish
-                    sLine1 = sLine1 & "A420,70,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A420,70,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine2 = "Desc: " & Left(TEXTRACT(RemField, 6, "^"), 20)
-                    sLine1 = sLine1 & "A420,100,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A420,100,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine2 = "Stick ID: " & Left(TEXTRACT(RemField, 7, "^"), 20)
-                    sLine1 = sLine1 & "A420,130,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A420,130,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
 
                     nIndex = InStr(BinID, "_")
                     If nIndex Then
                         PartialBarcode = Right(BinID, Len(BinID) - nIndex)
-                        sLine1 = sLine1 & "B20,70,0,3,3,7,55,B,""" & PartialBarcode & """" & vbCrLf
+                        sLine1 = sLine1 & "B20,70,0,3,3,7,55,B,""" & EplText(PartialBarcode) & """" & vbCrLf
                     End If
 
                     sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    Pattern:" & sPattern
-                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                     sLine1 = sLine1 & "P" & Qty & vbCrLf
                     WriteToPrntr(sLine1, "LABEL-" & Qty, "LPT1")
                     Exit Sub
@@ -360,10 +360,10 @@ Partial Module TPSUTIL
                                 Else
                                     sLine2 = "FR: " & Mid(OrderName, 1, 20) & ":" & Mid(TEXTRACT(RemField, 2, "^"), 1, 20)
                                 End If
-                                sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine2 = "PC:" & PartName & "     " & Finish
-                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
-                                sLine1 = sLine1 & "A25,70,0,3,1,2,N,""USE: " & Mid(TEXTRACT(RemField, 1, "^"), 1, 40) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,70,0,3,1,2,N,""USE: " & EplText(Mid(TEXTRACT(RemField, 1, "^"), 1, 40)) & """" & vbCrLf
                                 sLine1 = sLine1 & "A25,110,0,4,2,2,N,""" & sPartLen & " in""" & vbCrLf
                                 ' Spaces are removed before the first 10 characters are kept. For
                                 ' example "AB 12 345678 9" becomes "AB12345678", and that value is
@@ -371,11 +371,11 @@ Partial Module TPSUTIL
                                 Dim BinNum As String = Left(Replace(BinID, " ", ""), 10)
 
                                 If True Then      'TRUE FORCES BARCODE TO PRINT ON TOP.
-                                    sLine1 = sLine1 & "B420,40,0,3,2,5,60,Y,""" & BinNum & """" & vbCrLf
+                                    sLine1 = sLine1 & "B420,40,0,3,2,5,60,Y,""" & EplText(BinNum) & """" & vbCrLf
                                 End If
-                                sLine1 = sLine1 & "A375,110,0,2,2,2,R,"" BIN:" & BinNum & """" & vbCrLf
+                                sLine1 = sLine1 & "A375,110,0,2,2,2,R,"" BIN:" & EplText(BinNum) & """" & vbCrLf
                                 sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    Pattern:" & sPattern
-                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine1 = sLine1 & "P" & Qty & vbCrLf
                                 WriteToPrntr(sLine1, "LABEL-" & Qty, "LPT1")
                             Else                                         'alternate format
@@ -387,21 +387,21 @@ Partial Module TPSUTIL
                                 sLine1 = sLine1 & "D9" & vbCrLf
                                 sLine1 = sLine1 & "ZB" & vbCrLf
                                 sLine2 = Left(OrderName, 20) & "  " & Left(TEXTRACT(RemField, 3, "^"), 20)
-                                sLine1 = sLine1 & "A25,0,0,1,2,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,0,0,1,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine2 = PartName & "   " & Finish
-                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine2 = Left(TEXTRACT(RemField, 6, "^"), 18)
-                                sLine1 = sLine1 & "A535,88,0,2,1,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A535,88,0,2,1,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine1 = sLine1 & "A25,70,0,3,2,2,N,""" & sPartLen & """" & vbCrLf
 
                                 nIndex = InStr(BinID, "_")
                                 If nIndex Then
                                     TextBarCode = BinID
                                     PartialBarcode = Right(BinID, Len(BinID) - nIndex)
-                                    sLine1 = sLine1 & "A535,130,0,2,2,2,R,""" & TextBarCode & """" & vbCrLf
-                                    sLine1 = sLine1 & "B530,28,0,3,2,5,48,N,""" & PartialBarcode & """" & vbCrLf
+                                    sLine1 = sLine1 & "A535,130,0,2,2,2,R,""" & EplText(TextBarCode) & """" & vbCrLf
+                                    sLine1 = sLine1 & "B530,28,0,3,2,5,48,N,""" & EplText(PartialBarcode) & """" & vbCrLf
                                 Else
-                                    sLine1 = sLine1 & "A535,130,0,2,2,2,R,""" & BinID & """" & vbCrLf
+                                    sLine1 = sLine1 & "A535,130,0,2,2,2,R,""" & EplText(BinID) & """" & vbCrLf
                                 End If
                                 sLine2 = Left(TEXTRACT(RemField, 2, "^"), 20) _
                                 & "-" _
@@ -409,10 +409,10 @@ Partial Module TPSUTIL
                                 & "-" _
                                 & TEXTRACT(RemField, 7, "^")
 
-                                sLine1 = sLine1 & "A25,120,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,120,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
 
                                 sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    Pattern:" & sPattern
-                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine1 = sLine1 & "P" & Qty & vbCrLf
                                 WriteToPrntr(sLine1, "LABEL-" & Qty, "LPT1")
                             End If
@@ -441,19 +441,19 @@ Partial Module TPSUTIL
                                     sLine2 = "FR: " & Mid(TEXTRACT(OrderName, Index, "\"), 1, 20) & ":" & Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 2, "^"), 1, 20)
                                 End If
 
-                                sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine2 = "PC:" & PartName & "     " & Finish
-                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
-                                sLine1 = sLine1 & "A25,70,0,3,1,2,N,""USE: " & Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 1, 40) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,70,0,3,1,2,N,""USE: " & EplText(Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 1, 40)) & """" & vbCrLf
                                 sLine1 = sLine1 & "A25,110,0,4,2,2,N,""" & sPartLen & " in""" & vbCrLf
                                 Dim BinNum As String = Left(Replace(TEXTRACT(BinID, Index, "\"), " ", ""), 10)
 
                                 If True Then      'TRUE FORCES BARCODE TO PRINT ON TOP.
-                                    sLine1 = sLine1 & "B420,40,0,3,2,5,60,Y,""" & BinNum & """" & vbCrLf
+                                    sLine1 = sLine1 & "B420,40,0,3,2,5,60,Y,""" & EplText(BinNum) & """" & vbCrLf
                                 End If
-                                sLine1 = sLine1 & "A375,110,0,2,2,2,R,"" BIN:" & BinNum & """" & vbCrLf
+                                sLine1 = sLine1 & "A375,110,0,2,2,2,R,"" BIN:" & EplText(BinNum) & """" & vbCrLf
                                 sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    Pattern:" & sPattern
-                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                 ' Each entry in a multi-label job prints exactly one copy, and the
                                 ' entry number becomes the print job name.
                                 sLine1 = sLine1 & "P1" & vbCrLf
@@ -477,19 +477,19 @@ Partial Module TPSUTIL
                                 sLine1 = sLine1 & "D6" & vbCrLf
                                 sLine1 = sLine1 & "ZT" & vbCrLf
                                 sLine2 = "JOB: " & Mid(OrderName, 1, 20) & "  FR:" & Mid(TEXTRACT(RemField, 2, "^"), 1, 20)
-                                sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine2 = "PartName:" & PartName & "     " & Finish
-                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
-                                sLine1 = sLine1 & "A25,70,0,3,1,2,N,""FAB: " & Mid(TEXTRACT(RemField, 1, "^"), 1, 40) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,70,0,3,1,2,N,""FAB: " & EplText(Mid(TEXTRACT(RemField, 1, "^"), 1, 40)) & """" & vbCrLf
                                 sLine1 = sLine1 & "A25,110,0,4,2,2,N,""" & sPartLen & " in""" & vbCrLf
                                 Dim BinNum As String = Left(Replace(BinID, " ", ""), 10)
 
                                 If True Then      'TRUE FORCES BARCODE TO PRINT ON TOP.
-                                    sLine1 = sLine1 & "A450,110,0,2,2,2,R,""SKID:" & BinNum & """" & vbCrLf
-                                    sLine1 = sLine1 & "B450,50,0,3,2,5,50,Y,""" & BinNum & """" & vbCrLf
+                                    sLine1 = sLine1 & "A450,110,0,2,2,2,R,""SKID:" & EplText(BinNum) & """" & vbCrLf
+                                    sLine1 = sLine1 & "B450,50,0,3,2,5,50,Y,""" & EplText(BinNum) & """" & vbCrLf
                                 End If
                                 sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    S/L:" & sPattern
-                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine1 = sLine1 & "P" & Qty & vbCrLf
                                 WriteToPrntr(sLine1, "LABEL-" & Qty, "LPT1")
                                 Wait(0.01)
@@ -510,19 +510,19 @@ Partial Module TPSUTIL
                                     ' A "^" is appended to the entry before field 2 is read for
                                     ' the FR text.
                                     sLine2 = "JOB:" & Mid(TEXTRACT(OrderName, Index, "\"), 1, 20) & " FR:" & Mid(TEXTRACT(TEXTRACT(RemField, Index, "\") & "^", 2, "^"), 1, 20)
-                                    sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,0,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                     sLine2 = "PartName:" & PartName & "     " & Finish
-                                    sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & sLine2 & """" & vbCrLf
-                                    sLine1 = sLine1 & "A25,70,0,3,1,2,N,""FAB: " & Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 1, 40) & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,40,0,3,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,70,0,3,1,2,N,""FAB: " & EplText(Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 1, 40)) & """" & vbCrLf
                                     sLine1 = sLine1 & "A25,110,0,4,2,2,N,""" & sPartLen & " in""" & vbCrLf
                                     Dim BinNum As String = Left(Replace(TEXTRACT(BinID, Index, "\"), " ", ""), 10)
 
                                     If True Then      'TRUE FORCES BARCODE TO PRINT ON TOP.
-                                        sLine1 = sLine1 & "A450,110,0,2,2,2,R,"" SKID:" & BinNum & """" & vbCrLf
-                                        sLine1 = sLine1 & "B450,50,0,3,2,5,50,Y,""" & BinNum & """" & vbCrLf
+                                        sLine1 = sLine1 & "A450,110,0,2,2,2,R,"" SKID:" & EplText(BinNum) & """" & vbCrLf
+                                        sLine1 = sLine1 & "B450,50,0,3,2,5,50,Y,""" & EplText(BinNum) & """" & vbCrLf
                                     End If
                                     sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    S/L:" & sPattern
-                                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                     sLine1 = sLine1 & "P1" & vbCrLf
                                     WriteToPrntr(sLine1, "LABEL-" & Index, "LPT1")
                                     Index = Index + 1
@@ -539,16 +539,16 @@ Partial Module TPSUTIL
                                 sLine1 = sLine1 & "D6" & vbCrLf
                                 sLine1 = sLine1 & "ZT" & vbCrLf
                                 sLine2 = "PT# " & OrderName
-                                sLine1 = sLine1 & "A15,0,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A15,0,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 ' The part name is cut to 8 characters for the DIE# text.
                                 sLine2 = "O.L. " & sPartLen & "  DIE# " & Mid(PartName, 1, 8)
-                                sLine1 = sLine1 & "A350,0,0,3,1,2,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A350,0,0,3,1,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                 ' RemField is split into two 50-character lines, characters 1 to
                                 ' 50 and 51 to 100. Anything past 100 characters is not printed.
-                                sLine1 = sLine1 & "A25,50,0,2,1,2,N,""" & Mid(RemField, 1, 50) & """" & vbCrLf
-                                sLine1 = sLine1 & "A25,100,0,2,1,2,N,""" & Mid(RemField, 51, 50) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,50,0,2,1,2,N,""" & EplText(Mid(RemField, 1, 50)) & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,100,0,2,1,2,N,""" & EplText(Mid(RemField, 51, 50)) & """" & vbCrLf
                                 sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm")
-                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                 sLine1 = sLine1 & "P" & Qty & vbCrLf
                                 WriteToPrntr(sLine1, "LABEL-" & Qty, "LPT1")
                                 Wait(0.01)
@@ -566,13 +566,13 @@ Partial Module TPSUTIL
                                     sLine1 = sLine1 & "D6" & vbCrLf
                                     sLine1 = sLine1 & "ZT" & vbCrLf
                                     sLine2 = "PT# " & Mid(TEXTRACT(OrderName, Index, "\"), 1, 20)
-                                    sLine1 = sLine1 & "A15,0,0,3,2,2,N,""" & sLine2 & """" & vbCrLf
+                                    sLine1 = sLine1 & "A15,0,0,3,2,2,N,""" & EplText(sLine2) & """" & vbCrLf
                                     sLine2 = "O.L. " & sPartLen & "  DIE# " & Mid(PartName, 1, 8)
-                                    sLine1 = sLine1 & "A350,0,0,3,1,2,N,""" & sLine2 & """" & vbCrLf
-                                    sLine1 = sLine1 & "A25,50,0,2,1,2,N,""" & Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 1, 50) & """" & vbCrLf
-                                    sLine1 = sLine1 & "A25,100,0,2,1,2,N,""" & Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 51, 50) & """" & vbCrLf
+                                    sLine1 = sLine1 & "A350,0,0,3,1,2,N,""" & EplText(sLine2) & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,50,0,2,1,2,N,""" & EplText(Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 1, 50)) & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,100,0,2,1,2,N,""" & EplText(Mid(TEXTRACT(TEXTRACT(RemField, Index, "\"), 1, "^"), 51, 50)) & """" & vbCrLf
                                     sLine2 = Mfg(0) & "  " & Format(Today, "MM/dd/yy") & "  " & Format(Now, "HH:mm") & "    S/L:" & sPattern
-                                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & sLine2 & """" & vbCrLf
+                                    sLine1 = sLine1 & "A25,160,0,2,1,1,N,""" & EplText(sLine2) & """" & vbCrLf
                                     sLine1 = sLine1 & "P1" & vbCrLf
                                     WriteToPrntr(sLine1, "LABEL-" & Index, "LPT1")
                                     Index = Index + 1

@@ -21,6 +21,14 @@ Partial Module TPSUTIL
 
 
     ''' <summary>
+    ''' Escapes text for the quoted data of an EPL2 A or B command: a backslash becomes \\ and a
+    ''' double quote becomes \", so 36" prints as 36" instead of ending the field early.
+    ''' </summary>
+    Public Function EplText(ByVal Text As String) As String
+        Return Replace(Replace(Text, "\", "\\"), """", "\""")
+    End Function
+
+    ''' <summary>
     ''' Prints one label for a cut-list row, or delegates to the custom label when the part's
     ''' extrusion has one. Prints nothing when no row matches the PKey.
     ''' </summary>
@@ -87,16 +95,16 @@ Partial Module TPSUTIL
             myQ = 3.75
 
             'Description/Part
-            StrPrintLine &= "A20,55,0,4,1,1,N,""" & PartNumber & """" & vbCrLf
-            StrPrintLine &= "A20,80,0,4,1,1,N,""" & NullCheckStr(dv(0).Item("PartDescription")) & """" & vbCrLf
-            StrPrintLine &= "A20,105,0,3,1,1,N,""" & NullCheckStr(dv(0).Item("ProductLine")) & """" & vbCrLf
-            StrPrintLine &= "A20,130,0,4,1,1,N,""" & NullCheckStr(dv(0).Item("Finish")) & """" & vbCrLf
+            StrPrintLine &= "A20,55,0,4,1,1,N,""" & EplText(PartNumber) & """" & vbCrLf
+            StrPrintLine &= "A20,80,0,4,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("PartDescription"))) & """" & vbCrLf
+            StrPrintLine &= "A20,105,0,3,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("ProductLine"))) & """" & vbCrLf
+            StrPrintLine &= "A20,130,0,4,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("Finish"))) & """" & vbCrLf
             StrPrintLine &= "A20,160,0,2,1,1,N,""" & Now.ToString & """" & vbCrLf
             ' The "#.###" format prints zero as an empty string, so a missing width shows as " x
             ' 36".
             StrPrintLine &= "A375,55,0,3,1,1,R,""" & NullCheckNum(dv(0).Item("WindowWidth"), 0).ToString("#.###") & " x " & NullCheckNum(dv(0).Item("WindowHeight"), 0).ToString("#.###") & """" & vbCrLf
 
-            StrPrintLine = StrPrintLine & "A530,10,0,4,1,1,N,""" & NullCheckStr(dv(0).Item("Balance")) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A530,10,0,4,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("Balance"))) & """" & vbCrLf
             Dim TE As String = NullCheckStr(dv(0).Item("ToolingCode"))
             ' Left-pads ToolingCode with zeros to at least four characters. For example "7"
             ' becomes "0007", while "12345" is left unchanged.
@@ -105,13 +113,13 @@ Partial Module TPSUTIL
             Next
             ' Barcode data is width, height, then tooling code. For example, 24.5 by 36 with tool
             ' 7 encodes "024.500036.0000007". Values of 1000 or more widen their field.
-            StrPrintLine = StrPrintLine & "B375,130,0,3,1,3,48,N,""" & NullCheckNum(dv(0).Item("WindowWidth"), 0).ToString("000.000") & NullCheckNum(dv(0).Item("WindowHeight"), 0).ToString("000.000") & TE & """" & vbCrLf
-            StrPrintLine = StrPrintLine & "A375,105,0,4,1,1,R,""" & NullCheckStr(dv(0).Item("ProjectName")) & """" & vbCrLf
-            StrPrintLine = StrPrintLine & "A425,90,0,1,1,1,N,""" & NullCheckStr(dv(0).Item("QASetting2")) & """" & vbCrLf
-            StrPrintLine = StrPrintLine & "A700,55,0,4,1,1,R,""" & NullCheckStr(dv(0).Item("BIN_INFO")) & """" & vbCrLf
-            StrPrintLine = StrPrintLine & "A635,10,0,4,1,1,N,""" & "" & NullCheckStr(dv(0).Item("BATCH")) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "B375,130,0,3,1,3,48,N,""" & NullCheckNum(dv(0).Item("WindowWidth"), 0).ToString("000.000") & NullCheckNum(dv(0).Item("WindowHeight"), 0).ToString("000.000") & EplText(TE) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A375,105,0,4,1,1,R,""" & EplText(NullCheckStr(dv(0).Item("ProjectName"))) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A425,90,0,1,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("QASetting2"))) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A700,55,0,4,1,1,R,""" & EplText(NullCheckStr(dv(0).Item("BIN_INFO"))) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A635,10,0,4,1,1,N,""" & "" & EplText(NullCheckStr(dv(0).Item("BATCH"))) & """" & vbCrLf
 
-            StrPrintLine = StrPrintLine & "A380,55,0,4,1,1,R,""" & NullCheckStr(dv(0).Item("LockSetting")) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A380,55,0,4,1,1,R,""" & EplText(NullCheckStr(dv(0).Item("LockSetting"))) & """" & vbCrLf
 
             ' BRIVATIA labels show the length as a decimal at x=445. Other labels show it as a
             ' fraction at x=325. On the Fab6FabJob screen, FabRun.LabelOffset is added to the
@@ -129,10 +137,10 @@ Partial Module TPSUTIL
                     StrPrintLine = StrPrintLine & "A325,10,0,3,2,2,N,""" & FRAC(NullCheckNum(dv(0).Item("LENGTH"), 0), False) & """" & vbCrLf
                 End If
             End If
-            StrPrintLine = StrPrintLine & "A250,55,0,4,1,1,N,""" & NullCheckStr(dv(0).Item("PartRouting")) & """" & vbCrLf
-            StrPrintLine = StrPrintLine & "A375,80,0,4,1,1,N,""" & NullCheckStr(dv(0).Item("QASetting1")) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A250,55,0,4,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("PartRouting"))) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "A375,80,0,4,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("QASetting1"))) & """" & vbCrLf
 
-            StrPrintLine = StrPrintLine & "B20,0,0,1,2,4,48,N,""" & NullCheckStr(dv(0).Item("ProjectName")) & """" & vbCrLf
+            StrPrintLine = StrPrintLine & "B20,0,0,1,2,4,48,N,""" & EplText(NullCheckStr(dv(0).Item("ProjectName"))) & """" & vbCrLf
 
             ' Prints one copy per call regardless of the row's QTY.
             Qty = 1
@@ -152,7 +160,7 @@ Partial Module TPSUTIL
                     StrPrintLine = StrPrintLine & "q800" + vbCrLf
                     StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
                     StrPrintLine = StrPrintLine & "ZB" + vbCrLf
-                    StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & NullCheckStr(dv(0).Item("ReinforcementCode")).ToUpper & """" + vbCrLf
+                    StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("ReinforcementCode")).ToUpper) & """" + vbCrLf
                     StrPrintLine = StrPrintLine & "P1" & vbCrLf
                     SendStringToPrinter("TPS1", StrPrintLine)
                 End If
@@ -169,7 +177,7 @@ Partial Module TPSUTIL
                     If NullCheckStr(dv(0).Item("QASetting1")).ToUpper.Trim.Contains("NO FLANGE") Then
                         dv(0).Item("QASetting1") = "REMOVE FLANGE"
                     End If
-                    StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & NullCheckStr(dv(0).Item("QASetting1")).ToUpper & """" + vbCrLf
+                    StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("QASetting1")).ToUpper) & """" + vbCrLf
                     StrPrintLine = StrPrintLine & "P1" & vbCrLf
                     SendStringToPrinter("TPS1", StrPrintLine)
                 Else
@@ -185,7 +193,7 @@ Partial Module TPSUTIL
                         If NullCheckStr(dv(0).Item("QASetting1")).ToUpper.Trim.Contains("NO FLANGE") Then
                             dv(0).Item("QASetting1") = "REMOVE FLANGE"
                         End If
-                        StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & NullCheckStr(dv(0).Item("QASetting1")).ToUpper & """" + vbCrLf
+                        StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("QASetting1")).ToUpper) & """" + vbCrLf
                         StrPrintLine = StrPrintLine & "P1" & vbCrLf
                         SendStringToPrinter("TPS1", StrPrintLine)
                     End If
@@ -201,7 +209,7 @@ Partial Module TPSUTIL
                     If NullCheckStr(dv(0).Item("QASetting2")).ToUpper.Trim.Contains("NO FLANGE") Then
                         dv(0).Item("QASetting2") = "REMOVE FLANGE"
                     End If
-                    StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & NullCheckStr(dv(0).Item("QASetting2")).ToUpper & """" + vbCrLf
+                    StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("QASetting2")).ToUpper) & """" + vbCrLf
                     StrPrintLine = StrPrintLine & "P1" & vbCrLf
                     SendStringToPrinter("TPS1", StrPrintLine)
                 Else
@@ -218,7 +226,7 @@ Partial Module TPSUTIL
                         If NullCheckStr(dv(0).Item("QASetting2")).ToUpper.Trim = "NO FLANGE" Then
                             dv(0).Item("QASetting2") = "REMOVE FLANGE"
                         End If
-                        StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & NullCheckStr(dv(0).Item("QASetting2")).ToUpper & """" + vbCrLf
+                        StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("QASetting2")).ToUpper) & """" + vbCrLf
                         StrPrintLine = StrPrintLine & "P1" & vbCrLf
                         SendStringToPrinter("TPS1", StrPrintLine)
                     End If

@@ -34,7 +34,7 @@ Partial Module TPSUTIL
             Dim CustVals As DataView = GetDataView("SELECT * FROM Extrusion WHERE PART_Name = '" & Replace(ProjectName, "'", "''") & "'", DataDB)
             ' An empty CustomLabel, or no Extrusion row for the part, selects the standard layout;
             ' CustVals also feeds custom fields.
-            If CustVals.Count > 0 Then LabelName = CustVals(0)("CustomLabel")
+            If CustVals.Count > 0 Then LabelName = NullCheckStr(CustVals(0)("CustomLabel"))
 
             NumPcs = NullCheckStr(iRecs(0)("QTY"))
 
@@ -58,10 +58,10 @@ Partial Module TPSUTIL
                     ' Field lines follow the same order the custom layout reads from LabelFields:
                     ' horizontal, vertical, rotation, font, horizontal size, vertical size, then
                     ' the Image slot.
-                    zpl0 = zpl0 & "A25,55,0,4,1,1,N," & Chr(34) & ProjectName & Chr(34) & vbCrLf
-                    zpl0 = zpl0 & "A25,80,0,4,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("PartDescription")) & Chr(34) & vbCrLf
-                    zpl0 = zpl0 & "A25,105,0,3,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("ProductLine")) & Chr(34) & vbCrLf
-                    zpl0 = zpl0 & "A25,130,0,4,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("Finish")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A25,55,0,4,1,1,N," & Chr(34) & EplText(ProjectName) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A25,80,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("PartDescription"))) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A25,105,0,3,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("ProductLine"))) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A25,130,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("Finish"))) & Chr(34) & vbCrLf
 
                     zpl0 = zpl0 & "A25,160,0,2,1,1,N," & Chr(34) & Now.ToString & Chr(34) & vbCrLf
                     zpl0 = zpl0 & "A125,130,0,2,1,1,R," & Chr(34) & FRAC(NullCheckNum(iRecs(0)("WindowWidth"))) & " x " & FRAC(NullCheckNum(iRecs(0)("WindowHeight"))) & Chr(34) & vbCrLf
@@ -69,22 +69,22 @@ Partial Module TPSUTIL
                     ' The default is written into the row itself, so the next read of Balance
                     ' returns "Balance".
                     If NullCheckStr(iRecs(0)("Balance")) = "" Then iRecs(0)("Balance") = "Balance"
-                    zpl0 = zpl0 & "A250,80,0,4,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("Balance")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A250,80,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("Balance"))) & Chr(34) & vbCrLf
                     ' This barcode joins the raw width, height and ToolingCode with pipes, for
                     ' example 36.5|48|T1, unlike the text above it, which shows width and height
                     ' as fractions.
-                    zpl0 = zpl0 & "B375,130,0,3,2,5,48,N," & Chr(34) & NullCheckNum(iRecs(0)("WindowWidth")) & "|" & NullCheckNum(iRecs(0)("WindowHeight")) & "|" & NullCheckStr(iRecs(0)("ToolingCode")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "B375,130,0,3,2,5,48,N," & Chr(34) & NullCheckNum(iRecs(0)("WindowWidth")) & "|" & NullCheckNum(iRecs(0)("WindowHeight")) & "|" & EplText(NullCheckStr(iRecs(0)("ToolingCode"))) & Chr(34) & vbCrLf
 
-                    zpl0 = zpl0 & "A375,105,0,4,1,1,R," & Chr(34) & NullCheckStr(iRecs(0)("ProjectName")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A375,105,0,4,1,1,R," & Chr(34) & EplText(NullCheckStr(iRecs(0)("ProjectName"))) & Chr(34) & vbCrLf
 
-                    zpl0 = zpl0 & "A425,90,0,1,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("QASetting2")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A425,90,0,1,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("QASetting2"))) & Chr(34) & vbCrLf
 
-                    zpl0 = zpl0 & "A500,55,0,4,1,1,R," & Chr(34) & NullCheckStr(iRecs(0)("ReinforcementCode")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A500,55,0,4,1,1,R," & Chr(34) & EplText(NullCheckStr(iRecs(0)("ReinforcementCode"))) & Chr(34) & vbCrLf
 
-                    zpl0 = zpl0 & "A700,55,0,4,1,1,R," & Chr(34) & NullCheckStr(iRecs(0)("BIN_INFO")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A700,55,0,4,1,1,R," & Chr(34) & EplText(NullCheckStr(iRecs(0)("BIN_INFO"))) & Chr(34) & vbCrLf
 
-                    zpl0 = zpl0 & "A625,10,0,4,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("BATCH")) & Chr(34) & vbCrLf
-                    zpl0 = zpl0 & "A380,55,0,4,1,1,R," & Chr(34) & NullCheckStr(iRecs(0)("LockSetting")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A625,10,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("BATCH"))) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A380,55,0,4,1,1,R," & Chr(34) & EplText(NullCheckStr(iRecs(0)("LockSetting"))) & Chr(34) & vbCrLf
                     ' Only the printed length text gets FabRun.LabelOffset, and only on the
                     ' Fab6FabJob screen.
                     If CurScreen = ShowScreenTypes.Fab6FabJob Then
@@ -94,13 +94,13 @@ Partial Module TPSUTIL
                         zpl0 = zpl0 & "A300,10,0,3,2,2,N," & Chr(34) & FRAC(NullCheckNum(iRecs(0)("LENGTH"))) & Chr(34) & vbCrLf
 
                     End If
-                    zpl0 = zpl0 & "A250,55,0,4,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("PartRouting")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A250,55,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("PartRouting"))) & Chr(34) & vbCrLf
                     ' As with Balance, the default "Standard" is stored in the row before it is
                     ' read.
                     If NullCheckStr(iRecs(0)("QASetting1")) = "" Then iRecs(0)("QASetting1") = "Standard"
-                    zpl0 = zpl0 & "A105,105,0,4,1,1,N," & Chr(34) & NullCheckStr(iRecs(0)("QASetting1")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A105,105,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("QASetting1"))) & Chr(34) & vbCrLf
 
-                    zpl0 = zpl0 & "B25,0,0,3,1,3,48,N," & Chr(34) & NullCheckStr(iRecs(0)("ProjectName")) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "B25,0,0,3,1,3,48,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("ProjectName"))) & Chr(34) & vbCrLf
 
                     ' One copy is printed per call whatever QTY holds, and the P line must stay
                     ' after every field line.
@@ -173,18 +173,18 @@ Partial Module TPSUTIL
                                     ' Barcode parameters follow the LabelBarcodes column order:
                                     ' horizontal, vertical, rotation, barcode, bar, wide bar,
                                     ' height, then N before the quoted data.
-                                    zpl0 = zpl0 & "B" & lblbc(0)("Horizontal") & "," & lblbc(0)("Vertical") & "," & lblbc(0)("Rotation") & "," & lblbc(0)("Barcode") & "," & lblbc(0)("Bar") & "," & lblbc(0)("WideBar") & "," & lblbc(0)("Height") & ",N,""" & values & """" & vbCrLf
+                                    zpl0 = zpl0 & "B" & lblbc(0)("Horizontal") & "," & lblbc(0)("Vertical") & "," & lblbc(0)("Rotation") & "," & lblbc(0)("Barcode") & "," & lblbc(0)("Bar") & "," & lblbc(0)("WideBar") & "," & lblbc(0)("Height") & ",N,""" & EplText(values) & """" & vbCrLf
                                 Else
                                     'ZPL Code for a regular field goes here
-                                    zpl0 = zpl0 & "A" & lblfields(Rw)("Horizontal") & "," & lblfields(Rw)("Vertical") & "," & lblfields(Rw)("Rotation") & "," & lblfields(Rw)("Font") & "," & lblfields(Rw)("HSize") & "," & lblfields(Rw)("VSize") & "," & lblfields(Rw)("Image") & ",""" & values & """" & vbCrLf
+                                    zpl0 = zpl0 & "A" & lblfields(Rw)("Horizontal") & "," & lblfields(Rw)("Vertical") & "," & lblfields(Rw)("Rotation") & "," & lblfields(Rw)("Font") & "," & lblfields(Rw)("HSize") & "," & lblfields(Rw)("VSize") & "," & lblfields(Rw)("Image") & ",""" & EplText(values) & """" & vbCrLf
                                 End If
                             ElseIf CustVals.Table.Columns.Contains(lblfields(Rw)("FieldName")) Then
                                 If NullCheckBool(lblfields(Rw)("IsBarcode")) Then
                                     lblbc = GetDataView("SELECT * FROM LabelBarcodes WHERE LabelID = " & id & " AND BarcodeName = '" & Replace(lblfields(Rw)("FieldName").ToString, "'", "''") & "'", DataDB)
-                                    zpl0 = zpl0 & "B" & lblbc(0)("Horizontal") & "," & lblbc(0)("Vertical") & "," & lblbc(0)("Rotation") & "," & lblbc(0)("Barcode") & "," & lblbc(0)("Bar") & "," & lblbc(0)("WideBar") & "," & lblbc(0)("Height") & ",N,""" & values & """" & vbCrLf
+                                    zpl0 = zpl0 & "B" & lblbc(0)("Horizontal") & "," & lblbc(0)("Vertical") & "," & lblbc(0)("Rotation") & "," & lblbc(0)("Barcode") & "," & lblbc(0)("Bar") & "," & lblbc(0)("WideBar") & "," & lblbc(0)("Height") & ",N,""" & EplText(values) & """" & vbCrLf
                                 Else
                                     'ZPL Code for a regular field goes here
-                                    zpl0 = zpl0 & "A" & lblfields(Rw)("Horizontal") & "," & lblfields(Rw)("Vertical") & "," & lblfields(Rw)("Rotation") & "," & lblfields(Rw)("Font") & "," & lblfields(Rw)("HSize") & "," & lblfields(Rw)("VSize") & "," & lblfields(Rw)("Image") & ",""" & values & """" & vbCrLf
+                                    zpl0 = zpl0 & "A" & lblfields(Rw)("Horizontal") & "," & lblfields(Rw)("Vertical") & "," & lblfields(Rw)("Rotation") & "," & lblfields(Rw)("Font") & "," & lblfields(Rw)("HSize") & "," & lblfields(Rw)("VSize") & "," & lblfields(Rw)("Image") & ",""" & EplText(values) & """" & vbCrLf
                                 End If
                             End If
 
@@ -225,10 +225,10 @@ Partial Module TPSUTIL
 
                             If NullCheckBool(lblfields(Rw)("IsBarcode")) Then
                                 lblbc = GetDataView("SELECT * FROM LabelBarcodes WHERE LabelID = " & id & " AND BarcodeName = '" & Replace(lblfields(Rw)("FieldName").ToString, "'", "''") & "'", DataDB)
-                                zpl0 = zpl0 & "B" & lblbc(0)("Horizontal") & "," & lblbc(0)("Vertical") & "," & lblbc(0)("Rotation") & "," & lblbc(0)("Barcode") & "," & lblbc(0)("Bar") & "," & lblbc(0)("WideBar") & "," & lblbc(0)("Height") & ",N,""" & values & """" & vbCrLf
+                                zpl0 = zpl0 & "B" & lblbc(0)("Horizontal") & "," & lblbc(0)("Vertical") & "," & lblbc(0)("Rotation") & "," & lblbc(0)("Barcode") & "," & lblbc(0)("Bar") & "," & lblbc(0)("WideBar") & "," & lblbc(0)("Height") & ",N,""" & EplText(values) & """" & vbCrLf
                             Else
                                 'ZPL Code for a regular field goes here
-                                zpl0 = zpl0 & "A" & lblfields(Rw)("Horizontal") & "," & lblfields(Rw)("Vertical") & "," & lblfields(Rw)("Rotation") & "," & lblfields(Rw)("Font") & "," & lblfields(Rw)("HSize") & "," & lblfields(Rw)("VSize") & "," & lblfields(Rw)("Image") & ",""" & values & """" & vbCrLf
+                                zpl0 = zpl0 & "A" & lblfields(Rw)("Horizontal") & "," & lblfields(Rw)("Vertical") & "," & lblfields(Rw)("Rotation") & "," & lblfields(Rw)("Font") & "," & lblfields(Rw)("HSize") & "," & lblfields(Rw)("VSize") & "," & lblfields(Rw)("Image") & ",""" & EplText(values) & """" & vbCrLf
                             End If
                         End If
 

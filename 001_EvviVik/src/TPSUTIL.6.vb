@@ -61,24 +61,24 @@ Partial Module TPSUTIL
             Spacing = 3.75
 
             ' Text fields take the form A x,y,rotation,font,width multiplier,height multiplier,N
-            ' or R for reverse,"data". The data sits between Chr(34) quotes, so a value must not
-            ' contain a double quote.
-            DataToPrint = DataToPrint & "A25,55,0,4,1,1,N," & Chr(34) & strFirstString & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A25,80,0,4,1,1,N," & Chr(34) & NullCheckStr(dvList(0).Item("PartDescription")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A25,105,0,3,1,1,N," & Chr(34) & NullCheckStr(dvList(0).Item("ProductLine")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A25,130,0,4,1,1,N," & Chr(34) & NullCheckStr(dvList(0).Item("Finish")) & Chr(34) & vbNewLine
+            ' or R for reverse,"data". The data sits between Chr(34) quotes, so text goes through
+            ' EplText, which escapes its double quotes and backslashes.
+            DataToPrint = DataToPrint & "A25,55,0,4,1,1,N," & Chr(34) & EplText(strFirstString) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,80,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("PartDescription"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,105,0,3,1,1,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("ProductLine"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,130,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("Finish"))) & Chr(34) & vbNewLine
             DataToPrint = DataToPrint & "A25,160,0,2,1,1,N," & Chr(34) & Now.ToString & Chr(34) & vbNewLine
             DataToPrint = DataToPrint & "A125,130,0,2,1,1,R," & Chr(34) & FRAC(NullCheckNum(dvList(0).Item("WindowWidth"), 0), False) & " x " &
             FRAC(NullCheckNum(dvList(0).Item("WindowHeight"), 0), False) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A375,105,0,4,1,1,R," & Chr(34) & NullCheckStr(dvList(0).Item("ProjectName")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A700,55,0,4,1,1,R," & Chr(34) & NullCheckStr(dvList(0).Item("BIN_INFO")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A625,10,0,4,1,1,N," & Chr(34) & NullCheckStr(dvList(0).Item("BATCH")) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A375,105,0,4,1,1,R," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("ProjectName"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A700,55,0,4,1,1,R," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("BIN_INFO"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A625,10,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("BATCH"))) & Chr(34) & vbNewLine
             DataToPrint = DataToPrint & "A280,55,0,4,1,1,R," & Chr(34) & "" & Chr(34) & vbNewLine
             DataToPrint = DataToPrint & "A300,10,0,3,2,2,N," & Chr(34) & FRAC(NullCheckNum(dvList(0).Item("LENGTH"), 0), False) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A250,55,0,4,1,1,N," & Chr(34) & NullCheckStr(dvList(0).Item("PartRouting")) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A250,55,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("PartRouting"))) & Chr(34) & vbNewLine
 
             '   Barcode
-            DataToPrint = DataToPrint & "B25,0,0,3,1,3,48,N," & Chr(34) & NullCheckStr(dvList(0).Item("ProjectName")) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "B25,0,0,3,1,3,48,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("ProjectName"))) & Chr(34) & vbNewLine
 
             '   Set Number of Print Cycles
             intI = 1
@@ -94,11 +94,11 @@ Partial Module TPSUTIL
             DataToPrint = DataToPrint & "q800" & vbCrLf
             DataToPrint = DataToPrint & "D9" & vbCrLf
             DataToPrint = DataToPrint & "ZB" & vbCrLf
-            DataToPrint = DataToPrint & "A25,0,0,3,2,2,N," & Chr(34) & NullCheckStr(dvList(0).Item("PartDescription")) & ":" & NullCheckStr(dvList(0).Item("DrillLocation4A")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A25,60,0,3,2,2,N," & Chr(34) & NullCheckStr(dvList(0).Item("DrillLocation1A")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A25,120,0,3,2,2,N," & Chr(34) & NullCheckStr(dvList(0).Item("DrillLocation2A")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A25,180,0,3,2,2,N," & Chr(34) & NullCheckStr(dvList(0).Item("DrillLocation3A")) & Chr(34) & vbNewLine
-            DataToPrint = DataToPrint & "A700,0,0,4,1,1,N," & Chr(34) & NullCheckStr(dvList(0).Item("BIN_INFO")) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,0,0,3,2,2,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("PartDescription"))) & ":" & EplText(NullCheckStr(dvList(0).Item("DrillLocation4A"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,60,0,3,2,2,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("DrillLocation1A"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,120,0,3,2,2,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("DrillLocation2A"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A25,180,0,3,2,2,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("DrillLocation3A"))) & Chr(34) & vbNewLine
+            DataToPrint = DataToPrint & "A700,0,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(dvList(0).Item("BIN_INFO"))) & Chr(34) & vbNewLine
             '   Set Number of Print Cycles
             intI = 1
             DataToPrint = DataToPrint & "P" & intI & vbCrLf
@@ -251,14 +251,14 @@ Printer_err:
         DataToPrint = DataToPrint & "D6" & vbCrLf
         DataToPrint = DataToPrint & "ZB" & vbCrLf
 
-        DataToPrint = DataToPrint & "A20,7,0,3,2,2,N," & Chr(34) & "DROP - " & Rack & Chr(34) & vbNewLine
-        DataToPrint = DataToPrint & "A20,65,0,2,2,2,N," & Chr(34) & Material & Chr(34) & vbNewLine
-        DataToPrint = DataToPrint & "A20,115,0,1,2,2,N," & Chr(34) & Finish & Chr(34) & vbNewLine
+        DataToPrint = DataToPrint & "A20,7,0,3,2,2,N," & Chr(34) & "DROP - " & EplText(Rack) & Chr(34) & vbNewLine
+        DataToPrint = DataToPrint & "A20,65,0,2,2,2,N," & Chr(34) & EplText(Material) & Chr(34) & vbNewLine
+        DataToPrint = DataToPrint & "A20,115,0,1,2,2,N," & Chr(34) & EplText(Finish) & Chr(34) & vbNewLine
         ' DropLength prints in its plain numeric form, not as a fraction: 36.5 prints as 36.5.
         DataToPrint = DataToPrint & "A500,60,0,3,2,2,R," & Chr(34) & DropLength & Chr(34) & vbNewLine
         DataToPrint = DataToPrint & "A620,10,0,2,2,2,N," & Chr(34) & "BIN: " & Bin & Chr(34) & vbNewLine
         Dim strDesc As String = Mfg & " " & Format(Today(), "") & "  " & Format(TimeOfDay(), "HH:mm")
-        DataToPrint = DataToPrint & "A20,165,0,3,1,1,N," & Chr(34) & strDesc & Chr(34) & vbNewLine
+        DataToPrint = DataToPrint & "A20,165,0,3,1,1,N," & Chr(34) & EplText(strDesc) & Chr(34) & vbNewLine
 
         '   Set Number of Print Cycles
         DataToPrint = DataToPrint & "P1" & vbCrLf

@@ -235,8 +235,8 @@ Partial Module TPSUTIL
 
     ''' <summary>
     ''' Writes a length as a whole part plus a fraction in 32nds, or 16ths when Sixteenths is True;
-    ''' metric mode returns a decimal instead. rc9 is ByRef, so the 0.0015 nudge below stays on the
-    ''' caller's variable.
+    ''' metric mode returns a decimal instead. rc9 is ByRef, so the 0.0015 nudge below, and the
+    ''' dropped sign of a negative length, stay on the caller's variable.
     ''' </summary>
     Public Function FRAC(ByRef rc9 As Single, Optional ByRef Sixteenths As Boolean = False) As String
         On Error GoTo ErrorHandler
@@ -256,8 +256,10 @@ Partial Module TPSUTIL
             FRAC = Format(rc9, "###0.0##")
         Else
             Sign = 1
+            ' A negative length is written from its size, with the sign put back in front.
             If rc9 < 0 Then
                 Sign = -1
+                rc9 = -rc9
             End If
             ' Parts drops the remainder, so the nudge stops a value a hair under a mark from
             ' landing on the mark below. Example: 2.5 in 32nds gives 2.5015, 0.5015 * 32 = 16.048,

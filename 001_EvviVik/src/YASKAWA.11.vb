@@ -482,7 +482,7 @@ RetryCircle:
                         If WatchCapture = False Then
                             Wait(0.07!)
                         End If
-                        If RoutWatch.Elapsed.Seconds > ((delta / FeedRate) + 2) Then
+                        If RoutWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
                             RoutWatch.Reset()
 
                             ' Retry clears the run trigger before reprogramming. Skip leaves the
@@ -541,7 +541,7 @@ RetryCircle:
                         If WatchCapture = False Then
                             Wait(0.07!)
                         End If
-                        If RoutWatch.Elapsed.Seconds > ((delta / FeedRate) + 2) Then
+                        If RoutWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
                             RoutWatch.Reset()
 
                             If OptRetry("CIRCLE FAILED. SKIP, OR RETRY?", True) Then

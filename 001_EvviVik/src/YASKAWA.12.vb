@@ -352,8 +352,8 @@ Err_:
                                 Optional ByVal DrillRPM As Single = 10000)
 
         ' This uses the same clearing pattern on the top face with the X and Y axes and tool(1).
-        ' The branches that return with the X and Y moves end at the start corner without cutting
-        ' an outline.
+        ' Only the counterclockwise branch that runs rows along X cuts the outline afterwards; the
+        ' others end at the start corner without one.
         On Error GoTo Err_
 
         'first detect where the drill currently resides
@@ -468,36 +468,36 @@ Err_:
             Else
 
                 'the drill starts at the top right corner.
-                SMDrillMove(mFZ, StartX - Height, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                SMDrillMove(mTX, StartX - Height, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
 
                 'FIRST we need to determine how many tenths we need
-                NumYMoves = CInt(Width / (tool(2).DrillDia - 0.02))
-                LastPiece = CSng(Width Mod (tool(2).DrillDia - 0.02))
+                NumYMoves = CInt(Width / (tool(1).DrillDia - 0.02))
+                LastPiece = CSng(Width Mod (tool(1).DrillDia - 0.02))
 
                 'SECONDLY, starting with the current position, walk down and over following this pattern:
                 'walk down one tenth, then walk over the full Width, walk down another tenth, go back to 0
                 For TenthCount = 0 To NumYMoves - 1
 
-                    LocalY = SMPosition(mFY, False)
-                    SMDrillMove(mFY, CSng(LocalY + (tool(2).DrillDia - 0.02)), FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                    LocalY = SMPosition(mTY, False)
+                    SMDrillMove(mTY, CSng(LocalY + (tool(1).DrillDia - 0.02)), FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
 
                     If TenthCount Mod 2 = 0 Then
-                        SMDrillMove(mFZ, StartX, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                        SMDrillMove(mTX, StartX, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
                     Else
-                        SMDrillMove(mFZ, StartX - Height, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                        SMDrillMove(mTX, StartX - Height, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
                     End If
                 Next TenthCount
 
                 'Add the last piece of the equation
-                LocalY = SMPosition(mFY, False)
+                LocalY = SMPosition(mTY, False)
 
-                SMDrillMove(mFY, LocalY + LastPiece, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
-                SMDrillMove(mFZ, StartX, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
-                SMDrillMove(mFY, StartY, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                SMDrillMove(mTY, LocalY + LastPiece, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                SMDrillMove(mTX, StartX, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
+                SMDrillMove(mTY, StartY, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
 
 
                 'Finally, perform the rectangular cut
-                RoutRectangle("FRONT", Width, Height, FeedRate, DRILL_TOP, False)
+                RoutRectangle("TOP", Width, Height, FeedRate, DrillRPM, False)
             End If
         End If
 

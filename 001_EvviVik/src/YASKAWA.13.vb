@@ -26,16 +26,16 @@ Partial Module YASKAWA
         If Radius * 2 >= Height Then onlyTwoRadius = True
         Select Case FabLocation.ToUpper
             Case "TOP"
-                If Radius = 0.0 Then Radius = tool(DRILL_TOP).DrillDia / 2
+                If Radius = 0.0 Then Radius = tool(1).DrillDia / 2
                 ' Measured against Height plus the drill diameter, since the tool widens the cut.
                 ' Example: Height 0.5, DrillDia 0.25 and Radius 0.375 give 0.75 >= 0.75, so the
                 ' closing line is dropped.
-                If (Radius * 2) >= (Height + tool(DRILL_TOP).DrillDia) Then onlyTwoRadius = True
+                If (Radius * 2) >= (Height + tool(1).DrillDia) Then onlyTwoRadius = True
                 ' Subtracts DrillDia/2 and adds back 0.001, turning the cut's corner radius into
                 ' the radius the tool centre follows. Example: DrillDia 0.25 with Radius 0.5 gives
                 ' 0.376. A defaulted Radius of 0.125 gives 0.001, so a queued arc never has zero
                 ' radius.
-                Radius -= tool(DRILL_TOP).DrillDia / 2 - 0.001
+                Radius -= tool(1).DrillDia / 2 - 0.001
                 ' Both positions are read once before moving, so every stepped target is an
                 ' absolute position measured from the starting centre.
                 Dim LargePosition As Single = SMPosition(mTX, False)
@@ -106,11 +106,11 @@ Partial Module YASKAWA
                         SMDrillMove(mTX, LargePosition, FeedRate, DrillRPM, DRILL_TOP, False, -1, False)
                     End If
                 End If
-            ' Same sizing rules as TOP, using DRILL_FNT's diameter and the mFZ/mFY axes.
+            ' Same sizing rules as TOP, using the front tool's diameter and the mFZ/mFY axes.
             Case "FRONT"
-                If Radius = 0.0 Then Radius = tool(DRILL_FNT).DrillDia / 2
-                If (Radius * 2) >= (Height + tool(DRILL_FNT).DrillDia) Then onlyTwoRadius = True
-                Radius -= tool(DRILL_FNT).DrillDia / 2 - 0.001
+                If Radius = 0.0 Then Radius = tool(2).DrillDia / 2
+                If (Radius * 2) >= (Height + tool(2).DrillDia) Then onlyTwoRadius = True
+                Radius -= tool(2).DrillDia / 2 - 0.001
                 Dim LargePosition As Single = SMPosition(mFZ, False)
                 Dim SmallPosition As Single = SMPosition(mFY, False)
                 ' Equal FEED_LEFT_TO_RIGHT and ClockwiseFront take this branch. It starts toward
@@ -162,11 +162,11 @@ Partial Module YASKAWA
                         SMDrillMove(mFZ, LargePosition, FeedRate, DrillRPM, DRILL_FNT, False, -1, False)
                     End If
                 End If
-            ' Same sizing rules as TOP, using DRILL_BTM's diameter and the mBX/mBY axes.
+            ' Same sizing rules as TOP, using the bottom tool's diameter and the mBX/mBY axes.
             Case "BOTTOM"
-                If Radius = 0.0 Then Radius = tool(DRILL_BTM).DrillDia / 2
-                If (Radius * 2) >= (Height + tool(DRILL_BTM).DrillDia) Then onlyTwoRadius = True
-                Radius -= tool(DRILL_BTM).DrillDia / 2 - 0.001
+                If Radius = 0.0 Then Radius = tool(3).DrillDia / 2
+                If (Radius * 2) >= (Height + tool(3).DrillDia) Then onlyTwoRadius = True
+                Radius -= tool(3).DrillDia / 2 - 0.001
                 Dim LargePosition As Single = SMPosition(mBX, False)
                 Dim SmallPosition As Single = SMPosition(mBY, False)
                 If (FEED_LEFT_TO_RIGHT = False And ClockwiseBottom = False) Or (FEED_LEFT_TO_RIGHT = True And ClockwiseBottom = True) Then
@@ -174,13 +174,13 @@ Partial Module YASKAWA
                         completed = YasClearPathQueue(mBX)
                         Wait(0.05)
                         completed = YasAddPathQueueLine(mBX, 0.0, Width / 2)
-                        completed = YasAddPathQueueLine(mBX, (Height / 2) - Radius, Width / 2)
+                        completed = YasAddPathQueueLine(mBX, (-1 * Height / 2) + Radius, Width / 2)
                         completed = YasAddPathQueueArc(mBX, Radius, 90, 90)
-                        completed = YasAddPathQueueLine(mBX, (Height / 2), (-1 * Width / 2) + Radius)
+                        completed = YasAddPathQueueLine(mBX, (-1 * Height / 2), (-1 * Width / 2) + Radius)
                         completed = YasAddPathQueueArc(mBX, Radius, 180, 90)
-                        completed = YasAddPathQueueLine(mBX, (-1 * Height / 2) + Radius, (-1 * Width / 2))
+                        completed = YasAddPathQueueLine(mBX, (Height / 2) - Radius, (-1 * Width / 2))
                         completed = YasAddPathQueueArc(mBX, Radius, 270, 90)
-                        completed = YasAddPathQueueLine(mBX, (-1 * Height / 2), (Width / 2) - Radius)
+                        completed = YasAddPathQueueLine(mBX, (Height / 2), (Width / 2) - Radius)
                         completed = YasAddPathQueueArc(mBX, Radius, 0, 90)
                         If Not onlyTwoRadius Then completed = YasAddPathQueueLine(mBX, (-1 * Height / 4), Width / 2)
                         Rout_path(mBX, FeedRate)
@@ -219,9 +219,9 @@ Partial Module YASKAWA
             ' Same sizing rules as TOP; BACK's branches trace the sides in the same order as
             ' TOP's.
             Case "BACK"
-                If Radius = 0.0 Then Radius = tool(DRILL_BACK).DrillDia / 2
-                If (Radius * 2) >= (Height + tool(DRILL_BACK).DrillDia) Then onlyTwoRadius = True
-                Radius -= tool(DRILL_BACK).DrillDia / 2 - 0.001
+                If Radius = 0.0 Then Radius = tool(4).DrillDia / 2
+                If (Radius * 2) >= (Height + tool(4).DrillDia) Then onlyTwoRadius = True
+                Radius -= tool(4).DrillDia / 2 - 0.001
                 Dim LargePosition As Single = SMPosition(mBackZ, False)
                 Dim SmallPosition As Single = SMPosition(mBackY, False)
                 If (FEED_LEFT_TO_RIGHT = False And ClockwiseBack = False) Or (FEED_LEFT_TO_RIGHT = True And ClockwiseBack = True) Then

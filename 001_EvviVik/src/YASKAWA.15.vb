@@ -97,14 +97,22 @@ Partial Module YASKAWA
         zone_offset = 0
         old_reading = SMPosition(Motor, False)
 
-        'adjust the target for its zone
-        If Position < 16 Then Position = Position + Zone1Adjust
-        If Position >= 16 And Position < 32 Then Position = Position + Zone2Adjust
-        If Position >= 32 And Position < 48 Then Position = Position + Zone3Adjust
-        If Position >= 48 And Position < 60 Then Position = Position + Zone4Adjust
-        If Position >= 60 And Position < 72 Then Position = Position + Zone5Adjust
-        If Position >= 72 And Position < 96 Then Position = Position + Zone6Adjust
-        If Position >= 96 Then Position = Position + Zone6Adjust
+        'adjust the target for its zone, the one the target is in before any adjustment
+        If Position < 16 Then
+            Position = Position + Zone1Adjust
+        ElseIf Position >= 16 And Position < 32 Then
+            Position = Position + Zone2Adjust
+        ElseIf Position >= 32 And Position < 48 Then
+            Position = Position + Zone3Adjust
+        ElseIf Position >= 48 And Position < 60 Then
+            Position = Position + Zone4Adjust
+        ElseIf Position >= 60 And Position < 72 Then
+            Position = Position + Zone5Adjust
+        ElseIf Position >= 72 And Position < 96 Then
+            Position = Position + Zone6Adjust
+        ElseIf Position >= 96 Then
+            Position = Position + Zone6Adjust
+        End If
 
 ' On a retry, zone_offset carries the previous miss. A nonzero zone_offset also halves the
 ' acceleration and uses Home_Velocity.

@@ -295,7 +295,7 @@ ErrHandler:
 
 
             'Step 2  - Answer the question.  Did we find them all?
-            If count < MotorRows.Count - 1 Then
+            If count < MotorRows.Count Then
                 ' The progress form is closed before the retry prompt. Declining that prompt ends
                 ' the whole application.
                 If My.Forms.m_frmOPTMSG IsNot Nothing Then

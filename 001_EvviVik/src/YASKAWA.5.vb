@@ -227,7 +227,9 @@ Err_Retry:
                 If loop_wait > 10 Then
                     wait_count = wait_count + 1
                     ' Any nonzero home_torque, including the default -1, raises the torque by 2
-                    ' for each attempt. The value reported on failure is the last one tried.
+                    ' for each attempt, from the torque first applied (Home_Strength when
+                    ' home_torque is not above 0). The value reported on failure is the last one
+                    ' tried.
                     If home_torque <> 0 Then 'increase torque
                         If wait_count = 5 Then
                             message = "FIND PART FAILED, TORQUE AT FINAL ATTEMPT: " & home_torque
@@ -236,7 +238,7 @@ Err_Retry:
                             Current_pos = 0
                             Exit Sub
                         Else
-                            home_torque = home_torque + 2
+                            home_torque = If(home_torque > 0, home_torque, Home_Strength(Motor)) + 2
                             completed = YasTriggerTorque(Motor, False)
                             completed = YasSetTorque(Motor, home_torque)
                             completed = YasTriggerTorque(Motor, True)

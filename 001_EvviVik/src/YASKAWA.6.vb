@@ -196,9 +196,13 @@ RESTART:
                 ElseIf SPINDLE_ON > 0 Then
                     ' The loop waits until the reading is within 0.3% under target. For example, a
                     ' target of 12000 waits for at least 11964.1 (12000 / 1.003). A reading above
-                    ' target exits at once because the ratio is then below 1. The only other way
-                    ' out is a reading of exactly 0.
+                    ' target exits at once because the ratio is then below 1. The other ways out
+                    ' are a reading of exactly 0, a stop and a halt.
                     Do While Math.Abs(RPM / SPINDLE_ON) > 1.003
+                        If SMStop(0, False) Then
+                            Exit Sub
+                        End If
+                        If Stop_Button(0) = True Or SystemHalt Then Exit Sub
                         SpindleTimer = 0.05
                         Wait(SpindleTimer)
 

@@ -382,7 +382,7 @@ again:
         Do While Math.Abs(Position - SMPosition(Motor, False)) > Tol(Motor)
             If SMStop(0, False) Then Exit Sub
             If Stop_Button(0) Then Exit Sub
-            If SystemHalt Then GoTo again
+            If SystemHalt Then Exit Sub
             Updated_Oil = False
             If (Not first AndAlso (stoptimer.ElapsedMilliseconds < (TopOilInterval * 1000))) Then
             Else

@@ -318,7 +318,7 @@ Top_Motor_Loop:
             completed = YasReadConnected()
         End If
 
-        If mFound < obRs.Count - 1 Then
+        If mFound < obRs.Count Then
             ' The topmost message form is closed first so the retry prompt is not hidden behind
             ' it.
             If My.Forms.m_frmOPTMSG IsNot Nothing Then

@@ -657,7 +657,7 @@ TRY_AGAIN:
             If Stop_Button(0) Or SystemHalt Then Exit Sub
             completed = YasSetAccelerationStop(Motor, 200)
             completed = YasMotorStop(Motor)
-        Loop Until Math.Abs(YasReadVelocity(Motor)) > 0
+        Loop While Math.Abs(YasReadVelocity(Motor)) > 0
 
         completed = YasSetAccelerationTorque(Motor, accel(Motor))
         completed = YasSetVelocityTorque(Motor, FeedRate)

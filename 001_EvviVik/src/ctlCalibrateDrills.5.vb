@@ -446,10 +446,13 @@ L4:
                         End If
                         Drill_ON(1, tool(1).DrillRPM)
                         ' If the spindle does not reach speed, Stop_Button(0) is set and the
-                        ' routine exits at once, before any drilling.
+                        ' routine stops as the stop button does, before any drilling.
                         If Not CheckDrillVelocity(1, tool(1).DrillRPM) Then
                             OPTMSG("TOP SPINDLE UNABLE TO GET TO SPEED.")
                             Stop_Button(0) = True
+                            Halt_ALL_Runs()
+                            Me.Enabled = True
+                            ResetControls()
                             Exit Sub
                         End If
                         lblStatus.Text = "DRILLING TOP HOLE"
@@ -584,6 +587,9 @@ L4:
                         If Not CheckDrillVelocity(2, tool(2).DrillRPM) Then
                             OPTMSG("FRONT SPINDLE UNABLE TO GET TO SPEED.")
                             Stop_Button(0) = True
+                            Halt_ALL_Runs()
+                            Me.Enabled = True
+                            ResetControls()
                             Exit Sub
                         End If
 
@@ -712,6 +718,9 @@ L4:
                         If Not CheckDrillVelocity(3, tool(3).DrillRPM) Then
                             OPTMSG("BOTTOM SPINDLE UNABLE TO GET TO SPEED.")
                             Stop_Button(0) = True
+                            Halt_ALL_Runs()
+                            Me.Enabled = True
+                            ResetControls()
                             Exit Sub
                         End If
                         lblStatus.Text = "DRILLING BOTTOM HOLE"
@@ -836,6 +845,9 @@ L4:
                         If Not CheckDrillVelocity(4, tool(4).DrillRPM) Then
                             OPTMSG("BACK SPINDLE UNABLE TO GET TO SPEED.")
                             Stop_Button(0) = True
+                            Halt_ALL_Runs()
+                            Me.Enabled = True
+                            ResetControls()
                             Exit Sub
                         End If
                         lblStatus.Text = "DRILLING BACK HOLE"

@@ -393,10 +393,13 @@ RELOAD:
                     End If
                     Drill_ON(1, tool(1).DrillRPM)
                     ' A spindle that does not reach speed ends the run here with Stop_Button(0)
-                    ' set, before any hole is drilled.
+                    ' set, as the stop button does, before any hole is drilled.
                     If CheckDrillVelocity(1, tool(1).DrillRPM) = False Then
                         OPTMSG("TOP SPINDLE UNABLE TO GET TO SPEED.")
                         Stop_Button(0) = True
+                        Halt_ALL_Runs()
+                        Me.Enabled = True
+                        ResetControls()
                         Exit Sub
                     End If
 
@@ -496,6 +499,9 @@ RELOAD:
                     If CheckDrillVelocity(2, tool(2).DrillRPM) = False Then
                         OPTMSG("FRONT SPINDLE UNABLE TO GET TO SPEED.")
                         Stop_Button(0) = True
+                        Halt_ALL_Runs()
+                        Me.Enabled = True
+                        ResetControls()
                         Exit Sub
                     End If
 
@@ -588,6 +594,9 @@ RELOAD:
                     If CheckDrillVelocity(3, tool(3).DrillRPM) = False Then
                         OPTMSG("BOTTOM SPINDLE UNABLE TO GET TO SPEED.")
                         Stop_Button(0) = True
+                        Halt_ALL_Runs()
+                        Me.Enabled = True
+                        ResetControls()
                         Exit Sub
                     End If
 
@@ -687,6 +696,9 @@ RELOAD:
                     If CheckDrillVelocity(4, tool(4).DrillRPM) = False Then
                         OPTMSG("BACK SPINDLE UNABLE TO GET TO SPEED.")
                         Stop_Button(0) = True
+                        Halt_ALL_Runs()
+                        Me.Enabled = True
+                        ResetControls()
                         Exit Sub
                     End If
 

@@ -44,7 +44,7 @@ Partial Public Class ctlFab1JobSelect
                 ' order sends the operator to color selection and ends the click. If nothing
                 ' matches, or ColorMenu is empty, the clearance check below decides the screen.
                 For i As Integer = 0 To dataCM.Count - 1
-                    data.RowFilter = "Name = '" & dataCM(i).Item("PartName") & "' AND Finish = '" & dataCM(i).Item("Finish") & "'"
+                    data.RowFilter = "Name = '" & NullCheckStr(dataCM(i).Item("PartName")).Replace("'", "''") & "' AND Finish = '" & NullCheckStr(dataCM(i).Item("Finish")).Replace("'", "''") & "'"
                     If data.Count > 0 Then
                         ShowScreen(ShowScreenTypes.ColorMenu, True, False, True)
                         btnSelectList.Enabled = True

@@ -161,12 +161,16 @@ Partial Public Class ctlFab1JobSelect
                         Dim dirInfo2 As New DirectoryInfo(NetAddress)
                         Dim aryFi() As System.IO.FileInfo = dirInfo2.GetFiles
                         Dim fi As System.IO.FileInfo
+                        ' The lookups below also see the orders the grid's filter hides, such as
+                        ' completed ones; the filter is put back after them.
+                        Dim sOrderFilter As String = dvOrders.RowFilter
 
                         If Mfg.ToUpper.Contains("EVLETIA") = True Then
                             dvOrders.Sort = "NAME"
                             For Each fi In aryFi
                                 If fi.Extension.ToUpper = ".DAT" Then
                                     dvOrders.Sort = "NAME"
+                                    dvOrders.RowFilter = ""
                                     ' Dropping the last four characters removes ".DAT", so
                                     ' "A123.DAT" is looked up as "A123". Find searches only the
                                     ' current sort key, which is why the view is sorted by NAME
@@ -185,6 +189,7 @@ Partial Public Class ctlFab1JobSelect
                             For Each fi In aryFi
                                 If fi.Extension.ToUpper = ".DAT" Then
                                     dvOrders.Sort = "NAME DESC"
+                                    dvOrders.RowFilter = ""
                                     idx = dvOrders.Find(NullCheckStr(fi.Name.Substring(0, fi.Name.Length - 4)))
                                     If idx = -1 Then
                                         PrideLixMerge(fi.FullName)
@@ -204,6 +209,7 @@ Partial Public Class ctlFab1JobSelect
                                 End If
                             Next
                         End If
+                        dvOrders.RowFilter = sOrderFilter
 
                     End If
 

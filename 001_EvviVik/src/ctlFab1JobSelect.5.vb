@@ -584,9 +584,15 @@ Partial Public Class ctlFab1JobSelect
         Return True
 
 ' Any runtime error, including one from a short line or field, lands here and the method returns
-' False.
+' False. An order already saved is deleted again with its rows, as the checks above do.
 ErrorHandler:
         SafelyDisplayError(Err.Description, "")
+        If OrderID <> 0 Then
+            ExecuteSQL("DELETE FROM ORDERS WHERE PKey = " & OrderID, DataDB)
+            ExecuteSQL("DELETE FROM CUTLIST WHERE OrderID = " & OrderID.ToString, DataDB)
+            ExecuteSQL("DELETE FROM FabData WHERE OrderID = " & OrderID.ToString, DataDB)
+            ExecuteSQL("DELETE FROM ScanList WHERE OrderID = " & OrderID.ToString, DataDB)
+        End If
         Return False
         Resume
     End Function

@@ -204,7 +204,7 @@ err_Renamed:
             If aImportLine.Count < 5 Then Continue For
             'Create Order if it does not yet exist
             Dim sMachine As Integer = 0
-            If iProgressStep = 0 Then
+            If ord = 0 Then
                 OrderDR = oSQL.DT.NewRow
                 ' Single quotes are doubled so the name can sit inside the SQL literal. Answering
                 ' No keeps the duplicate name.

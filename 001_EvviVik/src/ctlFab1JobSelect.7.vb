@@ -203,7 +203,7 @@ Partial Public Class ctlFab1JobSelect
 
             MachineNo = 0
 
-            If i = 0 Then
+            If lOrderID = 0 Then
                 fRow = myOrders.DT.NewRow
                 Dim ds As DataView
                 ' Quotes are doubled for the SQL literal. A name entered in the InputBox is not
@@ -229,7 +229,8 @@ Partial Public Class ctlFab1JobSelect
 
             End If
 
-            If tString.Count < 11 Then Continue For
+            ' A part line needs fields up to 21, which are read below.
+            If tString.Count < 22 Then Continue For
 
             nRow = myCutList.DT.NewRow
             nRow("OrderID") = lOrderID

@@ -459,7 +459,7 @@ CheckPusherPosition:
             End If
             ' On timeout the move is reissued up to four times. A further timeout raises the stop
             ' flags so callers abandon the run.
-            If swCheckPusherTimeOut.Elapsed.Seconds > dCheckPusherTimeOut Then
+            If swCheckPusherTimeOut.Elapsed.TotalSeconds > dCheckPusherTimeOut Then
                 GoTo PusherDidNotGetToPosition
             End If
         Loop

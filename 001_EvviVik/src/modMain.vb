@@ -173,8 +173,8 @@ Module modMain
         PrtStr = PrtStr & "D9" & vbCrLf
         PrtStr = PrtStr & "ZB" & vbCrLf
 
-        PrtStr = PrtStr & "A50,160,0,3,1,1,N," & Chr(34) & OrderName & Chr(34) & vbCrLf
-        PrtStr = PrtStr & "A500,160,0,3,1,1,N," & Chr(34) & PartName & Chr(34) & vbCrLf
+        PrtStr = PrtStr & "A50,160,0,3,1,1,N," & Chr(34) & EplText(OrderName) & Chr(34) & vbCrLf
+        PrtStr = PrtStr & "A500,160,0,3,1,1,N," & Chr(34) & EplText(PartName) & Chr(34) & vbCrLf
 
         ' Each end that is not square takes UL off the printed length once, so with both ends
         ' angled it is reduced twice. For example, BlockLen "48", UL 1.5 and both ends off 90
@@ -225,9 +225,9 @@ Module modMain
         ' UoMformat is used for the length only; the angles are always shown with one decimal.
         Buf = Format(Ln, UoMformat)
         PrtStr = PrtStr & "A155,32,0,2,2,2,N," & Chr(34) & Buf & Chr(34) & vbCrLf
-        PrtStr = PrtStr & "A350,32,0,4,1,1,N," & Chr(34) & BeveledMit & " - HEIGHT: " & HeightStr & Chr(34) & vbCrLf
+        PrtStr = PrtStr & "A350,32,0,4,1,1,N," & Chr(34) & EplText(BeveledMit & " - HEIGHT: " & HeightStr) & Chr(34) & vbCrLf
 
-        PrtStr = PrtStr & "B160,75,0,3,3,5,50,B," & Chr(34) & BinSuffix & Chr(34) & vbCrLf
+        PrtStr = PrtStr & "B160,75,0,3,3,5,50,B," & Chr(34) & EplText(BinSuffix) & Chr(34) & vbCrLf
         PrtStr = PrtStr & "P1" & vbCrLf
 
         ' Every miter label goes to the printer named TPS1.

@@ -151,7 +151,7 @@ Err_Renamed:
             ' repeat the message. Nothing is done when already connected or when no server or file
             ' is set.
             If RSMultiDataDB Is Nothing And bRSAttemptConnect Then
-                If Not OpenDatabase(RSMultiDataDB, "Data Source=SQLOLEDB.1;Password=YOUR_PASSWORD;Persist Security Info=True;User ID=AppUser;Initial Catalog=Multi\Multi_Data;Data Source=" & sPrideLixServer) Then
+                If Not OpenDatabase(RSMultiDataDB, "Data Source=SQLOLEDB.1;Password=" & sPrideLixPassword & ";Persist Security Info=True;User ID=" & sPrideLixUser & ";Initial Catalog=Multi\Multi_Data;Data Source=" & sPrideLixServer) Then
                     sMsgStr = "UNABLE TO CONNECT TO PRIDELIX, " &
                         "ONLY LOCAL DATABASE WILL BE USED"
                     Call OPTMSG(sMsgStr, False)

@@ -348,6 +348,9 @@ Module modTPSGlobals
     Public RhinoVersion As RV = RV.vNotcher
     Public EncoderNumerator As Integer = 1
     Public sPrideLixServer As String
+    ''' <summary>The PrideLix server's login, from MachineSettings.ini (PrideLixUser, PrideLixPassword).</summary>
+    Public sPrideLixUser As String
+    Public sPrideLixPassword As String
     Public bRSNetwork As Boolean
     Public bRSAttemptConnect As Boolean = True
 

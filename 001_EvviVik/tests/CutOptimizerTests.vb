@@ -82,4 +82,15 @@ Public Class CutOptimizerTests
         ' One bar of the 144 stock with piece 1 and a 44 drop.
         Assert.Equal("1\144\1\44\", Mid(Lines(1), InStr(Lines(1), "\") + 1))
     End Sub
+
+    ''' <summary>
+    ''' A field of a "\"-separated pattern is set in place with TPSUTIL.INSERT, as the optimiser sets
+    ''' a pattern's time: the last field, with no "\" after it, is replaced, not pushed on.
+    ''' </summary>
+    <Fact>
+    Public Sub Insert_replaces_the_last_field_of_a_pattern()
+        Dim Pattern As String = "12\3\40"
+        EvviVik.TPSUTIL.INSERT("7", Pattern, 3, "\")
+        Assert.Equal("12\3\7\", Pattern)
+    End Sub
 End Class

@@ -221,4 +221,65 @@ Public Class FabJobDrillTests
             Assert.All(dt.Rows.Cast(Of DataRow), Sub(r) Assert.True(CBool(r("IsComplete"))))
         Next
     End Sub
+
+    ''' <summary>
+    ''' A rectangle routed round its centre on the BOTTOM face through the path queue, with the
+    ''' bottom's clockwise flag equal to the feed direction, goes out to its long side and along it
+    ''' toward -Height/2 first, as its stepped moves do, round the other sides and back past its
+    ''' start to -Height/4 (Width 1 across on Y, Height 2 along X).
+    ''' </summary>
+    <Fact>
+    Public Sub Bottom_rectangle_on_the_path_queue_is_cut_round_all_its_sides()
+        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
+        SetUp(True)
+        SMMove(5, mBX, False, False, 0, False)
+        SMMove(3, mBY, False, False, 0, False)
+        Dim KeptClockwise As Boolean = ClockwiseBottom
+        ClockwiseBottom = FEED_LEFT_TO_RIGHT
+        Dim Trace As New List(Of Drawing.PointF)
+        Dim bStop As Boolean
+        Dim thd As New Threading.Thread(
+            Sub()
+                Do Until bStop
+                    Trace.Add(New Drawing.PointF(YasReadPosition(mBX) - 5, YasReadPosition(mBY) - 3))
+                    Threading.Thread.Sleep(10)
+                Loop
+            End Sub) With {.IsBackground = True}
+        thd.Start()
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Try
+            RoutRectangleCenter("BOTTOM", 1, 2, 0.5, 10000, True)
+        Finally
+            tmr.Dispose()
+            bStop = True
+            thd.Join()
+            ClockwiseBottom = KeptClockwise
+        End Try
+
+        Assert.Empty(Seen)
+        Assert.True(Trace.First(Function(T) Math.Abs(T.X) > 0.9).X < 0)
+        Assert.Contains(Trace, Function(T) Math.Abs(T.X - 1) < 0.01)
+        Assert.Equal(-0.5F, YasReadPosition(mBX) - 5, 2)
+        Assert.Equal(0.5F, YasReadPosition(mBY) - 3, 2)
+    End Sub
+
+    ''' <summary>
+    ''' A halt raised while a dual drill move's two heads travel (here before it starts) ends the
+    ''' move: the first head is not sent on to its target again and again until it gets there.
+    ''' </summary>
+    <Fact>
+    Public Sub A_halt_ends_a_dual_drill_move()
+        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
+        SetUp(True)
+        SystemHalt = True
+        Try
+            DrillMoveDual(8, mTX, 1, 8, mBX, 1)
+            Assert.InRange(YasReadPosition(mTX), MinDim(mTX), 7)
+        Finally
+            SystemHalt = False
+            SMHalt(mTX, False)
+            SMHalt(mBX, False)
+        End Try
+    End Sub
 End Class

@@ -124,6 +124,49 @@ Public Class JobListTests
     End Sub
 
     ''' <summary>
+    ''' A line that ends after its length (five fields) stops the import with the error it raises,
+    ''' and the order row the first line wrote is taken back.
+    ''' </summary>
+    <Fact>
+    Public Sub A_line_cut_short_stops_the_import_and_takes_the_order_back()
+        Dim sFile As String = Path.Combine(Machine.Folder, "SHORTLINE.DAT")
+        File.WriteAllText(sFile, "P100-2,TEST-200,WHITE,3,60,IN,JOB^FS1^FR2^^^SILL^S2^0^,4472,C1,2" & vbCrLf & "P100-3,TEST-200,WHITE,1,36" & vbCrLf)
+        Dialogs.Answer("OK")
+        Dialogs.Answer("Open", sFile)
+        JobList().btnMergeList.PerformClick()
+
+        Assert.Equal(0, Rows("SELECT PKey FROM Orders WHERE NAME = 'SHORTLINE'").Count)
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+
+    ''' <summary>
+    ''' With the color menu on, SELECT LIST looks the order's parts up in ColorMenu, where a part
+    ''' name may hold an apostrophe (a feet mark); none matches this order's, so the cut list opens.
+    ''' </summary>
+    <Fact>
+    Public Sub Select_list_with_the_color_menu_reads_a_part_name_with_an_apostrophe()
+        Dim OrderID As Integer = Import("COLORMENU")
+        Rows("INSERT INTO ColorMenu (PartName, Finish) VALUES (@p0, @p1)", "TEST-100 3'", "WHITE")
+        bUseColorMenu = True
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
+        Try
+            Dim scr As ctlFab1JobSelect = JobList()
+            SelectOrder(scr, OrderID)
+            scr.btnSelectList.PerformClick()
+        Finally
+            tmr.Dispose()
+            bUseColorMenu = False
+            PID_TPS.Update_defaults()
+            Rows("DELETE FROM ColorMenu WHERE PartName = @p0", "TEST-100 3'")
+        End Try
+
+        Assert.Empty(Seen)
+        Assert.Equal(ShowScreenTypes.Fab2CutList, CurScreen)
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+
+    ''' <summary>
     ''' CREATE LIST makes an empty custom order and opens its cut list, where a cut typed into the
     ''' new row gets the order and the defaults of a new row, and is saved on the way out.
     ''' </summary>

@@ -94,6 +94,26 @@ Public Class LabelTests
     End Sub
 
     ''' <summary>
+    ''' The standard label of a part whose name holds an inch mark: the quote is escaped as \" so
+    ''' the quoted field runs to its end.
+    ''' </summary>
+    <Fact>
+    Public Sub Standard_label_escapes_a_quote_in_the_part_name()
+        Dim PKey As Integer = AddCutlistRow("ORD-79", "36"" SASH", 36)
+
+        Dim Label As String = Printed("TPS1", Sub() EvviVik.TPSUTIL.PrintStandardEvletiaLabel(PKey))
+
+        Assert.Contains("A20,55,0,4,1,1,N,""36\"" SASH""" & vbCrLf, Label)
+        Assert.DoesNotContain("""36"" SASH""", Label)
+    End Sub
+
+    ''' <summary>A negative length on a label is its fraction with the minus sign, not 0.0.</summary>
+    <Fact>
+    Public Sub Fraction_of_a_negative_length_keeps_its_sign()
+        Assert.Equal("- 2 1/2", EvviVik.TPSUTIL.FRAC(-2.5F))
+    End Sub
+
+    ''' <summary>
     ''' A part whose extrusion names a custom label prints the layout of the Labels, LabelFields
     ''' and LabelBarcodes rows: here the start's "Sample Label", whose set and frame field joins two
     ''' cut list columns with " X ".
@@ -115,6 +135,24 @@ Public Class LabelTests
         Assert.Contains("A25,90,0,3,1,2,N,""48.25""" & vbCrLf, Label)
         Assert.Contains("A25,30,0,2,1,1,N,""SET1 X FRAME2""" & vbCrLf, Label)
         Assert.Contains("B275,105,0,3,2,5,48,N,""BC123""" & vbCrLf, Label)
+    End Sub
+
+    ''' <summary>
+    ''' A part whose extrusion row leaves CustomLabel NULL prints the standard layout of the
+    ''' custom label routine.
+    ''' </summary>
+    <Fact>
+    Public Sub Custom_label_with_a_null_CustomLabel_prints_the_standard_layout()
+        Dim dc As New EvviVik.DataCls("SELECT * FROM Extrusion WHERE PKey = -1", EvviVik.modAlnoviaUtils.DataDB, True, True, False)
+        Dim dr As DataRow = dc.DT.NewRow
+        dr("PART_NAME") = "PLAIN-400"
+        dc.AddRow(dr)
+        dc.Dispose()
+        Dim PKey As Integer = AddCutlistRow("ORD-80", "PLAIN-400", 24)
+
+        Dim Label As String = Printed("BELLENO1", Sub() EvviVik.TPSUTIL.PrintCustomLabel(PKey))
+
+        Assert.Contains("A25,55,0,4,1,1,N,""PLAIN-400""" & vbCrLf, Label)
     End Sub
 
     ''' <summary>The label Store_Drop prints for a drop put in a rack's bin.</summary>

@@ -135,6 +135,24 @@ Public Class MotionTests
     End Sub
 
     ''' <summary>
+    ''' A move's target is corrected by the zone it lies in: 15.8, in zone 1 (under 16), gets
+    ''' Zone1Adjust alone even where that takes it past 16.
+    ''' </summary>
+    <Fact>
+    Public Sub Move_takes_only_the_adjustment_of_its_targets_zone()
+        Dim Kept() As Single = {Zone1Adjust, Zone2Adjust}
+        Zone1Adjust = 0.5F
+        Zone2Adjust = 1.0F
+        Try
+            SMMove(15.8F, mPusher, False, False, 0, False)
+            Assert.Equal(16.3F, YasReadPosition(mPusher), 2)
+        Finally
+            Zone1Adjust = Kept(0)
+            Zone2Adjust = Kept(1)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' MANUAL CUTTING of a length typed on the keypad, from a 100 stick (the screen's own part depth
     ''' of 10 takes the optimiser's wide-part rule): the material loads to the out eye and the pusher
     ''' is set home there, the saw trims the lead end and then cuts once more, the length plus one

@@ -182,6 +182,27 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>
+    ''' Update_defaults saves the input and output names and states as well: a renamed input and an
+    ''' inverted output are in their tables afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub Update_defaults_saves_the_input_and_output_names_and_states()
+        Dim OldName As String = INPUT_NAME(0)
+        Dim OldDir As Short = OUTPUT_DIR(0)
+        Try
+            INPUT_NAME(0) = "EYE RENAMED"
+            OUTPUT_DIR(0) = CShort(1 - OldDir)
+            PID_TPS.Update_defaults()
+            Assert.Equal("EYE RENAMED", CStr(GetParamDataView("SELECT InputName FROM Inputs WHERE MachineNumber = @p0 ORDER BY InputNumber", CInt(RhinoVersion))(0)(0)))
+            Assert.Equal(CShort(1 - OldDir), CShort(GetParamDataView("SELECT State FROM Outputs WHERE MachineNumber = @p0 ORDER BY OutputNumber", CInt(RhinoVersion))(0)(0)))
+        Finally
+            INPUT_NAME(0) = OldName
+            OUTPUT_DIR(0) = OldDir
+            PID_TPS.Update_defaults()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Calibrate Drills needs the drill model, which this process did not start: DrillModelTests
     ''' runs as model 10 in a child test process on these same stand-ins.
     ''' </summary>

@@ -19,6 +19,43 @@ Public Class StartupTests
     End Sub
 
     ''' <summary>
+    ''' A listed drive that does not answer the motor search (here a MotorSettings row that no
+    ''' controller serves) brings up NOT ALL MOTORS WERE FOUND; RETRY, once the row is gone, searches
+    ''' again and finds them all.
+    ''' </summary>
+    <Fact>
+    Public Sub Motor_search_offers_a_retry_when_one_drive_does_not_answer()
+        Const Remove As String = "DELETE FROM MotorSettings WHERE motor_number = @p0 AND MachineNumber = @p1"
+        Dim Run As Action(Of String) =
+            Sub(sQuery)
+                Dim cmd As New SqlClient.SqlCommand(sQuery, EvviVik.modAlnoviaUtils.DataDB)
+                cmd.Parameters.AddWithValue("@p0", 29)
+                cmd.Parameters.AddWithValue("@p1", 4)
+                cmd.ExecuteNonQuery()
+            End Sub
+        Dim Seen As New List(Of String)
+        Dim tmr As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler tmr.Tick,
+            Sub()
+                Dim dlg As EvviVik.frmOPTMSG = Windows.Forms.Application.OpenForms.OfType(Of EvviVik.frmOPTMSG).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                If dlg Is Nothing Then Exit Sub
+                Seen.Add(dlg.lblMessageLabel.Text)
+                Run(Remove)
+                dlg.btnAffirmative.PerformClick()
+            End Sub
+        Run("INSERT INTO MotorSettings (motor_number, motor_name, MachineNumber) VALUES (@p0, 'missing', @p1)")
+        tmr.Start()
+        Try
+            EvviVik.YASKAWA.FindYasMotorsSigma5(False)
+        Finally
+            tmr.Dispose()
+            Run(Remove)
+        End Try
+        Assert.Equal(1, Seen.Count)
+        Assert.StartsWith("NOT ALL MOTORS WERE FOUND!", Seen(0))
+    End Sub
+
+    ''' <summary>
     ''' A fresh machine shows the EULA at its first start; ACCEPT records it in SystemSettings, which
     ''' the next start reads before it would ask again.
     ''' </summary>
