@@ -314,12 +314,16 @@ Public Class ctlFab2Cutlist
 
             'VERIFY BEVEL ZERO POINT HAS BEEN ESTABLISHED
             If RhinoVersion = RV.v1350 And Not Demo Then
-                ' These checks overwrite the view's RowFilter, so the operator's search filter is
-                ' replaced while they run.
+                ' These checks overwrite the view's RowFilter while they run; a failed check puts the
+                ' operator's search filter back.
+                Dim sFilter As String = dcCutlist.DT.DefaultView.RowFilter
                 dcCutlist.DT.DefaultView.RowFilter = "LeadAngleType = 'BEVEL'"
                 If dcCutlist.DT.DefaultView.Count > 0 Then
                     If home_complete(mBevel) = False Then
                         OPTMSG("YOU MUST SET AN ORIGIN FOR THE BEVEL BEFORE USING IT." & vbCrLf & "Machine Setup > Calibrate > Calibrate Saw", False)
+                        dcCutlist.DT.DefaultView.RowFilter = sFilter
+                        frmMain.Cursor = Cursors.Default
+                        btnFabList.Enabled = True
                         Exit Sub
                     End If
                 End If
@@ -327,6 +331,9 @@ Public Class ctlFab2Cutlist
                 If dcCutlist.DT.DefaultView.Count > 0 Then
                     If home_complete(mBevel) = False Then
                         OPTMSG("YOU MUST SET AN ORIGIN FOR THE BEVEL BEFORE USING IT." & vbCrLf & "Machine Setup > Calibrate > Calibrate Saw", False)
+                        dcCutlist.DT.DefaultView.RowFilter = sFilter
+                        frmMain.Cursor = Cursors.Default
+                        btnFabList.Enabled = True
                         Exit Sub
                     End If
                 End If

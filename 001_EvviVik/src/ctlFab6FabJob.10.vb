@@ -67,7 +67,9 @@ Partial Public Class ctlFab6FabJob
 
         Exit Sub
 ErrorHandler:
+        fgFabList.EndUpdate()
         SafelyDisplayError(Err.Description, "")
+        Exit Sub
         Resume
     End Sub
 

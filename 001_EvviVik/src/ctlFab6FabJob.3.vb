@@ -83,7 +83,7 @@ PROC_ERR:
         ' Reset first so an error before the check below leaves it False.
         bUsableDrop = False
 
-        ' Paired with EndUpdate after the resume step.
+        ' Paired with EndUpdate after the resume step, or in the error handler.
         fgPatternDetails.BeginUpdate()
         ' The saved e-stop rows are used only while the displayed pattern is the one that was
         ' running at the stop. Any other pattern reloads from the database.
@@ -320,6 +320,7 @@ PROC_ERR:
         LoadFabrications2()
         Exit Sub
 PROC_ERR:
+        fgPatternDetails.EndUpdate()
         SafelyDisplayError(Err.Description, "")
         Exit Sub
         Resume

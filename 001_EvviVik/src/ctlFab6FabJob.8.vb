@@ -385,11 +385,11 @@ CheckPendingCut:
                     RunFrontFabs(dvFrontDrills)
                     RunBottomFabs(dvBottomDrills)
                     RunBackFabs(dvBackDrills)
-                    ' A stop with a completed SMStop retries this position after parking the
-                    ' drills; a stop or cancel during SMStop goes to estop; otherwise the loop
-                    ' moves on.
+                    ' A stop goes to estop and ends the run, as in SmarterFab_Engine2; a halt
+                    ' reruns this position.
                     If Stop_Button(0) Then
                         GoToEstop()
+                        Exit Sub
                     End If
                     If SystemHalt = True Then GoTo CheckPendingCut        'if system halt either quit program or continue on current stick
 

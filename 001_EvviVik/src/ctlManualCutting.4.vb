@@ -474,7 +474,6 @@ Partial Public Class ctlManualCutting
         Exit Sub
 
         err_:
-        Stop
         Exit Sub
 
         errHandler:

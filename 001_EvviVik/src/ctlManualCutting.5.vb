@@ -21,6 +21,7 @@ Partial Public Class ctlManualCutting
             If Stop_Button(0) Or FabCancel Then
                 Halt_ALL_Runs()
                 Enabled = True
+                Exit Sub
             End If
             If SystemHalt Then GoTo SkipLoad
             Dim StockLength As Single = Val(txtStkLen.Text)

@@ -88,6 +88,10 @@ LoopBack:
         While repeatBool
             ' Try to find part with moving Z (top) axis down and X,Y moved to center
 
+            If SystemHalt Then
+                SystemHalt = False
+            End If
+
             'Ensure Z axis at bottom before moving X-Y axes to part center
             Call SMMove(MinDim(mTZ) + 0.125, mTZ, False, False, 0, False)
             ' Half of MaxDim centres the axis over the part. A MaxDim of 48 moves the axis to 24.

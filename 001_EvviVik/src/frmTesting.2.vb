@@ -11,8 +11,8 @@ Partial Public Class frmTesting
         On Error GoTo PROC_ERR
 
         frmMain.Cursor = Cursors.WaitCursor
-        ' The form stays disabled for the whole run so no second test can start; each normal or
-        ' stopped exit re-enables it.
+        ' The form stays disabled for the whole run so no second test can start; each normal,
+        ' stopped or halted exit re-enables it.
         Enabled = False
 
         ' The axes named for this test must be homed before any move; on failure the form and
@@ -65,6 +65,10 @@ Partial Public Class frmTesting
                 ' The halt flag is cleared here so the next test does not abort on its first
                 ' check.
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
+                btnTestPusher.Text = "TEST PUSHER"
+                btnTestPusher.BackColor = Color.DimGray
                 Exit Sub
             End If
             SMMove(MaxDim(mPusher) - 0.125, mPusher, False, False, 0, False)
@@ -76,6 +80,10 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
+                btnTestPusher.Text = "TEST PUSHER"
+                btnTestPusher.BackColor = Color.DimGray
                 Exit Sub
             End If
         Next iCount
@@ -90,6 +98,10 @@ Partial Public Class frmTesting
             Exit Sub
         ElseIf SystemHalt = True Then
             SystemHalt = False
+            Enabled = True
+            frmMain.Cursor = Cursors.Default
+            btnTestPusher.Text = "TEST PUSHER"
+            btnTestPusher.BackColor = Color.DimGray
             Exit Sub
         End If
 
@@ -151,6 +163,10 @@ PROC_ERR:
             Exit Sub
         ElseIf SystemHalt = True Then
             SystemHalt = False
+            Enabled = True
+            frmMain.Cursor = Cursors.Default
+            btnTestStroke.Text = "TEST STROKE"
+            btnTestStroke.BackColor = Color.DimGray
             Exit Sub
         End If
 
@@ -167,6 +183,10 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Enabled = True
+                    frmMain.Cursor = Cursors.Default
+                    btnTestStroke.Text = "TEST STROKE"
+                    btnTestStroke.BackColor = Color.DimGray
                     Exit Sub
                 End If
                 SMMove(MinDim(mStroke) + 0.125, mStroke, False, False, 0, False)
@@ -178,6 +198,10 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Enabled = True
+                    frmMain.Cursor = Cursors.Default
+                    btnTestStroke.Text = "TEST STROKE"
+                    btnTestStroke.BackColor = Color.DimGray
                     Exit Sub
                 End If
             Next iCount
@@ -195,6 +219,10 @@ PROC_ERR:
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Enabled = True
+                        frmMain.Cursor = Cursors.Default
+                        btnTestStroke.Text = "TEST STROKE"
+                        btnTestStroke.BackColor = Color.DimGray
                         Exit Sub
                     End If
                 End While
@@ -212,6 +240,10 @@ PROC_ERR:
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Enabled = True
+                        frmMain.Cursor = Cursors.Default
+                        btnTestStroke.Text = "TEST STROKE"
+                        btnTestStroke.BackColor = Color.DimGray
                         Exit Sub
                     End If
                 End While
@@ -275,6 +307,10 @@ PROC_ERR:
             Exit Sub
         ElseIf SystemHalt = True Then
             SystemHalt = False
+            Enabled = True
+            frmMain.Cursor = Cursors.Default
+            btnTestAngle.Text = "TEST ANGLE"
+            btnTestAngle.BackColor = Color.DimGray
             Exit Sub
         End If
 
@@ -290,6 +326,10 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
+                btnTestAngle.Text = "TEST ANGLE"
+                btnTestAngle.BackColor = Color.DimGray
                 Exit Sub
             End If
             SMMove(135, mMiter, False, False, 0, False)
@@ -301,6 +341,10 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
+                btnTestAngle.Text = "TEST ANGLE"
+                btnTestAngle.BackColor = Color.DimGray
                 Exit Sub
             End If
         Next iCount
@@ -315,6 +359,10 @@ PROC_ERR:
             Exit Sub
         ElseIf SystemHalt = True Then
             SystemHalt = False
+            Enabled = True
+            frmMain.Cursor = Cursors.Default
+            btnTestAngle.Text = "TEST ANGLE"
+            btnTestAngle.BackColor = Color.DimGray
             Exit Sub
         End If
 
@@ -370,8 +418,8 @@ PROC_ERR:
             Exit Sub
         ElseIf SystemHalt = True Then
             SystemHalt = False
-            ' Here the halt branch also restores the button text and color, which the other tests
-            ' leave as they are on a halt.
+            Enabled = True
+            frmMain.Cursor = Cursors.Default
             btnTestTop.Text = "TEST TOP"
             btnTestTop.BackColor = Color.DimGray
             Exit Sub
@@ -404,6 +452,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestTop.Text = "TEST TOP"
                 btnTestTop.BackColor = Color.DimGray
                 Exit Sub
@@ -417,6 +467,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestTop.Text = "TEST TOP"
                 btnTestTop.BackColor = Color.DimGray
                 Exit Sub
@@ -433,6 +485,8 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestTop.Text = "TEST TOP"
                     btnTestTop.BackColor = Color.DimGray
                     Exit Sub
@@ -446,6 +500,8 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestTop.Text = "TEST TOP"
                     btnTestTop.BackColor = Color.DimGray
                     Exit Sub
@@ -462,6 +518,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestTop.Text = "TEST TOP"
                 btnTestTop.BackColor = Color.DimGray
                 Exit Sub
@@ -478,6 +536,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestTop.Text = "TEST TOP"
                 btnTestTop.BackColor = Color.DimGray
                 Exit Sub
@@ -491,6 +551,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestTop.Text = "TEST TOP"
                 btnTestTop.BackColor = Color.DimGray
                 Exit Sub

@@ -50,6 +50,8 @@ Partial Public Class frmTesting
             ' SystemHalt is cleared before leaving. If it stayed set, every later poll in these
             ' tests would exit at once.
             SystemHalt = False
+            Me.Enabled = True
+            frmMain.Cursor = Cursors.Default
             btnTestFront.Text = "TEST FRONT"
             btnTestFront.BackColor = Color.DimGray
             Exit Sub
@@ -88,6 +90,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestFront.Text = "TEST FRONT"
                     btnTestFront.BackColor = Color.DimGray
                     Exit Sub
@@ -107,6 +111,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestFront.Text = "TEST FRONT"
                 btnTestFront.BackColor = Color.DimGray
                 Exit Sub
@@ -122,6 +128,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestFront.Text = "TEST FRONT"
                 btnTestFront.BackColor = Color.DimGray
                 Exit Sub
@@ -138,6 +146,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestFront.Text = "TEST FRONT"
                     btnTestFront.BackColor = Color.DimGray
                     Exit Sub
@@ -154,6 +164,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestFront.Text = "TEST FRONT"
                     btnTestFront.BackColor = Color.DimGray
                     Exit Sub
@@ -170,6 +182,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestFront.Text = "TEST FRONT"
                 btnTestFront.BackColor = Color.DimGray
                 Exit Sub
@@ -186,6 +200,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestFront.Text = "TEST FRONT"
                 btnTestFront.BackColor = Color.DimGray
                 Exit Sub
@@ -252,6 +268,8 @@ PROC_ERR:
             Exit Sub
         ElseIf SystemHalt Then
             SystemHalt = False
+            Me.Enabled = True
+            frmMain.Cursor = Cursors.Default
             btnTestBottom.Text = "TEST BOTTOM"
             btnTestBottom.BackColor = Color.DimGray
             Exit Sub
@@ -284,6 +302,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBottom.Text = "TEST BOTTOM"
                 btnTestBottom.BackColor = Color.DimGray
                 Exit Sub
@@ -300,6 +320,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBottom.Text = "TEST BOTTOM"
                 btnTestBottom.BackColor = Color.DimGray
                 Exit Sub
@@ -317,6 +339,8 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestBottom.Text = "TEST BOTTOM"
                     btnTestBottom.BackColor = Color.DimGray
                     Exit Sub
@@ -333,6 +357,8 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestBottom.Text = "TEST BOTTOM"
                     btnTestBottom.BackColor = Color.DimGray
                     Exit Sub
@@ -350,6 +376,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBottom.Text = "TEST BOTTOM"
                 btnTestBottom.BackColor = Color.DimGray
                 Exit Sub
@@ -366,6 +394,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBottom.Text = "TEST BOTTOM"
                 btnTestBottom.BackColor = Color.DimGray
                 Exit Sub
@@ -382,6 +412,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBottom.Text = "TEST BOTTOM"
                 btnTestBottom.BackColor = Color.DimGray
                 Exit Sub
@@ -447,6 +479,8 @@ PROC_ERR:
             Exit Sub
         ElseIf SystemHalt Then
             SystemHalt = False
+            Me.Enabled = True
+            frmMain.Cursor = Cursors.Default
             btnTestBack.Text = "TEST BACK"
             btnTestBack.BackColor = Color.DimGray
             Exit Sub
@@ -477,6 +511,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBack.Text = "TEST BACK"
                 btnTestBack.BackColor = Color.DimGray
                 Exit Sub
@@ -493,6 +529,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBack.Text = "TEST BACK"
                 btnTestBack.BackColor = Color.DimGray
                 Exit Sub
@@ -510,6 +548,8 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestBack.Text = "TEST BACK"
                     btnTestBack.BackColor = Color.DimGray
                     Exit Sub
@@ -526,6 +566,8 @@ PROC_ERR:
                     Exit Sub
                 ElseIf SystemHalt Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestBack.Text = "TEST BACK"
                     btnTestBack.BackColor = Color.DimGray
                     Exit Sub
@@ -542,6 +584,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBack.Text = "TEST BACK"
                 btnTestBack.BackColor = Color.DimGray
                 Exit Sub
@@ -558,6 +602,8 @@ PROC_ERR:
                 Exit Sub
             ElseIf SystemHalt Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestBack.Text = "TEST BACK"
                 btnTestBack.BackColor = Color.DimGray
                 Exit Sub

@@ -47,6 +47,8 @@ Partial Public Class frmTesting
             Exit Sub
         ElseIf SystemHalt = True Then
             SystemHalt = False
+            Me.Enabled = True
+            frmMain.Cursor = Cursors.Default
             btnTestAllDrills.Text = "TEST ALL DRILLS"
             btnTestAllDrills.BackColor = Color.DimGray
             Exit Sub
@@ -81,6 +83,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -96,6 +100,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -113,6 +119,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -127,6 +135,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -145,6 +155,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -160,6 +172,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -174,6 +188,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -189,6 +205,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -205,6 +223,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -219,6 +239,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -233,6 +255,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -247,6 +271,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -265,6 +291,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -279,6 +307,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -296,6 +326,8 @@ Partial Public Class frmTesting
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Me.Enabled = True
+                        frmMain.Cursor = Cursors.Default
                         btnTestAllDrills.Text = "TEST ALL DRILLS"
                         btnTestAllDrills.BackColor = Color.DimGray
                         Exit Sub
@@ -310,6 +342,8 @@ Partial Public Class frmTesting
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Me.Enabled = True
+                        frmMain.Cursor = Cursors.Default
                         btnTestAllDrills.Text = "TEST ALL DRILLS"
                         btnTestAllDrills.BackColor = Color.DimGray
                         Exit Sub
@@ -327,6 +361,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -341,6 +377,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -357,6 +395,8 @@ Partial Public Class frmTesting
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Me.Enabled = True
+                        frmMain.Cursor = Cursors.Default
                         btnTestAllDrills.Text = "TEST ALL DRILLS"
                         btnTestAllDrills.BackColor = Color.DimGray
                         Exit Sub
@@ -371,6 +411,8 @@ Partial Public Class frmTesting
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Me.Enabled = True
+                        frmMain.Cursor = Cursors.Default
                         btnTestAllDrills.Text = "TEST ALL DRILLS"
                         btnTestAllDrills.BackColor = Color.DimGray
                         Exit Sub
@@ -390,6 +432,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -405,6 +449,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -419,6 +465,8 @@ Partial Public Class frmTesting
                 Exit Sub
             ElseIf SystemHalt = True Then
                 SystemHalt = False
+                Me.Enabled = True
+                frmMain.Cursor = Cursors.Default
                 btnTestAllDrills.Text = "TEST ALL DRILLS"
                 btnTestAllDrills.BackColor = Color.DimGray
                 Exit Sub
@@ -439,6 +487,8 @@ Partial Public Class frmTesting
                         Exit Sub
                     ElseIf SystemHalt = True Then
                         SystemHalt = False
+                        Me.Enabled = True
+                        frmMain.Cursor = Cursors.Default
                         btnTestAllDrills.Text = "TEST ALL DRILLS"
                         btnTestAllDrills.BackColor = Color.DimGray
                         Exit Sub
@@ -455,6 +505,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub
@@ -469,6 +521,8 @@ Partial Public Class frmTesting
                     Exit Sub
                 ElseIf SystemHalt = True Then
                     SystemHalt = False
+                    Me.Enabled = True
+                    frmMain.Cursor = Cursors.Default
                     btnTestAllDrills.Text = "TEST ALL DRILLS"
                     btnTestAllDrills.BackColor = Color.DimGray
                     Exit Sub

@@ -836,7 +836,8 @@ ErrHandler:
         'Get the item from the DB
 Standard:
         Dim TableNameUpper As String = TableName.ToUpper
-        Dim DA As SqlDataAdapter
+        Dim DA As New SqlDataAdapter("SELECT * FROM [" & TableName.Replace("]", "]]") & "] WHERE NAME = @ItemName", DBase)
+        DA.SelectCommand.Parameters.AddWithValue("@ItemName", ItemName)
 
         Dim dtBase As New DataTable
         dtBase.Locale = System.Globalization.CultureInfo.InvariantCulture

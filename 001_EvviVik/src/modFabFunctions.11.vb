@@ -208,14 +208,11 @@ Partial Module modFabFunctions
                             If dvStatusDetails.Count <= 3 Then
                                 dvStatusDetails = New DataView(dvStatusData.Table, "Type = '" & FabList(nFabLine).Item("Type") & "' AND IsComplete = 1", "ID", DataViewRowState.CurrentRows)
                             End If
-                            ' The Double bound is rounded to an Integer with banker's rounding.
-                            ' With 7 rows, 6 * 0.5 = 3, so indexes 0 to 3 are summed.
-                            For dv As Integer = 0 To (dvStatusDetails.Count - 1) * 0.5
+                            ' Every row is summed, then divided by the row count.
+                            For dv As Integer = 0 To dvStatusDetails.Count - 1
                                 elapsedTime = TimeSpan.Parse(dvStatusDetails(dv).Item("TimeTaken").ToString())
                                 travelTime += elapsedTime.TotalSeconds
                             Next
-                            ' Divides by the full row count, not by the number of rows summed
-                            ' above.
                             prevTime = travelTime / dvStatusDetails.Count
                             indIdentificationTime += prevTime
                         Case Else

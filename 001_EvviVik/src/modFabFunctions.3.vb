@@ -68,9 +68,9 @@ Partial Module modFabFunctions
                     Else
                         LabelText = ""
                     End If
-                    PrintZebraTag(FabRun.PartName, FabRun.OrderName, Val(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "Length")).ToString, Barcode, LabelText, CurctlFab6FabJob.txtFinish.Text, CurctlFab6FabJob.txtCurrentPattern.Text, NullCheckLong(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "QTY")), 0, CInt(dvID.Item(0).Item("PKey")))
+                    PrintZebraTag(FabRun.PartName, FabRun.OrderName, Val(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "Length")).ToString, Barcode, LabelText, CurctlFab6FabJob.txtFinish.Text, CurctlFab6FabJob.txtCurrentPattern.Text, NullCheckLong(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "QTY")), 0, If(dvID.Count > 0, CInt(dvID.Item(0).Item("PKey")), -1))
                     If DoubleLabels Then
-                        PrintZebraTag(FabRun.PartName, FabRun.OrderName, Val(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "Length")).ToString, Barcode, LabelText, CurctlFab6FabJob.txtFinish.Text, CurctlFab6FabJob.txtCurrentPattern.Text, NullCheckLong(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "QTY")), 0, CInt(dvID.Item(0).Item("Pkey")))
+                        PrintZebraTag(FabRun.PartName, FabRun.OrderName, Val(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "Length")).ToString, Barcode, LabelText, CurctlFab6FabJob.txtFinish.Text, CurctlFab6FabJob.txtCurrentPattern.Text, NullCheckLong(CurctlFab6FabJob.fgPatternDetails.Item(rowctr, "QTY")), 0, If(dvID.Count > 0, CInt(dvID.Item(0).Item("Pkey")), -1))
                     End If
                     dvID.Dispose()
                     dvID = Nothing

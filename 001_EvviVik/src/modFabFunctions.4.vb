@@ -502,14 +502,16 @@ ERR_HANDLER:
                     Exit Sub
                 End If
             End If
-            ' The pusher stops 3 past the tension roller, then the method recurses. Any change in
-            ' the tension roller state therefore comes from outside this branch.
+            ' The pusher stops 3 past the tension roller, which is then opened before the method
+            ' recurses, as in SafeZoneCheckNew.
             If TENSION_ROLLER_IN <> -1 Then
                 If Output_Array(TENSION_ROLLER_IN) = True Then
                     SMMove(SawToTensionRollerIn + 3, mPusher)
 
                     If Stop_Button(0) = True Then Exit Sub
                     If SystemHalt = True Then GoTo 22
+                    TurnOffOutput(TENSION_ROLLER_IN)
+                    Wait(0.125)
 
                     SafeZoneCheckNewNoDrills(TargetPosition)
                     Exit Sub
@@ -537,7 +539,8 @@ ERR_HANDLER:
                     SMMove(SawToTensionRollerIn + 3, mPusher)
                     If Stop_Button(0) = True Then Exit Sub
                     If SystemHalt = True Then GoTo 22
-
+                    TurnOffOutput(TENSION_ROLLER_IN)
+                    Wait(0.125)
 
                     SafeZoneCheckNewNoDrills(TargetPosition)
                     Exit Sub

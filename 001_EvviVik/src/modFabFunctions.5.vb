@@ -119,7 +119,7 @@ Err_Handler:
             Exit Sub
         End If
 
-        If FabRun.CurrentPartLength <> 0 And SawToHSawOut <> 0 Then
+        If FabRun.CurrentPartLength <> 0 And SawToHSawIn <> 0 Then
             If SawToBlackSawIn <> 0 And SawHClampAngle <> (Math.PI / 2) And SawHClampAngle <> 0 Then
                 SawToHFabOutClampingAngle = (SawToHSawIn - SawToBlackSawIn) / (Tan(SawHClampAngle))
                 ' This works out to Tan(SawHClampAngle) * PartDepth, because the first two terms

@@ -81,6 +81,9 @@ Partial Module modFabFunctions
 
                 'check against front fabs
                 For k = 0 To dvFrontFabs.Count - 1
+                    ' A fab already flagged is skipped; the scan goes on to the later fabs of the
+                    ' face.
+                    If dvFrontFabs(k)("HasCollision") = True Then Continue For
                     For l = 0 To frontPoints(dvFrontFabs(k)("FabID")).Count - 1
                         ' This is the straight-line distance; for example, points 0.1 apart in X
                         ' and 0.2 in Y are sqrt(0.05), about 0.224 apart.
@@ -91,13 +94,11 @@ Partial Module modFabFunctions
                             Exit For
                         End If
                     Next
-                    ' After a fab is flagged, the rest of this face is skipped for the current
-                    ' point. A flag already set on entry stops the scan the same way.
-                    If dvFrontFabs(k)("HasCollision") = True Then Exit For
                 Next
 
                 'check against bottom fabs
                 For k = 0 To dvBottomFabs.Count - 1
+                    If dvBottomFabs(k)("HasCollision") = True Then Continue For
                     For l = 0 To bottomPoints(dvBottomFabs(k)("FabID")).Count - 1
                         dist = Math.Sqrt((topPoints(dvTopFabs(i)("FabID"))(j).X - bottomPoints(dvBottomFabs(k)("FabID"))(l).X) ^ 2 + (topPoints(dvTopFabs(i)("FabID"))(j).Y - bottomPoints(dvBottomFabs(k)("FabID"))(l).Y) ^ 2 + (topPoints(dvTopFabs(i)("FabID"))(j).Z - bottomPoints(dvBottomFabs(k)("FabID"))(l).Z) ^ 2)
                         If dist < 0.25 Then
@@ -105,11 +106,11 @@ Partial Module modFabFunctions
                             Exit For
                         End If
                     Next
-                    If dvBottomFabs(k)("HasCollision") = True Then Exit For
                 Next
 
                 'check against back fabs
                 For k = 0 To dvBackFabs.Count - 1
+                    If dvBackFabs(k)("HasCollision") = True Then Continue For
                     For l = 0 To backPoints(dvBackFabs(k)("FabID")).Count - 1
                         dist = Math.Sqrt((topPoints(dvTopFabs(i)("FabID"))(j).X - backPoints(dvBackFabs(k)("FabID"))(l).X) ^ 2 + (topPoints(dvTopFabs(i)("FabID"))(j).Y - backPoints(dvBackFabs(k)("FabID"))(l).Y) ^ 2 + (topPoints(dvTopFabs(i)("FabID"))(j).Z - backPoints(dvBackFabs(k)("FabID"))(l).Z) ^ 2)
                         If dist < 0.25 Then
@@ -117,7 +118,6 @@ Partial Module modFabFunctions
                             Exit For
                         End If
                     Next
-                    If dvBackFabs(k)("HasCollision") = True Then Exit For
                 Next
             Next
         Next
@@ -127,6 +127,7 @@ Partial Module modFabFunctions
 
                 'check against bottom fabs
                 For k = 0 To dvBottomFabs.Count - 1
+                    If dvBottomFabs(k)("HasCollision") = True Then Continue For
                     For l = 0 To bottomPoints(dvBottomFabs(k)("FabID")).Count - 1
                         dist = Math.Sqrt((frontPoints(dvFrontFabs(i)("FabID"))(j).X - bottomPoints(dvBottomFabs(k)("FabID"))(l).X) ^ 2 + (frontPoints(dvFrontFabs(i)("FabID"))(j).Y - bottomPoints(dvBottomFabs(k)("FabID"))(l).Y) ^ 2 + (frontPoints(dvFrontFabs(i)("FabID"))(j).Z - bottomPoints(dvBottomFabs(k)("FabID"))(l).Z) ^ 2)
                         If dist < 0.25 Then
@@ -134,11 +135,11 @@ Partial Module modFabFunctions
                             Exit For
                         End If
                     Next
-                    If dvBottomFabs(k)("HasCollision") = True Then Exit For
                 Next
 
                 'check against back fabs
                 For k = 0 To dvBackFabs.Count - 1
+                    If dvBackFabs(k)("HasCollision") = True Then Continue For
                     For l = 0 To backPoints(dvBackFabs(k)("FabID")).Count - 1
                         dist = Math.Sqrt((frontPoints(dvFrontFabs(i)("FabID"))(j).X - backPoints(dvBackFabs(k)("FabID"))(l).X) ^ 2 + (frontPoints(dvFrontFabs(i)("FabID"))(j).Y - backPoints(dvBackFabs(k)("FabID"))(l).Y) ^ 2 + (frontPoints(dvFrontFabs(i)("FabID"))(j).Z - backPoints(dvBackFabs(k)("FabID"))(l).Z) ^ 2)
                         If dist < 0.25 Then
@@ -146,7 +147,6 @@ Partial Module modFabFunctions
                             Exit For
                         End If
                     Next
-                    If dvBackFabs(k)("HasCollision") = True Then Exit For
                 Next
             Next
         Next
@@ -156,6 +156,7 @@ Partial Module modFabFunctions
 
                 'check against back fabs
                 For k = 0 To dvBackFabs.Count - 1
+                    If dvBackFabs(k)("HasCollision") = True Then Continue For
                     For l = 0 To backPoints(dvBackFabs(k)("FabID")).Count - 1
                         dist = Math.Sqrt((bottomPoints(dvBottomFabs(i)("FabID"))(j).X - backPoints(dvBackFabs(k)("FabID"))(l).X) ^ 2 + (bottomPoints(dvBottomFabs(i)("FabID"))(j).Y - backPoints(dvBackFabs(k)("FabID"))(l).Y) ^ 2 + (bottomPoints(dvBottomFabs(i)("FabID"))(j).Z - backPoints(dvBackFabs(k)("FabID"))(l).Z) ^ 2)
                         If dist < 0.25 Then
@@ -163,7 +164,6 @@ Partial Module modFabFunctions
                             Exit For
                         End If
                     Next
-                    If dvBackFabs(k)("HasCollision") = True Then Exit For
                 Next
             Next
         Next

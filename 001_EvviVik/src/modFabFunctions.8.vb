@@ -140,8 +140,8 @@ Partial Module modFabFunctions
                             'Get the offset positions from X, Y, Z (odds)
                             If i Mod 2 = 0 Then alOffset.Add(PT(i)) Else alPatternDia.Add(PT(i))
                         Next i
-                        dr("MinZ") = drv.Item("XPosition") - tool(2).DrillDia / 2
-                        dr("MaxZ") = drv.Item("XPosition") + alOffset.ToArray.Max + tool(2).DrillDia / 2
+                        dr("MinZ") = drv.Item("ZPosition") - tool(2).DrillDia / 2
+                        dr("MaxZ") = drv.Item("ZPosition") + alOffset.ToArray.Max + tool(2).DrillDia / 2
                         dr("MinY") = drv.Item("YPosition") - alPatternDia.ToArray.Max - tool(2).DrillDia / 2
                         dr("MaxY") = drv.Item("YPosition") + tool(2).DrillDia / 2
                 End Select
@@ -189,10 +189,10 @@ Partial Module modFabFunctions
                             'Get the offset positions from X, Y, Z (odds)
                             If i Mod 2 = 0 Then alOffset.Add(PT(i)) Else alPatternDia.Add(PT(i))
                         Next i
-                        dr("MinX") = drv.Item("XPosition") - tool(1).DrillDia / 2
+                        dr("MinX") = drv.Item("XPosition") - tool(3).DrillDia / 2
                         dr("MaxX") = drv.Item("XPosition") + alOffset.ToArray.Max + tool(3).DrillDia / 2
                         dr("MinY") = drv.Item("YPosition") - alPatternDia.ToArray.Max - tool(3).DrillDia / 2
-                        dr("MaxY") = drv.Item("YPosition") + tool(1).DrillDia / 2
+                        dr("MaxY") = drv.Item("YPosition") + tool(3).DrillDia / 2
                 End Select
 
             ' BACK mirrors FRONT. The cut goes toward +X.
@@ -235,10 +235,10 @@ Partial Module modFabFunctions
                             'Get the offset positions from X, Y, Z (odds)
                             If i Mod 2 = 0 Then alOffset.Add(PT(i)) Else alPatternDia.Add(PT(i))
                         Next i
-                        dr("MinZ") = drv.Item("XPosition") - tool(1).DrillDia / 2
-                        dr("MaxZ") = drv.Item("XPosition") + alOffset.ToArray.Max + tool(4).DrillDia / 2
+                        dr("MinZ") = drv.Item("ZPosition") - tool(4).DrillDia / 2
+                        dr("MaxZ") = drv.Item("ZPosition") + alOffset.ToArray.Max + tool(4).DrillDia / 2
                         dr("MinY") = drv.Item("YPosition") - alPatternDia.ToArray.Max - tool(4).DrillDia / 2
-                        dr("MaxY") = drv.Item("YPosition") + tool(1).DrillDia / 2
+                        dr("MaxY") = drv.Item("YPosition") + tool(4).DrillDia / 2
                 End Select
         End Select
 

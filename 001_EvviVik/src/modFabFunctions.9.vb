@@ -467,10 +467,10 @@ Error_Handler:
         If (FEED_LEFT_TO_RIGHT And ClockwiseFront) Or (Not FEED_LEFT_TO_RIGHT And Not ClockwiseFront) Then
             If Direction.ToUpper = "WIDTH" Then
                 SMDrillMove(SquareAxis, SquarePosition - Width, FeedRate, DrillRPM, DrillPosition, False, -1, False)
-                ' Loops rounds the pass count to nearest and Remainder is what Mod leaves over.
+                ' Loops is the whole number of passes and Remainder is what Mod leaves over.
                 ' Drill 0.25 gives a 0.23 step; Height 1.0 gives 4.35, so 4 passes and a 0.08
                 ' remainder.
-                Loops = CInt(Height / (tool(ToolNo).DrillDia - Increment))
+                Loops = Fix(Height / (tool(ToolNo).DrillDia - Increment))
                 Remainder = Height Mod (tool(ToolNo).DrillDia - Increment)
                 For i = 0 To Loops - 1
                     CurrentPosition = SMPosition(RouterAxis, False)
@@ -491,7 +491,7 @@ Error_Handler:
                 SMDrillMove(RouterAxis, RouterPosition, FeedRate, DrillRPM, DrillPosition, False, -1, False)
             Else
                 SMDrillMove(RouterAxis, RouterPosition - Height, FeedRate, DrillRPM, DrillPosition, False, -1, False)
-                Loops = CInt(Width / (tool(ToolNo).DrillDia - Increment))
+                Loops = Fix(Width / (tool(ToolNo).DrillDia - Increment))
                 Remainder = Width Mod (tool(ToolNo).DrillDia - Increment)
                 For i = 0 To Loops - 1
                     CurrentPosition = SMPosition(SquareAxis, False)
@@ -510,7 +510,7 @@ Error_Handler:
         Else
             If Direction.ToUpper = "WIDTH" Then
                 SMDrillMove(SquareAxis, SquarePosition + Width, FeedRate, DrillRPM, DrillPosition, False, -1, False)
-                Loops = CInt(Height / (tool(ToolNo).DrillDia - Increment))
+                Loops = Fix(Height / (tool(ToolNo).DrillDia - Increment))
                 Remainder = Height Mod (tool(ToolNo).DrillDia - Increment)
                 For i = 0 To Loops - 1
                     CurrentPosition = SMPosition(RouterAxis, False)
@@ -527,7 +527,7 @@ Error_Handler:
                 SMDrillMove(RouterAxis, RouterPosition, FeedRate, DrillRPM, DrillPosition, False, -1, False)
             Else
                 SMDrillMove(RouterAxis, RouterPosition - Height, FeedRate, DrillRPM, DrillPosition, False, -1, False)
-                Loops = CInt(Width / (tool(ToolNo).DrillDia - Increment))
+                Loops = Fix(Width / (tool(ToolNo).DrillDia - Increment))
                 Remainder = Width Mod (tool(ToolNo).DrillDia - Increment)
                 For i = 0 To Loops - 1
                     CurrentPosition = SMPosition(SquareAxis, False)

@@ -19,7 +19,7 @@ Module modMain
     Public Declare Function EndDocPrinter Lib "Winspool.drv" (ByVal hPrinter As Integer) As Integer
     Public Declare Function StartPagePrinter Lib "Winspool.drv" (ByVal hPrinter As Integer) As Integer
     Public Declare Function EndPagePrinter Lib "Winspool.drv" (ByVal hPrinter As Integer) As Integer
-    Public Declare Function WritePrinter Lib "Winspool.drv" (ByVal hPrinter As Integer, ByRef pBuf As Object, ByVal cdBuf As Integer, ByRef pcWritten As Integer) As Integer
+    Public Declare Function WritePrinter Lib "Winspool.drv" (ByVal hPrinter As Integer, ByVal pBuf As String, ByVal cdBuf As Integer, ByRef pcWritten As Integer) As Integer
 
     <DllImport("winspool.Drv", EntryPoint:="OpenPrinterW", SetLastError:=True, CharSet:=CharSet.Unicode, ExactSpelling:=True, CallingConvention:=CallingConvention.StdCall)>
     Public Function OpenPrinter(ByVal src As String, ByRef hPrinter As IntPtr, ByVal pd As Long) As Boolean

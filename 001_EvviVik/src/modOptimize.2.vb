@@ -499,15 +499,15 @@ L0:
                 NewBiteLen = NullCheckSingle(FabSeqDT.DT.Rows(I)("Length"))
                 DIA = NullCheckSingle(FabSeqDT.DT.Rows(I)("CenterOffset")) * 2
                 JFAB = I + 1
-                ' Later rows at the anchor's Length are only marked as skipped. A later row whose
-                ' far edge (Length + 2*CenterOffset) lies within the window is moved to the
-                ' anchor's Length, and its offset is kept as Yshift. Example: anchor 50, row at 53
-                ' with offset 0.75 gives 53 + 1.5 - 50 = 4.5, which is within 5.25, so Yshift is
-                ' 3.0000 and Length becomes 50.
+                ' Later rows at the anchor's Length are only marked as skipped. A later row, not
+                ' already merged into an earlier anchor, whose far edge (Length + 2*CenterOffset)
+                ' lies within the window is moved to the anchor's Length, and its offset is kept as
+                ' Yshift. Example: anchor 50, row at 53 with offset 0.75 gives 53 + 1.5 - 50 = 4.5,
+                ' which is within 5.25, so Yshift is 3.0000 and Length becomes 50.
                 Do While JFAB <= FabSeqDT.DT.Rows.Count - 1
                     If NewBiteLen = NullCheckSingle(FabSeqDT.DT.Rows(JFAB)("Length")) Then
                         SKIPPEDROUTS.Add(JFAB)
-                    ElseIf NullCheckSingle(FabSeqDT.DT.Rows(JFAB)("Length")) + (NullCheckSingle(FabSeqDT.DT.Rows(JFAB)("CenterOffset")) * 2) - NewBiteLen <= FabWindowWidth Then
+                    ElseIf Not SKIPPEDROUTS.Contains(JFAB) AndAlso NullCheckSingle(FabSeqDT.DT.Rows(JFAB)("Length")) + (NullCheckSingle(FabSeqDT.DT.Rows(JFAB)("CenterOffset")) * 2) - NewBiteLen <= FabWindowWidth Then
                         FabSeqDT.DT.Rows(JFAB)("Yshift") = Format(NullCheckSingle(FabSeqDT.DT.Rows(JFAB)("Length")) - NewBiteLen, "##.0000")
                         FabSeqDT.DT.Rows(JFAB)("Length") = NewBiteLen
                         SKIPPEDROUTS.Add(JFAB)

@@ -54,4 +54,21 @@ Public Class DataClsTests
         Assert.Equal("EDITED", OrderRows("PKey = " & CInt(dr("PKey"))).Rows(0)("REMARKS"))
         Assert.Equal(0, OrderRows("NAME = 'SECOND'").Rows.Count)
     End Sub
+
+    ''' <summary>
+    ''' GetDataRow on a table read from the database: the row of the NAME asked for, or a new
+    ''' empty row of the table when no row has it.
+    ''' </summary>
+    <Fact>
+    Public Sub Data_row_is_read_from_its_table_by_name()
+        Dim dc As New EvviVik.DataCls("SELECT * FROM ORDERS WHERE PKey = -1", EvviVik.modAlnoviaUtils.DataDB, True, True, False)
+        Dim dr As DataRow = dc.DT.NewRow
+        dr("NAME") = "O'NEILL"
+        dr("REMARKS") = "LOOKED UP"
+        dc.AddRow(dr)
+        dc.Dispose()
+
+        Assert.Equal("LOOKED UP", EvviVik.modAlnoviaUtils.GetDataRow("ORDERS", "O'NEILL", EvviVik.modAlnoviaUtils.DataDB)("REMARKS"))
+        Assert.Equal(DataRowState.Detached, EvviVik.modAlnoviaUtils.GetDataRow("ORDERS", "NO SUCH ORDER", EvviVik.modAlnoviaUtils.DataDB).RowState)
+    End Sub
 End Class

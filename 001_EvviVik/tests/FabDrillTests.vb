@@ -282,4 +282,36 @@ Public Class FabJobDrillTests
             SMHalt(mBX, False)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A top pocket routed along its width steps the router down its height in whole passes of
+    ''' the drill less 0.02 and then the part pass left over, so it goes down the pocket's height and
+    ''' no further (here 4.6 passes).
+    ''' </summary>
+    <Fact>
+    Public Sub Pocket_is_routed_down_its_height_and_no_further()
+        If Not MachineFixture.InModel(GetType(FabJobDrillTests)) Then Return
+        SetUp(True)
+        SMMove(5, mTX, False, False, 0, False)
+        SMMove(3, mTY, False, False, 0, False)
+        Dim Height As Single = (tool(1).DrillDia - 0.02F) * 4.6F
+        Dim Lowest As Single = 5
+        Dim bStop As Boolean
+        Dim thd As New Threading.Thread(
+            Sub()
+                Do Until bStop
+                    Lowest = Math.Min(Lowest, YasReadPosition(mTX))
+                    Threading.Thread.Sleep(10)
+                Loop
+            End Sub) With {.IsBackground = True}
+        thd.Start()
+        Try
+            RoutRectanglePocket("TOP", 1, Height, "WIDTH")
+        Finally
+            bStop = True
+            thd.Join()
+        End Try
+
+        Assert.Equal(5 - Height, Lowest, 2)
+    End Sub
 End Class

@@ -91,4 +91,40 @@ Public Class FabJobTests
         Assert.Equal({"CUT", "CUT", "CUT", "Load Stick", "TRIM"}, Rows("SELECT Type FROM FabLog WHERE JobName = @p0 ORDER BY Type", "FABRUN").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Type"))))
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
+
+    ''' <summary>
+    ''' The collision check over the faces' fabs: a front fab already flagged does not keep the
+    ''' later front fabs from being checked, so the one cut through the top hole is flagged too.
+    ''' </summary>
+    <Fact>
+    Public Sub Collision_check_flags_a_later_fab_past_one_already_flagged()
+        Const Cols As String = "FabID,Type,XPosition,YPosition,ZPosition,DrillDepth,C-Diameter,Width,Height,HasCollision"
+        Const Types As String = "I,S,D,D,D,D,D,D,D,B"
+        Dim Top As DataView = modAlnoviaUtils.CreateDataView(Cols, Types)
+        Dim Front As DataView = modAlnoviaUtils.CreateDataView(Cols, Types)
+        Top.Table.Rows.Add(1, "CIRCLE", 1, 10, 1, 0.5, 0.5, 0, 0, False)
+        Front.Table.Rows.Add(2, "CIRCLE", 1, 30, 1, 0.5, 0.5, 0, 0, True)
+        Front.Table.Rows.Add(3, "CIRCLE", 1, 10, 1, 0.5, 0.5, 0, 0, False)
+        Dim None As DataView = modAlnoviaUtils.CreateDataView(Cols, Types)
+
+        modFabFunctions.CheckFor3DCollisions(Top, Front, None, New DataView(None.Table))
+
+        Assert.True(CBool(Front(1)("HasCollision")))
+    End Sub
+
+    ''' <summary>
+    ''' A drill pattern on the front face spans its depth along X and its offsets along Z, from
+    ''' its ZPosition.
+    ''' </summary>
+    <Fact>
+    Public Sub Front_pattern_extents_run_along_Z_from_its_Z_position()
+        Dim dv As DataView = modAlnoviaUtils.CreateDataView("Location,TYPE,XPosition,YPosition,ZPosition,DrillDepth,C-Diameter,Height,Width,PatternData", "S,S,D,D,D,D,D,D,D,S")
+        dv.Table.Rows.Add("FRONT", "PATTERN", 2, 10, 1, 0.5, 0, 0, 0, "1|0.25")
+
+        Dim Ext As DataView = modFabFunctions.GetExtremePoints(dv(0))
+
+        Assert.Equal(1.5, CDbl(Ext(0)("MinX")), 3)
+        Assert.Equal(1 - tool(2).DrillDia / 2, CDbl(Ext(0)("MinZ")), 3)
+        Assert.Equal(2 + tool(2).DrillDia / 2, CDbl(Ext(0)("MaxZ")), 3)
+    End Sub
 End Class

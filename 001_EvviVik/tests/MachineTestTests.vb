@@ -63,4 +63,27 @@ Public Class MachineTestTests
         Next
         Assert.Equal(CSng(Backup), YasReadPosition(mPusher), 2)
     End Sub
+
+    ''' <summary>
+    ''' A halt met at TEST PUSHER's first stop and halt poll ends the test with the form usable
+    ''' again: enabled, the cursor back to normal and the button reading TEST PUSHER.
+    ''' </summary>
+    <Fact>
+    Public Sub A_halt_ends_the_pusher_test_with_the_form_usable()
+        Dim frm As New frmTesting
+        frm.Show()
+        Try
+            frm.txtPusherQty.Text = "1"
+            SystemHalt = True
+            frm.btnTestPusher.PerformClick()
+
+            Assert.False(SystemHalt)
+            Assert.True(frm.Enabled)
+            Assert.Equal(Cursors.Default, MachineFixture.MainWindow().Cursor)
+            Assert.Equal("TEST PUSHER", frm.btnTestPusher.Text)
+        Finally
+            SystemHalt = False
+            frm.Close()
+        End Try
+    End Sub
 End Class
