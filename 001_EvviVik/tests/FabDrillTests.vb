@@ -52,7 +52,6 @@ Public Class FabJobDrillTests
         File.Delete(sFile)
         Dim Seen As New List(Of String)
         Dim tmr As Timer = Dialogs.Prompts(Seen)
-        Dim bStop As Boolean
         Try
             Dim Fab1 As ctlFab1JobSelect = CType(ScreenList(ShowScreenTypes.Fab1Job), ctlFab1JobSelect)
             Dim fg1 As C1.Win.C1FlexGrid.C1FlexGrid = CType(Fab1.Controls.Find("fg1", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
@@ -64,14 +63,7 @@ Public Class FabJobDrillTests
             Fab3.btnSelect.PerformClick()
             CType(ScreenList(ShowScreenTypes.Fab4LoadTools), ctlFab4LoadToolsNew).btnNext.PerformClick()
             CType(ScreenList(ShowScreenTypes.Fab5PullList), ctlFab5PullList).btnNext.PerformClick()
-            Dim thd As New Threading.Thread(
-                Sub()
-                    Do Until bStop
-                        Sample()
-                        Threading.Thread.Sleep(10)
-                    Loop
-                End Sub) With {.IsBackground = True}
-            thd.Start()
+            Dim StopSampling As Action = Sampling(Sample)
             ' The stick is in at the in eye and the saw motor is switched on; the stick reaches the
             ' saw and out eyes once the pusher feeds it.
             SetInput(EYE_IN, True)
@@ -85,8 +77,7 @@ Public Class FabJobDrillTests
                 CType(ScreenList(ShowScreenTypes.Fab6FabJob), ctlFab6FabJob).btnStart.PerformClick()
             Finally
                 w.Finish()
-                bStop = True
-                thd.Join()
+                StopSampling()
             End Try
         Finally
             tmr.Dispose()
@@ -106,6 +97,23 @@ Public Class FabJobDrillTests
         ShowScreen(ShowScreenTypes.HomeAxis)
         CType(ScreenList(ShowScreenTypes.HomeAxis), ctlHomeMultiThreading).btnHomeAll.PerformClick()
     End Sub
+
+    ''' <summary>Calls Sample every 10 ms on a thread of its own until the returned action is called.</summary>
+    Private Shared Function Sampling(ByVal Sample As Action) As Action
+        Dim bStop As Boolean
+        Dim thd As New Threading.Thread(
+            Sub()
+                Do Until bStop
+                    Sample()
+                    Threading.Thread.Sleep(10)
+                Loop
+            End Sub) With {.IsBackground = True}
+        thd.Start()
+        Return Sub()
+                   bStop = True
+                   thd.Join()
+               End Sub
+    End Function
 
     ''' <summary>The spindle axis Spindle of head Head (1 top, 2 front) stands 0.5 past the part's
     ''' surface (0 on that face), which lies under its tool index less the head's tool length and
@@ -237,23 +245,14 @@ Public Class FabJobDrillTests
         Dim KeptClockwise As Boolean = ClockwiseBottom
         ClockwiseBottom = FEED_LEFT_TO_RIGHT
         Dim Trace As New List(Of Drawing.PointF)
-        Dim bStop As Boolean
-        Dim thd As New Threading.Thread(
-            Sub()
-                Do Until bStop
-                    Trace.Add(New Drawing.PointF(YasReadPosition(mBX) - 5, YasReadPosition(mBY) - 3))
-                    Threading.Thread.Sleep(10)
-                Loop
-            End Sub) With {.IsBackground = True}
-        thd.Start()
+        Dim StopSampling As Action = Sampling(Sub() Trace.Add(New Drawing.PointF(YasReadPosition(mBX) - 5, YasReadPosition(mBY) - 3)))
         Dim Seen As New List(Of String)
         Dim tmr As Timer = Dialogs.Prompts(Seen)
         Try
             RoutRectangleCenter("BOTTOM", 1, 2, 0.5, 10000, True)
         Finally
             tmr.Dispose()
-            bStop = True
-            thd.Join()
+            StopSampling()
             ClockwiseBottom = KeptClockwise
         End Try
 
@@ -296,20 +295,11 @@ Public Class FabJobDrillTests
         SMMove(3, mTY, False, False, 0, False)
         Dim Height As Single = (tool(1).DrillDia - 0.02F) * 4.6F
         Dim Lowest As Single = 5
-        Dim bStop As Boolean
-        Dim thd As New Threading.Thread(
-            Sub()
-                Do Until bStop
-                    Lowest = Math.Min(Lowest, YasReadPosition(mTX))
-                    Threading.Thread.Sleep(10)
-                Loop
-            End Sub) With {.IsBackground = True}
-        thd.Start()
+        Dim StopSampling As Action = Sampling(Sub() Lowest = Math.Min(Lowest, YasReadPosition(mTX)))
         Try
             RoutRectanglePocket("TOP", 1, Height, "WIDTH")
         Finally
-            bStop = True
-            thd.Join()
+            StopSampling()
         End Try
 
         Assert.Equal(5 - Height, Lowest, 2)
