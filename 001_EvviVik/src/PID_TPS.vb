@@ -1730,6 +1730,7 @@ Catch_Error:
                 SMHalt(mPusher, True)
                 Exit Do
             ElseIf swVelLimit.ElapsedMilliseconds > VelLimitTime * 1000 Then
+                SMHalt(mPusher, True)
                 strSTATUS = "NO PART SEEN AT INFEED EYE"
                 OPTMSG(strSTATUS, True)
                 Return -1

@@ -70,7 +70,7 @@ Partial Module TPSUTIL
             BinLoc = NullCheckStr(dv(0).Item("BIN_INFO"))
             Comments = NullCheckStr(dv(0).Item("Remarks"))
             Finish = NullCheckStr(dv(0).Item("FINISH"))
-            Dim Qty As Integer = NullCheckStr(dv(0).Item("QTY"))
+            Dim Qty As Integer = NullCheckLong(dv(0).Item("QTY"))
             Comments &= "^^"
             Dim cnt As Integer = 0
             strLen = Trim(FRAC(Val(strLen), False))

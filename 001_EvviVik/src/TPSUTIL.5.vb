@@ -36,7 +36,7 @@ Partial Module TPSUTIL
             ' CustVals also feeds custom fields.
             If CustVals.Count > 0 Then LabelName = NullCheckStr(CustVals(0)("CustomLabel"))
 
-            NumPcs = NullCheckStr(iRecs(0)("QTY"))
+            NumPcs = NullCheckLong(iRecs(0)("QTY"))
 
             Length = Trim(FRAC(Val(Length)))
 

@@ -27,7 +27,7 @@ Partial Module TPSUTIL
             Dim strRack As String = modAlnoviaUtils.NullCheckStr(dvList(0).Item("BIN_INFO"))
             Dim strRemarks As String = modAlnoviaUtils.NullCheckStr(dvList(0).Item("Remarks"))
             Dim strMaterial As String = modAlnoviaUtils.NullCheckStr(dvList(0).Item("FINISH"))
-            Dim intParts As Integer = modAlnoviaUtils.NullCheckStr(dvList(0).Item("QTY"))
+            Dim intParts As Integer = modAlnoviaUtils.NullCheckLong(dvList(0).Item("QTY"))
             strRemarks = strRemarks & "^^"
 
             Dim Spacing As Double

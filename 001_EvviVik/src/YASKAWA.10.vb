@@ -176,8 +176,7 @@ Errhandler:
     End Function
 
     ''' <summary>
-    ''' On bIsSigma7 the back axes are accepted, but the bevel axes are not listed and return False,
-    ''' unlike in YasSetVelocityTorque.
+    ''' On bIsSigma7 the back and bevel axes are accepted, as in YasSetVelocityTorque.
     ''' </summary>
     Public Function YasMotorStop(ByVal Motor As Long) As Boolean
         On Error GoTo Errhandler                                            ' bug out
@@ -187,7 +186,7 @@ Errhandler:
         If Motor = -1 Then Exit Function
         If bIsSigma7 Then
             Select Case Motor
-                Case mPusher, mTZ, mFX, mBZ, mBackX, DRILL_TOP, DRILL_FNT, DRILL_BTM, DRILL_BACK, mConveyor, mStroke, mMiter
+                Case mPusher, mTZ, mFX, mBZ, mBackX, DRILL_TOP, DRILL_FNT, DRILL_BTM, DRILL_BACK, mConveyor, mStroke, mMiter, mBevel, mBevelDrive, mBevelStroke
                     YasMotorStop = YasControlSigma7.xWriteMotionStop(Motor)
                 Case mTX, mTY, mFZ, mFY, mBX, mBY, mBackZ, mBackY
                     YasMotorStop = YasControlSigma7.xWriteMotionStop(Motor)

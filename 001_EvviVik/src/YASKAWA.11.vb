@@ -331,6 +331,7 @@ ErrHandler:  'Procedure Specific
         Dim OilingSpindle As Integer
         Dim OilingDrill As Integer
         Dim RoutWatch As New Stopwatch
+        Dim CircleWatch As New Stopwatch
         TopOilNotTripped = True
         ' Circumference used for the timeout. Radius 0.5 gives 3.1416; at the default feed of
         ' 0.075 the limit is 3.1416 / 0.075 + 2, about 43.9 s.
@@ -419,9 +420,10 @@ RetryCircle:
 
                 sbPathQueueLog.Append("Queue Built - " & Now.ToString & ":" & Now.Millisecond).AppendLine()
 
-                ' RoutWatch times both the oil interval and the timeout. Each oil pulse restarts
-                ' it, so the timeout counts only time since the last pulse.
+                ' RoutWatch times the oil interval and is restarted by each oil pulse; CircleWatch
+                ' times the circle for its timeout.
                 RoutWatch.Start()
+                CircleWatch.Restart()
 
                 completed = YasRunPathQueue(motorset, True)
 
@@ -482,7 +484,7 @@ RetryCircle:
                         If WatchCapture = False Then
                             Wait(0.07!)
                         End If
-                        If RoutWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
+                        If CircleWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
                             RoutWatch.Reset()
 
                             ' Retry clears the run trigger before reprogramming. Skip leaves the
@@ -541,7 +543,7 @@ RetryCircle:
                         If WatchCapture = False Then
                             Wait(0.07!)
                         End If
-                        If RoutWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
+                        If CircleWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
                             RoutWatch.Reset()
 
                             If OptRetry("CIRCLE FAILED. SKIP, OR RETRY?", True) Then
@@ -611,9 +613,12 @@ ErrHandler:  'Procedure Specific
                     OilingSpindle = DRILL_FNT
             End Select
 
-            ' This waits only for status bit &H400 and has no stop, halt or timeout exit.
+            ' This waits for status bit &H400; a stop, halt or Demo also ends it.
             Do While (YasControl2.xReadMotionStatus(motorset) And &H400L) / 1024 = 0
-
+                If SMStop(0, False) = True Then Exit Do
+                If Demo Or SystemHalt Then Exit Do
+                If Stop_Button(0) = True Then Exit Do
+                Wait(0.07!)
             Loop
             bDone = YasRunPathQueue(motorset, False)
             If Not bDone Then Debugger.Break()

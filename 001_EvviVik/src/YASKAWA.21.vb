@@ -506,7 +506,10 @@ err:
 
             'Rout the BOX
             While (YasControl2.xReadMotionStatus(motorset) And 1024) / 1024 = 0
-
+                If SMStop(0, False) = True Then Exit While
+                If Demo Or SystemHalt Then Exit While
+                If Stop_Button(0) = True Then Exit While
+                Wait(0.07)
             End While
 
             If Not YasRunPathQueue(motorset, False) Then Debugger.Break()

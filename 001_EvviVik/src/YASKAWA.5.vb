@@ -262,7 +262,7 @@ Err_Retry:
             While ((Math.Abs(YasReadVelocity(Motor))) > 0.005)
                 Do
                     If (SMStop(0, False)) Then GoTo ExitFindPart
-                    If (Stop_Button(0)) Then Exit Sub
+                    If (Stop_Button(0)) Then GoTo ExitFindPart
                     If (SystemHalt) Then GoTo Err_Retry
                     new_vel = Math.Abs(YasReadVelocity(Motor))
                     If initialize And new_vel > MinimalVel Then

@@ -678,7 +678,7 @@ TRY_AGAIN:
         Do
             System.Windows.Forms.Application.DoEvents()
             If Stop_Button(0) Or SystemHalt Then Exit Sub
-        Loop While Math.Abs(YasReadVelocity(Motor)) = 0
+        Loop While Math.Abs(YasReadVelocity(Motor)) > 0
 
 CHECK_POSITION:
         If Math.Abs(Position - SMPosition(Motor)) > Tol(Motor) Then

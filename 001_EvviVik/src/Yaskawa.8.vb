@@ -96,11 +96,10 @@ Restart:
 
                 If Stop_Button(StringNotch.ST_TRANSPORT) = True Or SystemHalt = True Then Exit Sub
 
-                ' Times out 1.5 s before the full TimeOut budget, so a TimeOut under 1.5 s trips
-                ' on the first pass. On the first timeout an axis already within Tol counts as
-                ' done; otherwise the whole move is sent once more, and a second timeout goes to
-                ' CheckPosition.
-                If Microsoft.VisualBasic.DateAndTime.Timer + 1.5 > TimeStart + TimeOut Then
+                ' Times out 1.5 s past the full TimeOut budget. On the first timeout an axis
+                ' already within Tol counts as done; otherwise the whole move is sent once more,
+                ' and a second timeout goes to CheckPosition.
+                If Microsoft.VisualBasic.DateAndTime.Timer > TimeStart + TimeOut + 1.5 Then
 
                     If CheckingPosition = True Then
                         If Math.Abs(Position - SMPosition(Motor)) <= Tol(Motor) Then Exit Sub

@@ -737,7 +737,7 @@ RELOAD:
                         GoTo RELOAD
                     End If
                     Drill_OFF(4)
-                    SMDualMove(mBackY, 0.125, mBackZ, MinDim(mBZ) + 0.125)
+                    SMDualMove(mBackY, 0.125, mBackZ, MinDim(mBackZ) + 0.125)
                     If Stop_Button(0) = True Then
                         lblStatus.Text = "CALIBRATION STOPPED"
                         Halt_ALL_Runs()

@@ -153,8 +153,8 @@ ErrorMessage:
 
 
         LengthofTestPiece = Val(GET_DECIMAL(InputBox("ENTER THE PIECE LENGTH.", "PART LENGTH", Val(InputStr))))
-        ' Val gives 0 for a blank or cancelled box; 75 matches the keypad's default cut length.
-        If LengthofTestPiece = 0 Then LengthofTestPiece = 75
+        ' Val gives 0 for a blank or cancelled box, which is taken as the length requested.
+        If LengthofTestPiece = 0 Then LengthofTestPiece = Val(InputStr)
         Dim CorrectedCalibration As Single
 
         ' UntestedCalibration already holds InputStr times the calibration, so this reduces to

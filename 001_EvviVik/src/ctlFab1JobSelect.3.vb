@@ -225,6 +225,9 @@ Partial Public Class ctlFab1JobSelect
             Exit Sub
 L0:
             SafelyDisplayError(Err.Description, "")
+            bDeleting = False
+            btnSelectList.Enabled = True
+            fg1.EndUpdate()
             Exit Sub
             Resume
 

@@ -263,7 +263,7 @@ err_Renamed:
 
 
             'Bin
-            If iBinLocation_Evletia > -1 Then
+            If iBinLocation_Evletia > -1 AndAlso aImportLine.Count - 1 >= iBinLocation_Evletia Then
                 sBinLocation = aImportLine(iBinLocation_Evletia).Trim
                 CutDR("BIN_INFO") = sBinLocation
             End If
@@ -367,8 +367,8 @@ err_Renamed:
             sRemark = sRemark & "Intermediate Jamb Dim" & "|"
             sRemark = sRemark & CutDR("PartRouting") & "|"
             sRemark = sRemark & CutDR("Balance") & "|"
-            ' Field 21 is appended only when the line has more than 20 fields.
-            If aImportLine.Count > 20 Then
+            ' Field 21 is appended only when the line has it.
+            If aImportLine.Count > 21 Then
                 sRemark = sRemark & aImportLine(21) & "|"
             End If
 

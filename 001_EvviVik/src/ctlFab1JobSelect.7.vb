@@ -269,7 +269,7 @@ Partial Public Class ctlFab1JobSelect
                 nRow("BIN_INFO") = sBinInfo
             End If
 
-            If MachineCode > -1 Then
+            If MachineCode = -1 Then
                 nRow("MACHINE") = 1
             Else
                 nRow("MACHINE") = CInt(Val(tString(MachineCode)))

@@ -52,6 +52,8 @@ Partial Public Class ctlFab6FabJob
         ' Groups with no quantity left drop out through the HAVING clause, so an empty view means
         ' nothing is left to cut anywhere in the order.
         NewView = GetDataView(sQuery, DataDB)
+        ' A failed query has shown its error and gives Nothing; the order is then left as it is.
+        If NewView Is Nothing Then Exit Sub
 
         If NewView.Count = 0 Then 'Finished with job
             ' The log file is exported here only when AutoExport is set to "Every Job".
@@ -103,6 +105,7 @@ Partial Public Class ctlFab6FabJob
             ' This is the same remaining-quantity check, limited to the current batch. Quotes in
             ' the batch value are doubled before it goes into the SQL.
             NewView = GetDataView(sQuery, DataDB)
+            If NewView Is Nothing Then Exit Sub
 
             ' When the batch is finished the color menu is shown. Otherwise part selection is
             ' shown, with ColorMenu on the stack so Back returns to it.

@@ -161,11 +161,11 @@ Partial Module modFabFunctions
 
         Return dvReturn
 
-' Each error is shown and then skipped at the next statement, so the list can come back with rows
-' only partly filled.
+' An error is shown and the function returns Nothing, so no list with a row only partly filled is
+' handed on.
 proc_err:
         SafelyDisplayError(Err.Description, "")
-        Resume Next
+        Exit Function
         Resume
     End Function
 

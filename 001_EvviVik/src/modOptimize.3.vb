@@ -471,9 +471,9 @@ Partial Module modOptimize
                     r.Item("CutlistID") = dv2.Item(t).Item("CutListID")
                     w.DT.Rows.Add(r)
 
-                    ' With FabOnly there are no trim rows, so row 1 is the first fab row and takes
-                    ' the piece's cut list ID.
-                    If FabOnly And t = 0 Then w.DT.Rows.Item(1).Item("CutlistID") = dv2.Item(t).Item("CutListID")
+                    ' With FabOnly there are no trim rows, so row 1 is the first piece's first fab
+                    ' row and takes that piece's cut list ID.
+                    If FabOnly And i = 0 And t = 0 Then w.DT.Rows.Item(1).Item("CutlistID") = dv2.Item(t).Item("CutListID")
                 Next
             End If
 SkipFabs:

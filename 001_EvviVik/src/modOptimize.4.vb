@@ -508,7 +508,9 @@ skip2:
         Dim GroupFabsView As DataView = GroupFabs(dvFabPositions)
 
         'test for a wide part that the wheel wouldn't travel to the end
-        If Not (RhinoVersion = RV.v1100 Or RhinoVersion = RV.v1150) AndAlso (GroupFabsView(GroupFabsView.Count - 1)("Length") > 3.25 And GroupFabsView(GroupFabsView.Count - 1)("Length") < 5.25) And FabRun.PartDepth > 6.5 Then
+        ' The rerun is made once: only a first miter lead reads PreviousTrail, so another pass
+        ' could leave the last position where it is.
+        If Not (RhinoVersion = RV.v1100 Or RhinoVersion = RV.v1150) AndAlso (GroupFabsView(GroupFabsView.Count - 1)("Length") > 3.25 And GroupFabsView(GroupFabsView.Count - 1)("Length") < 5.25) And FabRun.PartDepth > 6.5 And PreviousTrail = 0 Then
             If FabRun.TrailTrim > 1 Then
                 ' The lead trim plus the last position less the trail trim becomes the first
                 ' part's lead reference. With LeadTrim 0.5, last length 40 and TrailTrim 2, that

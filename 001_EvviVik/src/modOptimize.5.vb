@@ -335,7 +335,7 @@ Error_Renamed:
             ReDim Preserve Quan(UBound(Quan) + 1)
             Length(unique) = NullCheckSingle(rsOptimize(y)("Length"))
             If MaxLength < Length(unique) Then MaxLength = Length(unique)
-            Quan(unique) = CShort(NullCheckNum(rsOptimize(y)("QtyUsed"), 0))
+            Quan(unique) = CShort(NullCheckNum(rsOptimize(y)("NewUsed"), 0))
         Next
         ' With nothing left to cut, MaxLength is returned without rounding.
         If z = 0 Then Return z

@@ -9,8 +9,8 @@ Partial Module modOptimize
     ''' <summary>
     ''' Plans the cut for FabRun's part, finish and batch and writes the result through
     ''' READ_OPTIMIZED_FILE. Returns True when a pattern is read or there is nothing to cut, and
-    ''' False on failure or when a retry with the original optimization is requested. With
-    ''' ErrorHandler doing Resume Next, a runtime error skips the failing statement and carries on.
+    ''' False on failure or when a retry with the original optimization is requested. A runtime
+    ''' error is shown and fails the optimization.
     ''' </summary>
     Public Function OPTIMIZE(ByRef fileType As Short, ByRef DataPath As String) As Boolean
         On Error GoTo ErrorHandler
@@ -563,7 +563,8 @@ CleanUp:
         OrigStockSizes = Nothing
         Exit Function
 ErrorHandler:
-        Resume Next
+        SafelyDisplayError(Err.Description, "")
+        Resume OptimizeFailed
         Resume
     End Function
 

@@ -238,9 +238,12 @@ Partial Module modOptimize
         End If
 
 
-        For I = 0 To Patterns.DT.DefaultView.Count - 1
-            Patterns.DT.DefaultView(I).Item("PatternNumber") = I + 1
-            OldToNewPatNumMap.Add(NullCheckLong(Patterns.DT.DefaultView(I).Item("PKey")), I + 1)
+        ' The rows are taken in that order first: a new number written through the sorted view
+        ' would move its row among the equal lengths before the loop reaches the next one.
+        Dim SortedPatterns() As DataRow = Patterns.DT.Select("", Patterns.DT.DefaultView.Sort)
+        For I = 0 To SortedPatterns.Length - 1
+            SortedPatterns(I).Item("PatternNumber") = I + 1
+            OldToNewPatNumMap.Add(NullCheckLong(SortedPatterns(I).Item("PKey")), I + 1)
         Next
         For I = 0 To PatternDetails.DT.Rows.Count - 1
             PatternDetails.DT.Rows(I).Item("PatternNumber") = OldToNewPatNumMap(NullCheckLong(PatternDetails.DT.Rows(I).Item("PatternID")))

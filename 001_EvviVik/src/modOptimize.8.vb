@@ -15,6 +15,7 @@ Partial Module modOptimize
         Dim T As Integer ' COUNTS NO. OF LOOPS PERFORMED
         Dim strOptList As String
         Dim strPattern As String
+        Dim strLastPattern As String = ""
         Dim strNewStockList() As String
         Dim InsertStr As String
         Dim NumItems As Integer
@@ -52,9 +53,9 @@ Partial Module modOptimize
             ' from it.
             lNumStockItemsAdded = CInt(NullCheckLong(TEXTRACT(strNewStockList(0), 4, "\")))
 
-            ' This loop has no upper limit. It ends only when the optimizer stops reporting OUT OF
-            ' STOCK.
-            Do Until InStr(strPattern, "OUT OF STOCK") = 0
+            ' The loop ends when the optimizer stops reporting OUT OF STOCK, or when one more stock
+            ' length leaves the plan as it was: what is left is longer than that stock.
+            Do Until InStr(strPattern, "OUT OF STOCK") = 0 Or strPattern = strLastPattern
 
                 'TO PREVENT BLOCKING ON HIGH SPEED MACHINES (LIKE THE TX HAAS)
                 'MODERATE THIS INCREMENTING LOOP WITH DOEVENTS
@@ -76,6 +77,7 @@ Partial Module modOptimize
                 ' and the next writes 5.
                 INSERT(InsertStr, SORTED_STOCK_LIST, 4, "\")
 
+                strLastPattern = strPattern
                 C_LINEAR_OPTIMIZER(GetAppPath(), 2, maxLen, 0.1, False, defaultBladeWidth, SORTED_STOCK_LIST, False)
                 strPattern = Marshal.PtrToStringAnsi(C_WINOPT_PATTERN())
 

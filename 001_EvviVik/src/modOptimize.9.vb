@@ -114,7 +114,7 @@ Partial Module modOptimize
                 ' length, the piece opens a new pattern and the running length restarts at that
                 ' piece alone, without kerf. Example: stock 240, pieces 100, kerf 0.125: 100, then
                 ' 200.125, then 300.25 opens a new pattern at 100.
-                If i = 0 Or sngCurPlace > dWasteAmount Then 'Entered a new pattern
+                If (i = 0 And lConstant = 1) Or sngCurPlace > dWasteAmount Then 'Entered a new pattern
                     iPattern_Num += 1
                     iPattern_Qty += 1 'Number of patterns
                     sngCurPlace = dvCutDetail(i).Item("Length")

@@ -65,7 +65,7 @@ Partial Module modOptimize
             End If
         Next i
         If dv.Count = 0 Then
-            Drop_Range = VB.Format(Stock_Size(Index - 1) - STrim, "##.###") & "\" & VB.Format(999, "#0") & "\" & 99 & "\" & VB.Format(Saw_Kerf + Offset(Index - 1), "##.###") & "\"
+            Drop_Range = VB.Format(Stock_Size(Index) - STrim, "##.###") & "\" & VB.Format(999, "#0") & "\" & 99 & "\" & VB.Format(Saw_Kerf + Offset(Index), "##.###") & "\"
             Get_Available_Drops = "1" & "\" & Drop_Range
         Else
             ' Str puts a leading space before a non-negative count. The stock entry, with 999 as

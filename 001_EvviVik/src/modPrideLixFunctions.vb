@@ -27,6 +27,7 @@ Module modPrideLixFunctions
                 Dim UMIDguid As Guid = Guid.NewGuid
                 UMID = UMIDguid.ToString
                 ds.DT.Rows(0).Item("UMID") = UMIDguid
+                ds.UpdateTable()
             End If
         End If
 
@@ -96,6 +97,7 @@ err_Renamed:
                 Dim UMIDguid As Guid = Guid.NewGuid
                 UMID = UMIDguid.ToString
                 ds.DT.Rows(0).Item("UMID") = UMIDguid
+                ds.UpdateTable()
             End If
         End If
 

@@ -139,6 +139,46 @@ Public Class BevelModel18Tests
     End Sub
 
     ''' <summary>
+    ''' STOP on BEVEL CUT while the bevel turns from 90 to 45 halts it where it is: it stands still
+    ''' while the stop is handled. (The turn's own miss-and-retry then aims it again; any prompt on
+    ''' the way is closed.)
+    ''' </summary>
+    <Fact>
+    Public Sub Stop_while_the_bevel_turns_halts_it()
+        If Not Started() Then Return
+        Main.ctlMainMenu1.btnMachineSetup.PerformClick()
+        CType(ScreenList(ShowScreenTypes.MachineSetupMenu), ctlMachineSetupMenu).btnBevelCut.PerformClick()
+        Dim scr As ctlBevelCut = CType(ScreenList(ShowScreenTypes.BevelCut), ctlBevelCut)
+        Stop_Button(0) = False
+        SMBevelAngleMove(90)
+        scr.txtAngle.Text = "45"
+        Dim Drift As Single = -1
+        Dim tmr As New Timer With {.Interval = 20}
+        AddHandler tmr.Tick, Sub()
+                                 If YasReadPosition(mBevel) < 80 Then
+                                     tmr.Stop()
+                                     scr.btnStop.PerformClick()
+                                     Dim Halted As Single = YasReadPosition(mBevel)
+                                     Threading.Thread.Sleep(300)
+                                     Drift = Math.Abs(YasReadPosition(mBevel) - Halted)
+                                 End If
+                             End Sub
+        Dim Closer As Timer = MotionTests.AnswerPrompts(New List(Of String))
+        tmr.Start()
+        Try
+            scr.btnCut.PerformClick()
+        Finally
+            tmr.Dispose()
+            Closer.Dispose()
+            Stop_Button(0) = False
+            FabCancel = False
+            SystemHalt = False
+            ShowScreen(ShowScreenTypes.MainMenu)
+        End Try
+        Assert.InRange(Drift, 0.0F, 0.01F)
+    End Sub
+
+    ''' <summary>
     ''' MANUAL CUTTING of 2 × 20 square from a 100 stick, with the stick at the in eye and the saw's
     ''' in eye: the load sees the stick and feeds it to the out eye without asking, and the miter
     ''' saw's stroke trims the lead end and cuts each part (a prompt is refused and the machine

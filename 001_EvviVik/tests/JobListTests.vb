@@ -203,6 +203,34 @@ Public Class JobListTests
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
 
+    ''' <summary>
+    ''' FAB JOB on an EVLETIA machine first looks for cancelled orders; a machine with no UMID yet
+    ''' is given one there, saved in its SystemSettings row so the next start keeps it.
+    ''' </summary>
+    <Fact>
+    Public Sub Fab_job_on_an_EVLETIA_machine_saves_its_new_UMID()
+        Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(modTPSGlobals.RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
+        dc.DT.Rows(0)("UMID") = DBNull.Value
+        dc.UpdateTable()
+        dc.Dispose()
+        modTPSGlobals.UMID = ""
+        modTPSGlobals.Mfg = "EVLETIA"
+        modTPSGlobals.NetAddress = ""
+        ' With no PrideLix database here the check says so (once) and goes on.
+        Dim tmr As Timer = Dialogs.Prompts(New List(Of String))
+        Try
+            UpdateTests.MainMenu().btnFabJob.PerformClick()
+        Finally
+            tmr.Dispose()
+            PID_TPS.Load_Defaults()
+        End Try
+
+        Dim sUMID As String = modAlnoviaUtils.NullCheckStr(Rows("SELECT UMID FROM SystemSettings WHERE MachineNumber = @p0", CInt(modTPSGlobals.RhinoVersion))(0)("UMID"))
+        Assert.True(Guid.TryParse(sUMID, Nothing))
+        Assert.Equal(sUMID, modTPSGlobals.UMID)
+        ShowScreen(ShowScreenTypes.MainMenu)
+    End Sub
+
     <Fact>
     Public Sub Delete_removes_the_order_with_its_cut_and_fab_rows()
         Dim OrderID As Integer = Import("TODELETE")

@@ -107,6 +107,20 @@ Public Class LabelTests
         Assert.DoesNotContain("""36"" SASH""", Label)
     End Sub
 
+    ''' <summary>
+    ''' A cut list row whose QTY is NULL still prints its label, standard or custom, one copy each.
+    ''' </summary>
+    <Fact>
+    Public Sub Label_of_a_row_with_no_quantity_prints_one_copy()
+        Dim PKey As Integer = AddCutlistRow("ORD-81", "TEST-200", 30)
+        Dim cmd As New SqlClient.SqlCommand("UPDATE CUTLIST SET QTY = NULL WHERE PKey = @PKey", EvviVik.modAlnoviaUtils.DataDB)
+        cmd.Parameters.AddWithValue("@PKey", PKey)
+        cmd.ExecuteNonQuery()
+
+        Assert.Contains("P1" & vbCrLf, Printed("TPS1", Sub() EvviVik.TPSUTIL.PrintStandardEvletiaLabel(PKey)))
+        Assert.Contains("P1" & vbCrLf, Printed("BELLENO1", Sub() EvviVik.TPSUTIL.PrintCustomLabel(PKey)))
+    End Sub
+
     ''' <summary>A negative length on a label is its fraction with the minus sign, not 0.0.</summary>
     <Fact>
     Public Sub Fraction_of_a_negative_length_keeps_its_sign()

@@ -193,14 +193,68 @@ Public Class NavigationTests
     End Sub
 
     ''' <summary>
-    ''' Walks FAB JOB from the main menu on order sName imported from data/JOB.DAT to the fab job of
-    ''' its part TEST-200, answering no prompt on the way, and returns the fab job screen.
+    ''' The optimised pull list numbers the patterns longest stock first: two bars of 125 for the
+    ''' 110 pieces are planned ahead of two of 210 for the 60s, and come out as patterns 3 and 4.
     ''' </summary>
-    Friend Shared Function WalkToFabJob(ByVal Machine As MachineFixture, ByVal sName As String) As ctlFab6FabJob
+    <Fact>
+    Public Sub Optimised_patterns_are_numbered_longest_stock_first()
+        For Each Length As Integer In {125, 210}
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Stock (PARTNAME, FINISH, LENGTH, QTY, RACKNAME, BINNO) VALUES (@Part, @Finish, @Length, @Qty, @Rack, @Bin)", modAlnoviaUtils.DataDB)
+            cmd.Parameters.AddWithValue("@Part", "RENUM-1")
+            cmd.Parameters.AddWithValue("@Finish", "WHITE")
+            cmd.Parameters.AddWithValue("@Length", Length)
+            cmd.Parameters.AddWithValue("@Qty", 10)
+            cmd.Parameters.AddWithValue("@Rack", "A")
+            cmd.Parameters.AddWithValue("@Bin", 3)
+            cmd.ExecuteNonQuery()
+        Next
+        Try
+            WalkToFabJob(Machine, "RENUMBERED", "R1,RENUM-1,WHITE,2,110,IN,JOB^FS1^FR1^^^HEAD^S1^0^,4471,C1,1" & vbCrLf &
+                                                "R2,RENUM-1,WHITE,6,60,IN,JOB^FS1^FR1^^^HEAD^S2^0^,4471,C1,1" & vbCrLf, "RENUM-1")
+            Assert.Equal({"1 210", "2 210", "3 125", "4 125"}, GetParamDataView("SELECT PatternNumber, PatternLength FROM Patterns WHERE OrderID = @p0 ORDER BY PatternNumber", modTPSGlobals.FabRun.OrderID).Cast(Of DataRowView).Select(Function(r) r("PatternNumber") & " " & r("PatternLength")))
+        Finally
+            ShowScreen(ShowScreenTypes.MainMenu)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With optimizing off (SystemSettings' Optimize), the pull list puts the part's pieces on one
+    ''' stick while they fit: the three 60 pieces make the first pattern, and one bar is pulled.
+    ''' </summary>
+    <Fact>
+    Public Sub Without_optimizing_the_pieces_that_fit_share_one_stick()
+        Dim SetOptimize = Sub(bOn As Boolean)
+                              Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(modTPSGlobals.RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
+                              dc.DT.Rows(0)("Optimize") = bOn
+                              dc.UpdateTable()
+                              dc.Dispose()
+                          End Sub
+        SetOptimize(False)
+        Try
+            Dim Fab6 As ctlFab6FabJob = WalkToFabJob(Machine, "UNOPTIMIZED")
+            Assert.Equal({"60", "60", "60"}, Enumerable.Range(1, Fab6.fgPatternDetails.Rows.Count - 1).Select(Function(r) CStr(Fab6.fgPatternDetails(r, "LENGTH"))))
+            Assert.Equal(1, CInt(GetParamDataView("SELECT QTY FROM PullList WHERE OrderID = @p0", modTPSGlobals.FabRun.OrderID).Cast(Of DataRowView).Single()("QTY")))
+        Finally
+            SetOptimize(True)
+            PID_TPS.Load_Defaults()
+            ShowScreen(ShowScreenTypes.MainMenu)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Walks FAB JOB from the main menu on order sName imported from data/JOB.DAT (or from the job
+    ''' file lines sLines) to the fab job of its part sPart, answering no prompt on the way, and
+    ''' returns the fab job screen.
+    ''' </summary>
+    Friend Shared Function WalkToFabJob(ByVal Machine As MachineFixture, ByVal sName As String, Optional ByVal sLines As String = Nothing, Optional ByVal sPart As String = "TEST-200") As ctlFab6FabJob
         If Not Main.Visible Then Main.Show()
         ShowScreen(ShowScreenTypes.MainMenu)
         Dim sFile As String = Path.Combine(Machine.Folder, sName & ".DAT")
-        File.Copy(Path.Combine(Machine.Root, "001_EvviVik", "tests", "data", "JOB.DAT"), sFile)
+        If sLines Is Nothing Then
+            File.Copy(Path.Combine(Machine.Root, "001_EvviVik", "tests", "data", "JOB.DAT"), sFile)
+        Else
+            File.WriteAllText(sFile, sLines)
+        End If
 
         Main.ctlMainMenu1.btnFabJob.PerformClick()
         Dim Fab1 As ctlFab1JobSelect = CType(Shown(ShowScreenTypes.Fab1Job, GetType(ctlFab1JobSelect)), ctlFab1JobSelect)
@@ -218,10 +272,10 @@ Public Class NavigationTests
 
             Fab2.btnFabList.PerformClick()
             Dim Fab3 As ctlFab3SelectPart = CType(Shown(ShowScreenTypes.Fab3SelectPart, GetType(ctlFab3SelectPart)), ctlFab3SelectPart)
-            Dim Part As DataGridViewRow = Fab3.dgvParts.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("NAME").Value) = "TEST-200")
+            Dim Part As DataGridViewRow = Fab3.dgvParts.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("NAME").Value) = sPart)
             Fab3.dgvParts.CurrentCell = Part.Cells("NAME")
             Fab3.btnSelect.PerformClick()
-            Assert.Equal("TEST-200", FabRun.PartName)
+            Assert.Equal(sPart, FabRun.PartName)
 
             Dim Fab5 As ctlFab5PullList = CType(Shown(ShowScreenTypes.Fab5PullList, GetType(ctlFab5PullList)), ctlFab5PullList)
             Assert.NotEqual(0, Fab5.dgvPullList.Rows.Count)
