@@ -209,10 +209,7 @@ Public Class JobListTests
     ''' </summary>
     <Fact>
     Public Sub Fab_job_on_an_EVLETIA_machine_saves_its_new_UMID()
-        Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(modTPSGlobals.RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
-        dc.DT.Rows(0)("UMID") = DBNull.Value
-        dc.UpdateTable()
-        dc.Dispose()
+        UpdateTests.SetSetting("UMID", DBNull.Value)
         modTPSGlobals.UMID = ""
         modTPSGlobals.Mfg = "EVLETIA"
         modTPSGlobals.NetAddress = ""

@@ -223,19 +223,13 @@ Public Class NavigationTests
     ''' </summary>
     <Fact>
     Public Sub Without_optimizing_the_pieces_that_fit_share_one_stick()
-        Dim SetOptimize = Sub(bOn As Boolean)
-                              Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(modTPSGlobals.RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
-                              dc.DT.Rows(0)("Optimize") = bOn
-                              dc.UpdateTable()
-                              dc.Dispose()
-                          End Sub
-        SetOptimize(False)
+        UpdateTests.SetSetting("Optimize", False)
         Try
             Dim Fab6 As ctlFab6FabJob = WalkToFabJob(Machine, "UNOPTIMIZED")
             Assert.Equal({"60", "60", "60"}, Enumerable.Range(1, Fab6.fgPatternDetails.Rows.Count - 1).Select(Function(r) CStr(Fab6.fgPatternDetails(r, "LENGTH"))))
             Assert.Equal(1, CInt(GetParamDataView("SELECT QTY FROM PullList WHERE OrderID = @p0", modTPSGlobals.FabRun.OrderID).Cast(Of DataRowView).Single()("QTY")))
         Finally
-            SetOptimize(True)
+            UpdateTests.SetSetting("Optimize", True)
             PID_TPS.Load_Defaults()
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try

@@ -38,7 +38,7 @@ Public Class UpdateTests
     End Function
 
     ''' <summary>Saves Value into this machine's SystemSettings row.</summary>
-    Private Shared Sub SetSetting(ByVal Column As String, ByVal Value As Object)
+    Friend Shared Sub SetSetting(ByVal Column As String, ByVal Value As Object)
         Dim dc As New DataCls("SELECT * FROM SystemSettings WHERE MachineNumber = " & CInt(RhinoVersion), modAlnoviaUtils.DataDB, True, True, True)
         dc.DT.Rows(0)(Column) = Value
         dc.UpdateTable()
