@@ -1907,6 +1907,12 @@ Catch_Error:
         optMsg.Show()
         optMsg = Nothing
 
+        ' Blocks until the input is on, as FindContinue does for the continue switch.
+        Read_Inputs()
+        Do Until Input_Array(InputNumber) Or Stop_Button(0) Or Demo
+            Wait(125 / 1000)
+            Read_Inputs()
+        Loop
         Call close_frmoptmsg()
     End Sub
 

@@ -576,7 +576,7 @@ ErrHandler:  'Procedure Specific
 
     ''' <summary>
     ''' Routes a rounded slot for mTX, mBX or mFZ only: a half arc from 0 to 180, a line to (StartX2
-    ''' - BoxWidth, StartY1), then an arc from 180 to 0. Other motorsets do nothing.
+    ''' - BoxWidth, StartY1), then a half arc from 180 to 360. Other motorsets do nothing.
     ''' </summary>
     Sub Rout_radius_box(ByVal StartX1 As Single, StartY1 As Single, StartX2 As Single, ByVal BoxWidth As Single, ByVal BoxHeight As Single, ByVal motorset As Long, ByVal Radius As Single, Optional ByVal FeedRate As Single = 0.075!)
         Dim bDone As Boolean
@@ -594,7 +594,7 @@ ErrHandler:  'Procedure Specific
             If Not bDone Then Debugger.Break()
             bDone = YasAddPathQueueLine(motorset, StartX2 - BoxWidth, StartY1)
             If Not bDone Then Debugger.Break()
-            bDone = YasAddPathQueueArc(motorset, Radius, 180, 0)
+            bDone = YasAddPathQueueArc(motorset, Radius, 180, 180)
             If Not bDone Then Debugger.Break()
 
             bDone = YasControl2.xWriteMotionTriggerBuildQueue(motorset)

@@ -486,7 +486,7 @@ err:
             ' queue is built, given 1 s, and then run.
             If Not YasAddPathQueueArc(motorset, Radius, 0, 180) Then Debugger.Break()
             If Not YasAddPathQueueLine(motorset, StartX2 - BoxWidth, StartY1) Then Debugger.Break()
-            If Not YasAddPathQueueArc(motorset, Radius, 180, 0) Then Debugger.Break()
+            If Not YasAddPathQueueArc(motorset, Radius, 180, 180) Then Debugger.Break()
 
             'BOX ARC
             If Not YasControl2.xWriteMotionTriggerBuildQueue(motorset) Then Debugger.Break()

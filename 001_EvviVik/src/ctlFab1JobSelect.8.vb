@@ -151,7 +151,7 @@ SafeExit:
         ShowScreen(ShowScreenTypes.Recut, True, False, True)
     End Sub
 
-    Private Sub chkDefaultMerge_CheckedChanged(sender As Object, e As System.EventArgs) Handles chkDefaultMerge.CheckedChanged
+    Private Sub chkUseCustom_CheckedChanged(sender As Object, e As System.EventArgs) Handles chkUseCustom.CheckedChanged
         ' Changes made while the screen loads are not stored.
         If Not bLoadingScreen Then
             bUseCustomMerge = chkUseCustom.Checked

@@ -314,8 +314,8 @@ Public Class ctlFab2Cutlist
 
             'VERIFY BEVEL ZERO POINT HAS BEEN ESTABLISHED
             If RhinoVersion = RV.v1350 And Not Demo Then
-                ' These checks overwrite the view's RowFilter while they run; a failed check puts the
-                ' operator's search filter back.
+                ' These checks overwrite the view's RowFilter while they run; the operator's search
+                ' filter is put back after them, or on a failed check.
                 Dim sFilter As String = dcCutlist.DT.DefaultView.RowFilter
                 dcCutlist.DT.DefaultView.RowFilter = "LeadAngleType = 'BEVEL'"
                 If dcCutlist.DT.DefaultView.Count > 0 Then
@@ -337,6 +337,7 @@ Public Class ctlFab2Cutlist
                         Exit Sub
                     End If
                 End If
+                dcCutlist.DT.DefaultView.RowFilter = sFilter
             End If
 
             'RIGHT BEFORE GOING TO FABLIST UPDATE DB

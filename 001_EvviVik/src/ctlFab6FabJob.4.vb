@@ -168,7 +168,7 @@ LoadFabrications2_Error:
             If My.Computer.FileSystem.FileExists(dieimage) Then
                 Dim imgDie As System.Drawing.Image
                 Using stream As System.IO.Stream = System.IO.File.OpenRead(dieimage)
-                    imgDie = System.Drawing.Image.FromStream(stream)
+                    imgDie = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(stream))
                     stream.Close()
                 End Using
                 picDie.Image = imgDie

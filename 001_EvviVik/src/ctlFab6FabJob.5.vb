@@ -185,7 +185,7 @@ L1:
         End If
 
 
-        sQuery = "SELECT * FROM DROPS WHERE (LENGTH = '" & Drop_Size & "') AND (PARTNAME = '" & Replace(FabRun.PartName, "'", "''") & "') AND (FINISH = '" & Replace(FabRun.Finish, "'", "''") & "') AND (QTY > 0)"
+        sQuery = "SELECT * FROM DROPS WHERE (LENGTH = '" & Drop_Size & "') AND (PARTNAME = '" & Replace(PartName, "'", "''") & "') AND (FINISH = '" & Replace(Finish, "'", "''") & "') AND (QTY > 0)"
 
         'Try to find drop in DROPS table
         MyDrops = New DataCls(sQuery, DataDB, False, True, True)
@@ -211,7 +211,7 @@ L1:
         If bDropReduced = False Then
             If Not bUnlimitedStock Then
                 'Try To find drop in STOCK table
-                sQuery = "SELECT * FROM STOCK WHERE (LENGTH = " & Drop_Size & ") AND (PARTNAME = '" & Replace(FabRun.PartName, "'", "''") & "') AND (FINISH = '" & Replace(FabRun.Finish, "'", "''") & "') AND (QTY > 0)"
+                sQuery = "SELECT * FROM STOCK WHERE (LENGTH = " & Drop_Size & ") AND (PARTNAME = '" & Replace(PartName, "'", "''") & "') AND (FINISH = '" & Replace(Finish, "'", "''") & "') AND (QTY > 0)"
                 MyData = New DataCls(sQuery, DataDB, False, True, True)
                 If MyData.DT.Rows.Count > 0 Then
                     If NullCheckLong(MyData.DT.Rows(0)("QTY")) > 0 Then

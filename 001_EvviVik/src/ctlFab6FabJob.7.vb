@@ -210,7 +210,7 @@ Repeat:         c = c + 1
                 End If
                 'end QC check
                 CutLog.DT.Rows(0)("CutsCompleted") = NullCheckNum(CutLog.DT.Rows(0)("CutsCompleted"), 0) + 1
-                If NullCheckNum(FabRun.MatchMultiplier, 0) = 0 Then
+                If NullCheckStr(FabRun.MatchMultiplier) = "" Then
                     CutLog.DT.Rows(0)("PartsCreated") = NullCheckNum(CutLog.DT.Rows(0)("PartsCreated"), 0) + FabRun.Multiplier
                 Else
                     CutLog.DT.Rows(0)("PartsCreated") = NullCheckNum(CutLog.DT.Rows(0)("PartsCreated"), 0) + FabRun.Multiplier
@@ -245,9 +245,11 @@ Repeat:         c = c + 1
             Stop_Button(0) = False
 
             ' Keeps TotalYield as a running average: previous average times patterns done, plus
-            ' this pattern's yield. The last character of txtYield is dropped first. For example,
+            ' this pattern's yield, weighted as PatternsCompleted grows below: the multiplier plus
+            ' each match multiplier, 0 counting as 1. The last character of txtYield is dropped
+            ' first. For example,
             ' with a multiplier of 1, 80 over 4 patterns plus 90 gives (320 + 90) / 5 = 82.
-            TotalYield = NullCheckNum(CutLog.DT.Rows(0)("TotalYield"), 0) * NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) + (Val(txtYield.Text.ToString.Substring(0, txtYield.Text.Length - 1)) * (FabRun.Multiplier + FabRun.MatchMultiplier))
+            TotalYield = NullCheckNum(CutLog.DT.Rows(0)("TotalYield"), 0) * NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) + (Val(txtYield.Text.ToString.Substring(0, txtYield.Text.Length - 1)) * (FabRun.Multiplier + If(NullCheckStr(FabRun.MatchMultiplier) = "", 0, FabRun.MatchMultiplier.Split("|"c).Sum(Function(m) If(Val(m) = 0, 1, Val(m))))))
             If FabRun.MatchMultiplier IsNot Nothing AndAlso NullCheckStr(FabRun.MatchMultiplier) <> "" Then
                 CutLog.DT.Rows(0)("PatternsCompleted") = NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) + FabRun.Multiplier
                 Dim MatchSizes() As String = FabRun.MatchMultiplier.Split("|")

@@ -112,6 +112,8 @@ FilterAndCheckForDrills:
                     If Math.Abs(CurrentFeedPos - dvFabList.Item(SubForLoop)("Pusher Position")) < 0.001 Then Continue For
 
 CheckPendingCut:
+                    ' A jump back here can come while the view is sorted by FabID.
+                    dvFabList.Sort = "[Pusher Position] DESC"
                     If SystemHalt = True Then SystemHalt = False      'reset halt cause
                     If FabCancel = True Then GoTo ToMainMenu
 

@@ -50,7 +50,7 @@ Partial Public Class ctlManualCutting
         If My.Computer.FileSystem.FileExists(GetAppPath() & "\DIES\" & SelectedPart & ".jpg") Then
             FS = OpenRead(GetAppPath() & "\DIES\" & SelectedPart & ".jpg")
             Using FS 'ensure img is saved in memory, so that file handle to stream can be released
-                img = Image.FromStream(FS)
+                img = New Bitmap(Image.FromStream(FS))
                 FS.Close()
             End Using
             PictureBox1.Image = img

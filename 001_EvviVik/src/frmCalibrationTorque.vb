@@ -202,7 +202,7 @@ LoopBack:
             'Ensure bottom Z axis is brought to the bottom before moving X-Y axes to part center
             Call SMMove(MinDim(mBZ) + 0.125, mBZ, False, False, 0, False)
             Call SMMove(MaxDim(mBX) / 2, mBX, False, False, 0, False)
-            If mTY <> -1 Then
+            If mBY <> -1 Then
                 Call SMMove(MaxDim(mBY) / 2, mBY, False, False, 0, False)
             End If
 

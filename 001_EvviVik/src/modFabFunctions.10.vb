@@ -12,8 +12,8 @@ Partial Module modFabFunctions
         ' name such as "TOP BOTTOM" selects several groups, and an empty name selects all of them.
         Motor = Motor.ToUpper
         If bHasDrills Then
-            ' The bottom, front and back groups are nested inside this TOP branch. They are only
-            ' checked when Motor contains TOP or is empty, and only when bHasDrills is set.
+            ' Each drill group is checked when Motor names it or is empty, and only when
+            ' bHasDrills is set.
             If Motor.Contains("TOP") Or Motor = "" Then
                 If Not HomedMotors.bHomedTopZ Then
                     If Not bAskedToHome Then
@@ -60,9 +60,35 @@ Partial Module modFabFunctions
                         If SystemHalt = True Then SystemHalt = False : Exit Function
                     End If
                 End If
-                ' Bottom motors
-                If Motor.Contains("BOTTOM") Or Motor = "" Then
-                    If Not HomedMotors.bHomedBottomZ Then
+            End If
+            ' Bottom motors
+            If Motor.Contains("BOTTOM") Or Motor = "" Then
+                If Not HomedMotors.bHomedBottomZ Then
+                    If Not bAskedToHome Then
+                        If AskToHome() Then
+                            bAskedToHome = True
+                        Else
+                            Return True
+                        End If
+                    End If
+                    YASKAWA.SMHome(YASKAWA.mBZ, False)
+                    If Stop_Button(0) = True Then Exit Function
+                    If SystemHalt = True Then SystemHalt = False : Exit Function
+                End If
+                If Not HomedMotors.bHomedBottomX Then
+                    If Not bAskedToHome Then
+                        If AskToHome() Then
+                            bAskedToHome = True
+                        Else
+                            Return True
+                        End If
+                    End If
+                    YASKAWA.SMHome(YASKAWA.mBX, False)
+                    If Stop_Button(0) = True Then Exit Function
+                    If SystemHalt = True Then SystemHalt = False : Exit Function
+                End If
+                If YASKAWA.mBY <> -1 Then
+                    If Not HomedMotors.bHomedBottomY Then
                         If Not bAskedToHome Then
                             If AskToHome() Then
                                 bAskedToHome = True
@@ -70,40 +96,40 @@ Partial Module modFabFunctions
                                 Return True
                             End If
                         End If
-                        YASKAWA.SMHome(YASKAWA.mBZ, False)
+                        YASKAWA.SMHome(YASKAWA.mBY, False)
                         If Stop_Button(0) = True Then Exit Function
                         If SystemHalt = True Then SystemHalt = False : Exit Function
-                    End If
-                    If Not HomedMotors.bHomedBottomX Then
-                        If Not bAskedToHome Then
-                            If AskToHome() Then
-                                bAskedToHome = True
-                            Else
-                                Return True
-                            End If
-                        End If
-                        YASKAWA.SMHome(YASKAWA.mBX, False)
-                        If Stop_Button(0) = True Then Exit Function
-                        If SystemHalt = True Then SystemHalt = False : Exit Function
-                    End If
-                    If YASKAWA.mBY <> -1 Then
-                        If Not HomedMotors.bHomedBottomY Then
-                            If Not bAskedToHome Then
-                                If AskToHome() Then
-                                    bAskedToHome = True
-                                Else
-                                    Return True
-                                End If
-                            End If
-                            YASKAWA.SMHome(YASKAWA.mBY, False)
-                            If Stop_Button(0) = True Then Exit Function
-                            If SystemHalt = True Then SystemHalt = False : Exit Function
-                        End If
                     End If
                 End If
-                ' Front motors
-                If Motor.Contains("FRONT") Or Motor = "" Then
-                    If Not HomedMotors.bHomedFrontX Then
+            End If
+            ' Front motors
+            If Motor.Contains("FRONT") Or Motor = "" Then
+                If Not HomedMotors.bHomedFrontX Then
+                    If Not bAskedToHome Then
+                        If AskToHome() Then
+                            bAskedToHome = True
+                        Else
+                            Return True
+                        End If
+                    End If
+                    YASKAWA.SMHome(YASKAWA.mFX, False)
+                    If Stop_Button(0) = True Then Exit Function
+                    If SystemHalt = True Then SystemHalt = False : Exit Function
+                End If
+                If Not HomedMotors.bHomedFrontZ Then
+                    If Not bAskedToHome Then
+                        If AskToHome() Then
+                            bAskedToHome = True
+                        Else
+                            Return True
+                        End If
+                    End If
+                    YASKAWA.SMHome(YASKAWA.mFZ, False)
+                    If Stop_Button(0) = True Then Exit Function
+                    If SystemHalt = True Then SystemHalt = False : Exit Function
+                End If
+                If YASKAWA.mFY <> -1 Then
+                    If Not HomedMotors.bHomedFrontY Then
                         If Not bAskedToHome Then
                             If AskToHome() Then
                                 bAskedToHome = True
@@ -111,41 +137,41 @@ Partial Module modFabFunctions
                                 Return True
                             End If
                         End If
-                        YASKAWA.SMHome(YASKAWA.mFX, False)
+                        YASKAWA.SMHome(YASKAWA.mFY, False)
                         If Stop_Button(0) = True Then Exit Function
                         If SystemHalt = True Then SystemHalt = False : Exit Function
-                    End If
-                    If Not HomedMotors.bHomedFrontZ Then
-                        If Not bAskedToHome Then
-                            If AskToHome() Then
-                                bAskedToHome = True
-                            Else
-                                Return True
-                            End If
-                        End If
-                        YASKAWA.SMHome(YASKAWA.mFZ, False)
-                        If Stop_Button(0) = True Then Exit Function
-                        If SystemHalt = True Then SystemHalt = False : Exit Function
-                    End If
-                    If YASKAWA.mFY <> -1 Then
-                        If Not HomedMotors.bHomedFrontY Then
-                            If Not bAskedToHome Then
-                                If AskToHome() Then
-                                    bAskedToHome = True
-                                Else
-                                    Return True
-                                End If
-                            End If
-                            YASKAWA.SMHome(YASKAWA.mFY, False)
-                            If Stop_Button(0) = True Then Exit Function
-                            If SystemHalt = True Then SystemHalt = False : Exit Function
-                        End If
                     End If
                 End If
-                ' Back motors
-                If YASKAWA.mBackX <> -1 Then
-                    If Motor.Contains("BACK") Or Motor = "" Then
-                        If Not HomedMotors.bHomedBackX Then
+            End If
+            ' Back motors
+            If YASKAWA.mBackX <> -1 Then
+                If Motor.Contains("BACK") Or Motor = "" Then
+                    If Not HomedMotors.bHomedBackX Then
+                        If Not bAskedToHome Then
+                            If AskToHome() Then
+                                bAskedToHome = True
+                            Else
+                                Return True
+                            End If
+                        End If
+                        YASKAWA.SMHome(YASKAWA.mBackX, False)
+                        If Stop_Button(0) = True Then Exit Function
+                        If SystemHalt = True Then SystemHalt = False : Exit Function
+                    End If
+                    If Not HomedMotors.bHomedBackZ Then
+                        If Not bAskedToHome Then
+                            If AskToHome() Then
+                                bAskedToHome = True
+                            Else
+                                Return True
+                            End If
+                        End If
+                        YASKAWA.SMHome(YASKAWA.mBackZ, False)
+                        If Stop_Button(0) = True Then Exit Function
+                        If SystemHalt = True Then SystemHalt = False : Exit Function
+                    End If
+                    If YASKAWA.mBackY <> -1 Then
+                        If Not HomedMotors.bHomedBackY Then
                             If Not bAskedToHome Then
                                 If AskToHome() Then
                                     bAskedToHome = True
@@ -153,35 +179,9 @@ Partial Module modFabFunctions
                                     Return True
                                 End If
                             End If
-                            YASKAWA.SMHome(YASKAWA.mBackX, False)
+                            YASKAWA.SMHome(YASKAWA.mBackY, False)
                             If Stop_Button(0) = True Then Exit Function
                             If SystemHalt = True Then SystemHalt = False : Exit Function
-                        End If
-                        If Not HomedMotors.bHomedBackZ Then
-                            If Not bAskedToHome Then
-                                If AskToHome() Then
-                                    bAskedToHome = True
-                                Else
-                                    Return True
-                                End If
-                            End If
-                            YASKAWA.SMHome(YASKAWA.mBackZ, False)
-                            If Stop_Button(0) = True Then Exit Function
-                            If SystemHalt = True Then SystemHalt = False : Exit Function
-                        End If
-                        If YASKAWA.mBackY <> -1 Then
-                            If Not HomedMotors.bHomedBackY Then
-                                If Not bAskedToHome Then
-                                    If AskToHome() Then
-                                        bAskedToHome = True
-                                    Else
-                                        Return True
-                                    End If
-                                End If
-                                YASKAWA.SMHome(YASKAWA.mBackY, False)
-                                If Stop_Button(0) = True Then Exit Function
-                                If SystemHalt = True Then SystemHalt = False : Exit Function
-                            End If
                         End If
                     End If
                 End If

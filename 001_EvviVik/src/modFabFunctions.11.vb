@@ -182,9 +182,9 @@ Partial Module modFabFunctions
                             End If
                         Next
 
-                        ' Both sums are Doubles. With no qualifying log rows, 0 / 0 gives NaN
-                        ' instead of raising an error.
-                        timePerInch = travelTime / travelRate
+                        ' With no qualifying log rows the move is priced at 0, as 0 / 0 would
+                        ' give NaN and fail the whole estimate.
+                        timePerInch = If(travelRate = 0, 0, travelTime / travelRate)
                         prevTime = timePerInch * travelDistance
                         ' indIdentificationTime is never reset inside the loops. It is the running
                         ' total in seconds for the whole order.
@@ -308,14 +308,11 @@ NextItem:
         Next
 
         elapsedTime = TimeSpan.FromSeconds(indIdentificationTime)
-        ' The total is stored only if TimeSpan.ToString contains a '.'. A total of whole seconds
-        ' under a day, including zero ("00:00:00"), has none and falls through to the failed
-        ' branch.
-        If Not elapsedTime.ToString().LastIndexOf(".") = -1 Then
+        ' The total is stored only when above zero; zero falls through to the failed branch.
+        If indIdentificationTime > 0 Then
 
-            ' Cuts at the last '.', dropping the fraction: 3725.5 s prints "01:02:05.5000000" and
-            ' is stored as "01:02:05".
-            sTimeEstimate = elapsedTime.ToString().Substring(0, elapsedTime.ToString().LastIndexOf("."))
+            ' The fraction of a second is dropped: 3725.5 s is stored as "01:02:05".
+            sTimeEstimate = TimeSpan.FromSeconds(Math.Floor(indIdentificationTime)).ToString()
             sEstimateStatus = sTimeEstimate
             ExecuteSQL("UPDATE Orders SET EstimatedRunTime = '" & sTimeEstimate & "' WHERE PKey = " & OrderID, DataDB)
 
@@ -333,7 +330,7 @@ NextItem:
         End If
 
 LetzBail:
-        ' Also reached with an empty cutlist or a total that has no fractional part.
+        ' Also reached with an empty cutlist or a total of zero.
         sEstimateStatus = "ESTIMATE FAILED"
         ExecuteSQL("UPDATE Orders SET EstimatedRunTime = 'Estimate Failed' WHERE PKey = " & OrderID, DataDB)
         Exit Function

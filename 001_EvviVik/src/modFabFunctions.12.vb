@@ -44,7 +44,7 @@ Partial Module modFabFunctions
                 Yshift = Val(NullCheckNum(dvFabSeq(i)("YShift"), 0))
                 SearchSuccess = Faberdata.Find(dvFabSeq(i)("FabDataID"))
                 If SearchSuccess = -1 Then
-                    Stop
+                    Err.Raise(9)
                 End If
                 dr("Type") = Faberdata(SearchSuccess)("ActionDescriptor")
                 dr("Location") = Faberdata(SearchSuccess)("FabLocation")

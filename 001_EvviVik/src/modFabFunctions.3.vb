@@ -106,8 +106,11 @@ FlagError:
             bEjectDrop = False
         End If
 
-' After a halted move, SystemHalt is cleared and the whole trim sequence restarts from here.
+        Dim DropStart As Single = MASTER_POSITION(mPusher)
+' After a halted move, SystemHalt is cleared and the whole trim sequence restarts from here, from
+' the pusher position the drop started at.
 TryAgain:
+        MASTER_POSITION(mPusher) = DropStart
         If SystemHalt Then
             SystemHalt = False
         End If

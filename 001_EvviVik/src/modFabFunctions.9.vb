@@ -369,15 +369,13 @@ Error_Handler:
 
         'move to start of pattern
         SMMove(StartPosition, Z, False, False, 0, False)
-        ' RunPattern already holds True here, so a stop or cancel before the loop returns True;
-        ' only stops inside the loop return False.
-        If (Stop_Button(0) Or FabCancel) Then Exit Function
-        ' A system halt is sent to the handler, which reports the error and returns the value
-        ' already set, True.
-        If SystemHalt Then GoTo Error_Handler
+        ' A stop or cancel returns False. A system halt is sent to the handler, which reports
+        ' the error and returns False.
+        If (Stop_Button(0) Or FabCancel) Then Return False
+        If SystemHalt Then RunPattern = False : GoTo Error_Handler
         SMDrillMove(Z, StopPosition, tool(lngToolNo).DrillFeed, tool(lngToolNo).DrillRPM, DrillPosition, False, -1, False)
-        If (Stop_Button(0) Or FabCancel) Then Exit Function
-        If SystemHalt Then GoTo Error_Handler
+        If (Stop_Button(0) Or FabCancel) Then Return False
+        If SystemHalt Then RunPattern = False : GoTo Error_Handler
 
         ' With more than one step the tool retracts to StartPosition and goes StepZSize deeper
         ' each pass, starting below the first plunge: StopPosition 1.0, StepZSize 0.1 and 3 steps

@@ -155,9 +155,9 @@ Err_:
             End If
             cellData.Add(EncoderNumerator)
             cellData.Add(My.Application.Info.Version.ToString)
-            ' When False, the sheet's existing LastUpdated is kept. An empty local
-            ' PursuitAccountNumber or manufacturer name is also filled from the sheet row. If no
-            ' row matches, the current time is used instead.
+            ' When False, the sheet's existing LastUpdated is kept. An empty
+            ' PursuitAccountNumber or manufacturer name is also filled from the sheet row, here and
+            ' in the row sent. If no row matches, the current time is used instead.
             If ChangeLastUpdated = True Then
                 cellData.Add(Now.ToString)
             Else
@@ -165,11 +165,14 @@ Err_:
                 dvCustomerData.Sort = "UMID"
                 Dim intCustomerRow = dvCustomerData.Find(dtCustDat.DT.Rows(0)("UMID"))
                 If intCustomerRow <> -1 Then
-                    If NullCheckNum(dtCustDat.DT.Rows(0)("PursuitAccountNumber"), 0) = 0 And NullCheckNum(dvCustomerData.Item(intCustomerRow)("PursuitAccountNumber"), 0) <> 0 Then
+                    If PursuitAccountNumber = 0 And NullCheckNum(dvCustomerData.Item(intCustomerRow)("PursuitAccountNumber"), 0) <> 0 Then
                         dtCustDat.DT.Rows(0)("PursuitAccountNumber") = NullCheckNum(dvCustomerData.Item(intCustomerRow)("PursuitAccountNumber"), 0)
+                        PursuitAccountNumber = dtCustDat.DT.Rows(0)("PursuitAccountNumber")
                     End If
                     If Mfg = "" And NullCheckStr(dvCustomerData.Item(intCustomerRow)("CustomerName")) <> "" Then
                         dtCustDat.DT.Rows(0)("Mfg_Name") = NullCheckStr(dvCustomerData.Item(intCustomerRow)("CustomerName"))
+                        Mfg = dtCustDat.DT.Rows(0)("Mfg_Name")
+                        cellData(1) = Mfg
                     End If
                     cellData.Add(dvCustomerData.Item(intCustomerRow)("LastUpdated"))
                 Else

@@ -154,12 +154,14 @@ ErrorHandler:
                     ' For each drop left by CHEW_UP_DROPS, search the rows in a circle starting
                     ' from the current row. Take the first row whose length equals the drop and
                     ' whose Used is below Qty, and add one to its Used. The row index carries over
-                    ' from one drop to the next.
+                    ' from one drop to the next. Lengths are compared as Singles, as they were
+                    ' written, and a drop that no row takes is passed over after one full circle.
                     For v = 1 To COUNT_(Drops, 92)
                         strDrop = TEXTRACT(Drops, CShort(v), "\")
                         finished = False
+                        Dim Steps As Integer = 0
                         Do Until finished
-                            If NullCheckLong(cd.DT.Rows(i)("Used")) < NullCheckLong(cd.DT.Rows(i)("Qty")) And Val(strDrop) =
+                            If NullCheckLong(cd.DT.Rows(i)("Used")) < NullCheckLong(cd.DT.Rows(i)("Qty")) And CSng(Val(strDrop)) =
                                    NullCheckSingle(cd.DT.Rows(i)("Length")) Then
                                 cd.DT.Rows(i)("Used") =
                                     CDbl(cd.DT.Rows(i)("Used")) + 1
@@ -168,6 +170,8 @@ ErrorHandler:
                             Else
                                 i = i + 1
                                 If i > cd.DT.Rows.Count - 1 Then i = 0
+                                Steps += 1
+                                If Steps >= cd.DT.Rows.Count Then finished = True
                             End If
                         Loop
                     Next v

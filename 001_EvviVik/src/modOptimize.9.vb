@@ -143,8 +143,8 @@ Partial Module modOptimize
                 drPattern_Detail("NAME") = FabRun.PartName
                 drPattern_Detail("FINISH") = FabRun.Finish
                 drPattern_Detail("LENGTH") = CSng(FormatNumber(NullCheckSingle(dvCutDetail(i).Item("Length")), 4))
-                ' Every detail row holds the cut-list row's whole remaining quantity, not 1.
-                drPattern_Detail("QTY") = NullCheckLong(dvCutDetail(i).Item("QTY")) - NullCheckLong(dvCutDetail(i).Item("QTY_CUT"))
+                ' Each detail row is one piece of a pattern that runs once.
+                drPattern_Detail("QTY") = 1
                 drPattern_Detail("POSITION") = 0
                 drPattern_Detail("PatternID") = iPatternID
                 drPattern_Detail("PatternNumber") = iPattern_Num

@@ -283,25 +283,34 @@ Public Class JobListTests
 
     ''' <summary>
     ''' ESTIMATE RUN TIME optimises the order's cuts and prices each step from the fab log of past
-    ''' jobs (here one stick's log: load, trim, a drill, a circle and two cuts, a few seconds apart);
-    ''' the total lands in Orders.EstimatedRunTime.
+    ''' jobs (here one stick's log: load, trim, a drill, a circle and two cuts, Gap seconds apart);
+    ''' the total lands in Orders.EstimatedRunTime. Gaps of 45 seconds or more are no pusher travel,
+    ''' and a log with none prices the pusher's moves at nothing.
     ''' </summary>
-    <Fact>
-    Public Sub Estimate_run_time_writes_the_estimate()
+    <Theory>
+    <InlineData(3)>
+    <InlineData(50)>
+    Public Sub Estimate_run_time_writes_the_estimate(ByVal Gap As Integer)
         Dim Log As Object()() = {
-            New Object() {295, "Load Stick", DBNull.Value, DBNull.Value, DBNull.Value, DBNull.Value, DBNull.Value, "10:00:00", "10:00:30"},
-            New Object() {294.5, "TRIM", DBNull.Value, 90, DBNull.Value, DBNull.Value, DBNull.Value, "10:00:33", "10:00:37"},
-            New Object() {280.25, "DRILL", "TOP", DBNull.Value, 1, 0.25, DBNull.Value, "10:00:40", "10:00:42"},
-            New Object() {262.25, "CIRCLE", "FRONT", DBNull.Value, 1, 0.25, 0.5, "10:00:45", "10:00:49"},
-            New Object() {246.25, "CUT", DBNull.Value, 90, DBNull.Value, DBNull.Value, DBNull.Value, "10:00:52", "10:00:57"},
-            New Object() {197.5, "CUT", DBNull.Value, 45, DBNull.Value, DBNull.Value, DBNull.Value, "10:01:00", "10:01:06"}}
+            New Object() {295, "Load Stick", DBNull.Value, DBNull.Value, DBNull.Value, DBNull.Value, DBNull.Value, 30},
+            New Object() {294.5, "TRIM", DBNull.Value, 90, DBNull.Value, DBNull.Value, DBNull.Value, 4},
+            New Object() {280.25, "DRILL", "TOP", DBNull.Value, 1, 0.25, DBNull.Value, 2},
+            New Object() {262.25, "CIRCLE", "FRONT", DBNull.Value, 1, 0.25, 0.5, 4},
+            New Object() {246.25, "CUT", DBNull.Value, 90, DBNull.Value, DBNull.Value, DBNull.Value, 5},
+            New Object() {197.5, "CUT", DBNull.Value, 45, DBNull.Value, DBNull.Value, DBNull.Value, 6}}
+        Rows("DELETE FROM FabLog")
+        Dim Start As Date = #1/5/2026 10:00:00 AM#
         For Each v As Object() In Log
+            Dim Taken As TimeSpan = TimeSpan.FromSeconds(CInt(v(7)))
             Rows("INSERT INTO FabLog ([Pusher Position], Type, Location, Angle, DrillDepth, [T-Diameter], [C-Diameter], IsComplete, StartTime, EndTime, TimeTaken, JobName) " &
-                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, 1, @p7, @p8, @p9, 'PAST JOB')", v(0), v(1), v(2), v(3), v(4), v(5), v(6), "01/05/2026 " & v(7), "01/05/2026 " & v(8), TimeSpan.Parse(v(8)) - TimeSpan.Parse(v(7)))
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, 1, @p7, @p8, @p9, 'PAST JOB')", v(0), v(1), v(2), v(3), v(4), v(5), v(6), Start.ToString("MM/dd/yyyy HH:mm:ss"), (Start + Taken).ToString("MM/dd/yyyy HH:mm:ss"), Taken)
+            Start += Taken + TimeSpan.FromSeconds(Gap)
         Next
-        Dim OrderID As Integer = Import("ESTIMATED")
+        Dim OrderID As Integer = Import("ESTIMATED" & Gap)
         Dim scr As ctlFab1JobSelect = JobList()
         SelectOrder(scr, OrderID)
+        Dim Seen As New List(Of String)
+        Dim tmr As Timer = Dialogs.Prompts(Seen)
         scr.btnRunTime.PerformClick()
 
         ' The estimate runs on a thread of its own on the program's one connection; the screen's
@@ -311,6 +320,8 @@ Public Class JobListTests
             Application.DoEvents()
             Threading.Thread.Sleep(100)
         Loop
+        tmr.Dispose()
+        Assert.Empty(Seen)
         Assert.Matches("^\d\d:\d\d:\d\d$", CStr(Rows("SELECT EstimatedRunTime FROM Orders WHERE PKey = @p0", OrderID)(0)("EstimatedRunTime")))
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub

@@ -219,7 +219,8 @@ Public Class NavigationTests
 
     ''' <summary>
     ''' With optimizing off (SystemSettings' Optimize), the pull list puts the part's pieces on one
-    ''' stick while they fit: the three 60 pieces make the first pattern, and one bar is pulled.
+    ''' stick while they fit: the three 60 pieces make the first pattern, each one piece, and one bar
+    ''' is pulled.
     ''' </summary>
     <Fact>
     Public Sub Without_optimizing_the_pieces_that_fit_share_one_stick()
@@ -227,6 +228,7 @@ Public Class NavigationTests
         Try
             Dim Fab6 As ctlFab6FabJob = WalkToFabJob(Machine, "UNOPTIMIZED")
             Assert.Equal({"60", "60", "60"}, Enumerable.Range(1, Fab6.fgPatternDetails.Rows.Count - 1).Select(Function(r) CStr(Fab6.fgPatternDetails(r, "LENGTH"))))
+            Assert.Equal({1, 1, 1}, GetParamDataView("SELECT QTY FROM PatternDetails WHERE OrderID = @p0", modTPSGlobals.FabRun.OrderID).Cast(Of DataRowView).Select(Function(r) CInt(r("QTY"))))
             Assert.Equal(1, CInt(GetParamDataView("SELECT QTY FROM PullList WHERE OrderID = @p0", modTPSGlobals.FabRun.OrderID).Cast(Of DataRowView).Single()("QTY")))
         Finally
             UpdateTests.SetSetting("Optimize", True)

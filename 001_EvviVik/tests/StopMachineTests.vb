@@ -106,11 +106,15 @@ Public Class StopModelTests
     ''' START on the fab job of an order of two TEST-100 parts, 50 and 30 long, runs StopEngine: the
     ''' stop goes to each part's length and waits there for CONTINUE twice (cut, then back up by
     ''' Backup); each part counts in CUTLIST.QTY_CUT, TotalsLog gets a row counting the cuts, parts
-    ''' and the pattern, and the order ends with JOB COMPLETED. and is marked complete.
+    ''' and the pattern, and the order ends with JOB COMPLETED. and is marked complete. TEST-100
+    ''' here has two matched parts (TEST-200 twice): the stick takes one TEST-100 from STOCK and one
+    ''' TEST-200 for each matched part, and each matched part counts as a part and a pattern more.
     ''' </summary>
     <Fact>
     Public Sub Fab_job_runs_the_stop_engine_to_job_completed()
         If Not Started() Then Return
+        ExecuteSQL("UPDATE Extrusion SET MatchPart = 'TEST-200|TEST-200', MatchFinish = 'WHITE|WHITE' WHERE PART_NAME = 'TEST-100'", DataDB)
+        Dim StockBefore As Integer() = Stock()
         Dim sFile As String = Path.Combine(Path.GetTempPath(), "STOPJOB.DAT")
         File.WriteAllText(sFile, "S1,TEST-100,WHITE,1,50,IN,JOB^FS1^FR1^^^HEAD^S1^0^,4471,C1,1" & vbCrLf &
                                  "S2,TEST-100,WHITE,1,30,IN,JOB^FS1^FR2^^^HEAD^S2^0^,4471,C1,1" & vbCrLf)
@@ -135,7 +139,8 @@ Public Class StopModelTests
             CType(ScreenList(ShowScreenTypes.Fab5PullList), ctlFab5PullList).btnNext.PerformClick()
             Assert.Equal(ShowScreenTypes.Fab6FabJob, CurScreen)
             Dim Fab6 As ctlFab6FabJob = CType(ScreenList(ShowScreenTypes.Fab6FabJob), ctlFab6FabJob)
-            Assert.Empty(Seen)
+            Assert.Equal({"frmMatchPart MATCH PARTS"}, Seen)
+            Seen.Clear()
 
             op = New Machinist(Fab6.lblStatus)
             Fab6.btnStart.PerformClick()
@@ -149,10 +154,17 @@ Public Class StopModelTests
         Assert.Equal(30 + Backup, YasReadPosition(mPusher), 2)
         Dim dt As DataTable = GetParamDataView("SELECT LENGTH, QTY_CUT FROM CUTLIST WHERE OrderName = @p0 ORDER BY LENGTH", "STOPJOB").Table
         Assert.Equal({"30:1", "50:1"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CSng(r(0)) & ":" & CInt(r(1))))
-        Assert.Equal({1, 2, 2, 0}, Totals())
+        Assert.Equal({3, 2, 6, 0}, Totals())
+        Assert.Equal({StockBefore(0) - 1, StockBefore(1) - 2}, Stock())
         Assert.True(CBool(GetParamDataView("SELECT IsComplete FROM ORDERS WHERE Name = @p0", "STOPJOB")(0)(0)))
+        ExecuteSQL("UPDATE Extrusion SET MatchPart = NULL, MatchFinish = NULL WHERE PART_NAME = 'TEST-100'", DataDB)
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub
+
+    ''' <summary>The STOCK quantities of TEST-100 and TEST-200.</summary>
+    Private Shared Function Stock() As Integer()
+        Return GetDataView("SELECT QTY FROM STOCK WHERE PARTNAME IN ('TEST-100', 'TEST-200') ORDER BY PARTNAME", DataDB).Cast(Of DataRowView).Select(Function(r) CInt(r(0))).ToArray
+    End Function
 
     ''' <summary>
     ''' MANUAL CUTTING takes the stop path: stock under 26 is refused by its field checks with the

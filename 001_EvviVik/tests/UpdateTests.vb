@@ -152,6 +152,42 @@ Public Class UpdateTests
         Assert.True(Guid.TryParse(sUMID, Nothing))
         Assert.Equal({sUMID, Mfg, RhinoVersion.ToString.Replace("v", ""), Running.ToString, CurScreen.ToString, "Error: TEST FAULT"}, Row.Take(6).ToArray)
     End Sub
+
+    ''' <summary>
+    ''' UPDATE on SYSTEM SETTINGS with Check For Updates on and no company name (its prompt answered
+    ''' blank) or account number takes both from this machine's Customer Data row: SystemSettings
+    ''' keeps them, and so does the row sent back to the sheet.
+    ''' </summary>
+    <Fact>
+    Public Sub System_settings_UPDATE_without_a_company_takes_it_and_the_account_from_the_customer_row()
+        Dim sUMID As String = Guid.NewGuid.ToString
+        SetSetting("UMID", sUMID)
+        SetRows("Customer Data", sUMID & ",ACME WINDOWS,600_2,Right,1,1.0.0.0,2024-01-01,,,,False,4471,")
+        Dim OldMfg As String = Mfg
+        ShowScreen(ShowScreenTypes.SystemSettings)
+        If Not ScreenList(ShowScreenTypes.SystemSettings).FindForm.Visible Then ScreenList(ShowScreenTypes.SystemSettings).FindForm.Show()
+        Dim scr As ctlSystemSettings = CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings)
+        scr.txtCompanyName.Text = ""
+        scr.txtAccountNumber.Text = "0"
+        scr.tsCheckForUpdate.Checked = True
+        Dim Prompts As New List(Of String)
+        Dim tmr As Windows.Forms.Timer = Dialogs.Prompts(Prompts)
+        Try
+            scr.btnUpdate.PerformClick()
+            Assert.Equal({"Form EvviVik"}, Prompts)
+            Dim dr As DataRowView = modAlnoviaUtils.GetDataView("SELECT Mfg_Name, PursuitAccountNumber FROM SystemSettings WHERE MachineNumber = " & CInt(RhinoVersion), modAlnoviaUtils.DataDB)(0)
+            Assert.Equal({"ACME WINDOWS", "4471"}, {CStr(dr("Mfg_Name")), CStr(dr("PursuitAccountNumber"))})
+            Dim Row() As String = File.ReadAllLines(Path.Combine(Sheets, "Customer Data.csv")).Last.Split(","c)
+            Assert.Equal({sUMID, "ACME WINDOWS", "4471"}, {Row(0), Row(1), Row(11)})
+        Finally
+            tmr.Dispose()
+            Mfg = OldMfg
+            PursuitAccountNumber = 0
+            bCheckForUpdate = False
+            PID_TPS.Update_defaults()
+            MainMenu()
+        End Try
+    End Sub
 End Class
 
 ''' <summary>
