@@ -244,12 +244,7 @@ Repeat:         c = c + 1
             ManageDrop(True, False, Val(txtDrop.Text), 90, "MITER")
             Stop_Button(0) = False
 
-            ' Keeps TotalYield as a running average: previous average times patterns done, plus
-            ' this pattern's yield, weighted as PatternsCompleted grows below: the multiplier plus
-            ' each match multiplier, 0 counting as 1. The last character of txtYield is dropped
-            ' first. For example,
-            ' with a multiplier of 1, 80 over 4 patterns plus 90 gives (320 + 90) / 5 = 82.
-            TotalYield = NullCheckNum(CutLog.DT.Rows(0)("TotalYield"), 0) * NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) + (Val(txtYield.Text.ToString.Substring(0, txtYield.Text.Length - 1)) * (FabRun.Multiplier + If(NullCheckStr(FabRun.MatchMultiplier) = "", 0, FabRun.MatchMultiplier.Split("|"c).Sum(Function(m) If(Val(m) = 0, 1, Val(m))))))
+            Dim PatternsBefore As Double = NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0)
             If FabRun.MatchMultiplier IsNot Nothing AndAlso NullCheckStr(FabRun.MatchMultiplier) <> "" Then
                 CutLog.DT.Rows(0)("PatternsCompleted") = NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) + FabRun.Multiplier
                 Dim MatchSizes() As String = FabRun.MatchMultiplier.Split("|")
@@ -260,6 +255,11 @@ Repeat:         c = c + 1
             Else
                 CutLog.DT.Rows(0)("PatternsCompleted") = NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) + FabRun.Multiplier
             End If
+            ' Keeps TotalYield as a running average: previous average times patterns done, plus
+            ' this pattern's yield times the patterns it added above (the multiplier plus each match
+            ' multiplier, 0 counting as 1). The last character of txtYield is dropped first. For
+            ' example, with a multiplier of 1, 80 over 4 patterns plus 90 gives (320 + 90) / 5 = 82.
+            TotalYield = NullCheckNum(CutLog.DT.Rows(0)("TotalYield"), 0) * PatternsBefore + (Val(txtYield.Text.ToString.Substring(0, txtYield.Text.Length - 1)) * (NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) - PatternsBefore))
             CutLog.DT.Rows(0)("TotalYield") = TotalYield / NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0)
 
             ' Only advances the grid when more patterns remain. The last pattern leaves the grid

@@ -20,7 +20,7 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>A screen shown as its menu button shows it, on the main window.</summary>
-    Private Shared Function ShowOn(ByVal Type As ShowScreenTypes) As BaseUC
+    Friend Shared Function ShowOn(ByVal Type As ShowScreenTypes) As BaseUC
         ShowScreen(Type)
         If Not ScreenList(Type).FindForm.Visible Then ScreenList(Type).FindForm.Show()
         Return ScreenList(Type)

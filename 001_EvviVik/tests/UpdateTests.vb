@@ -164,9 +164,7 @@ Public Class UpdateTests
         SetSetting("UMID", sUMID)
         SetRows("Customer Data", sUMID & ",ACME WINDOWS,600_2,Right,1,1.0.0.0,2024-01-01,,,,False,4471,")
         Dim OldMfg As String = Mfg
-        ShowScreen(ShowScreenTypes.SystemSettings)
-        If Not ScreenList(ShowScreenTypes.SystemSettings).FindForm.Visible Then ScreenList(ShowScreenTypes.SystemSettings).FindForm.Show()
-        Dim scr As ctlSystemSettings = CType(ScreenList(ShowScreenTypes.SystemSettings), ctlSystemSettings)
+        Dim scr As ctlSystemSettings = CType(SettingsTests.ShowOn(ShowScreenTypes.SystemSettings), ctlSystemSettings)
         scr.txtCompanyName.Text = ""
         scr.txtAccountNumber.Text = "0"
         scr.tsCheckForUpdate.Checked = True
