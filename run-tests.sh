@@ -14,7 +14,7 @@ ip link set lo up
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 export MONO_IOMAP=all
 passed=0; failed=0
-for dll in 002_DorreNo/tests/bin/Debug/net48/DorreNo.Tests.dll 001_EvviVik/tests/bin/Debug/net48/EvviVik.Tests.dll; do
+for dll in DorreNo/tests/bin/Debug/net48/DorreNo.Tests.dll EvviVik/tests/bin/Debug/net48/EvviVik.Tests.dll; do
   [ -f "$dll" ] || continue
   out=$(timeout 1800 xvfb-run -a mono "$runner" "$dll" -noshadow 2>&1); echo "$out"
   line=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" | tail -1)

@@ -14,12 +14,12 @@ if [ -z "${EVVIVIK_IN_NETNS:-}" ]; then
   exec env EVVIVIK_IN_NETNS=1 unshare -n "$0" "$@"
 fi
 ip link set lo up
-out=$root/001_EvviVik/src/bin/Debug/net48
+out=$root/EvviVik/src/bin/Debug/net48
 run=${EVVIVIK_RUN:-$root/run}
 mkdir -p "$run/printer"
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null' EXIT
-db=$root/001_EvviVik/src/Database
+db=$root/EvviVik/src/Database
 dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll --db "$run/EvviVik.sqlite" --init "$db/Schema.sql" --init "$db/Seed.sql" > "$run/sqlserver.log" 2>&1 & pids+=($!)
 # Controllers on 127.0.0.1/.2, Moxa on .3; the saw's down/up switches follow SAW_EXTEND (output 1).
 # The eyes and switches that the material and the operator work are set through run/inputs (README).

@@ -51,7 +51,7 @@ Public Class JobListTests
     ''' </summary>
     Private Sub Merge(ByVal sOrder As String, ByVal sData As String)
         Dim sFile As String = Path.Combine(Machine.Folder, sOrder & ".DAT")
-        File.Copy(Path.Combine(Machine.Root, "001_EvviVik", "tests", "data", sData), sFile)
+        File.Copy(Path.Combine(Machine.Root, "EvviVik", "tests", "data", sData), sFile)
         Dialogs.Answer("Open", sFile)
         JobList().btnMergeList.PerformClick()
     End Sub

@@ -247,7 +247,7 @@ Public Class NavigationTests
         ShowScreen(ShowScreenTypes.MainMenu)
         Dim sFile As String = Path.Combine(Machine.Folder, sName & ".DAT")
         If sLines Is Nothing Then
-            File.Copy(Path.Combine(Machine.Root, "001_EvviVik", "tests", "data", "JOB.DAT"), sFile)
+            File.Copy(Path.Combine(Machine.Root, "EvviVik", "tests", "data", "JOB.DAT"), sFile)
         Else
             File.WriteAllText(sFile, sLines)
         End If

@@ -30,7 +30,7 @@ Public Class MachineFixture
         Environment.SetEnvironmentVariable("EVVIVIK_PRINTER_DIR", Path.Combine(Folder, "printer"))
         Environment.SetEnvironmentVariable("EVVIVIK_SHEETS_DIR", Path.Combine(Folder, "Sheets"))
 
-        Dim Database As String = Path.Combine(Root, "001_EvviVik", "src", "Database")
+        Dim Database As String = Path.Combine(Root, "EvviVik", "src", "Database")
         Start("SqlServer", "--db", Path.Combine(Folder, "EvviVik.sqlite"), "--fresh",
               "--init", Path.Combine(Database, "Schema.sql"), "--init", Path.Combine(Database, "Seed.sql"))
         ' The saw's down switch follows SAW_EXTEND off and its up switches follow it on.
