@@ -2,7 +2,7 @@
 ''' The operator message and two-button prompt behind OPTMSG, OptOK, OptYesNo, OptRetry,
 ''' OptOK_Cancel, SetOptMsg and EstopRetry (TPSUTIL.vb). A button sets modScreens.ReturnKeyStr and
 ''' closes the form: the negative button "NO", which every caller tests for; the affirmative
-''' button "Yes", which EjectMaterial (YASKAWA.19.vb) waits for. SetOptMsg presets "YES", which
+''' button "Yes", which YASKAWA.EjectMaterial waits for. SetOptMsg presets "YES", which
 ''' is neither.
 ''' </summary>
 Public Class frmOPTMSG

@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' What the native stand-ins (stubs/native) carry: MachineSettings.ini, read at the start, and the
-''' labels a fab job prints (TPSUTIL.3-6.vb), called as RemovePart, the fab job's PRINT TAG and
+''' labels a fab job prints (TPSUTIL's Print...Label), called as RemovePart, the fab job's PRINT TAG and
 ''' Store_Drop call them, read back from the printer folder ($EVVIVIK_PRINTER_DIR) the stand-in
 ''' writes each raw label into.
 ''' </summary>

@@ -27,7 +27,7 @@ Public Class OptMsgTests
     Public Sub OptYesNo_answers_as_pressed()
         Assert.False(Answer(False))
         Assert.True(Answer(True))
-        ' EjectMaterial (YASKAWA.19.vb) waits for this value.
+        ' YASKAWA.EjectMaterial waits for this value.
         Assert.Equal("Yes", EvviVik.modScreens.ReturnKeyStr)
     End Sub
 End Class

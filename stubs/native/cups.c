@@ -2,7 +2,7 @@
  * Stand-in for the print system Mono's System.Drawing.Printing asks about printers on Linux (CUPS,
  * libcups.so.2), so that the label printers the winspool stand-in (winapi.c) prints to are also
  * installed printers there: the program reads TPS1's resolution through PrintDocument
- * (TPSUTIL.6.vb GetLabelSplitParameters) before it sends a label.
+ * (TPSUTIL.GetLabelSplitParameters) before it sends a label.
  *
  * Installed printers: the names in the environment variable EVVIVIK_PRINTERS (comma-separated),
  * or TPS1 and BELLENO1, the two label printers the program prints to; none when

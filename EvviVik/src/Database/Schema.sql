@@ -1,7 +1,7 @@
 -- EvviVik database (Initial Catalog=EvviVik): the tables the program reads and writes but does not
 -- create itself. Run on an empty database, then Seed.sql.
 --
--- Left to the program (TPSUTIL.8.vb UpdateDatabaseTables, PID_TPS.vb Load_Defaults, modOptimize.2/3):
+-- Left to the program (TPSUTIL.UpdateDatabaseTables, PID_TPS.Load_Defaults, modOptimize.CALCULATE_FAB_RUN and _NEW):
 -- the tables MotionLog, JobTimeLog, CalibrateDrillsSettings, Users, FabLog, ColorMenu, Labels,
 -- LabelDetails, LabelFields, LabelBarcodes, TotalsLog and QCLog, the indexes IX_CUTLIST and IX_FabData,
 -- and the columns it adds with ALTER TABLE when a check finds them missing. Only these added columns
