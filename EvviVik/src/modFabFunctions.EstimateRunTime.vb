@@ -17,7 +17,7 @@ Partial Module modFabFunctions
         Dim elapsedTime As TimeSpan
         Dim LastEndTime As TimeSpan
         Dim indIdentificationTime, indSetTime, travelTime, prevTime As Double
-        Dim prevDistance, travelDistance, travelRate As Double
+        Dim prevDistance, travelDistance, travelInches As Double
         Dim ReadNumerator, ReadDenominator As Double
         Dim MoveTimes(4) As Double
         Dim timePerInch As Double
@@ -148,7 +148,7 @@ Partial Module modFabFunctions
                 'This needs to be calculated on each row of the pattern with a matching end quantity of 24'.
                 For nFabLine = 0 To FabList.Count - 1   'FabList - Holds all the info to make instructions.  nFabLine = Fabrication Instructions Line.
                     ' Travel values are reset for each line because the sums below reuse them.
-                    travelRate = 0
+                    travelInches = 0
                     travelTime = 0
 
                     'Get cut angle travel time and add to pattern bar time
@@ -170,21 +170,21 @@ Partial Module modFabFunctions
                         'Going to assume that the first Move item is not useful as it starts the drive by requiring drive time.
                         For dv As Integer = 1 To dvStatusDetails.Count - 1
                             ' Only gaps between 1 and 45 seconds, with the pusher not moving
-                            ' forward, count as pusher travel. travelRate collects the matching
-                            ' inches, so travelTime / travelRate is seconds per inch.
+                            ' forward, count as pusher travel. travelInches collects the matching
+                            ' inches, so travelTime / travelInches is seconds per inch.
                             elapsedTime = DateTime.Parse(dvStatusDetails(dv).Item("StartTime")) - DateTime.Parse(dvStatusDetails(dv - 1).Item("EndTime"))
                             If dvStatusDetails(dv).Item("Pusher Position") - dvStatusDetails(dv - 1).Item("Pusher Position") < 0.001 And elapsedTime.TotalSeconds < 45 And elapsedTime.TotalSeconds > 1 Then
                                 'status will log process&contact times but not move times, need to start/end timer more accurately
                                 ' Fixes shift/tilt adjustments and pusher movements explicitly
                                 travelTime = travelTime + elapsedTime.TotalSeconds
-                                travelRate = travelRate + (dvStatusDetails(dv - 1).Item("Pusher Position") - dvStatusDetails(dv).Item("Pusher Position")) ' " + distance to previous bump
+                                travelInches = travelInches + (dvStatusDetails(dv - 1).Item("Pusher Position") - dvStatusDetails(dv).Item("Pusher Position")) ' " + distance to previous bump
                                 nPatternItem += 1
                             End If
                         Next
 
                         ' With no qualifying log rows the move is priced at 0, as 0 / 0 would
                         ' give NaN and fail the whole estimate.
-                        timePerInch = If(travelRate = 0, 0, travelTime / travelRate)
+                        timePerInch = If(travelInches = 0, 0, travelTime / travelInches)
                         prevTime = timePerInch * travelDistance
                         ' indIdentificationTime is never reset inside the loops. It is the running
                         ' total in seconds for the whole order.
@@ -227,7 +227,7 @@ Partial Module modFabFunctions
                             ' same time, so only the slowest face is added. Slot 4 is never
                             ' assigned and stays 0, which keeps the Max at 0 or above.
                             MoveTimes(0) = 0 : MoveTimes(1) = 0 : MoveTimes(2) = 0 : MoveTimes(3) = 0
-                            travelRate = 0 : travelDistance = 0 : prevDistance = 0 : travelTime = 0
+                            travelInches = 0 : travelDistance = 0 : prevDistance = 0 : travelTime = 0
                             'Find Move Times
                             If TOPmvs.Count > 0 Then
                                 For i = 0 To TOPmvs.Count - 1

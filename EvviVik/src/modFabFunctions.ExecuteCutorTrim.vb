@@ -213,10 +213,10 @@ ErrHandler:
 
         ' The slow zone is 8 units by default, 17 on the v1100 and 12 on the v545.
         Const SLOW_OFFSET As Single = 8
-        Dim SLOW_SPEED As Single = SLOW_OFFSET
+        Dim SLOW_ZONE As Single = SLOW_OFFSET
 
-        If RhinoVersion = RV.v1100 Then SLOW_SPEED = 17
-        If RhinoVersion = RV.v545 Then SLOW_SPEED = 12
+        If RhinoVersion = RV.v1100 Then SLOW_ZONE = 17
+        If RhinoVersion = RV.v545 Then SLOW_ZONE = 12
 
         Dim bFabByKeepingMiterPosition As Boolean = False
 L1:
@@ -233,7 +233,7 @@ L1:
 
         ' When the target is already inside the slow zone, the whole move runs slow and the next
         ' move is flagged slow.
-        If (TrimPosition - MASTER_POSITION(0)) < (SLOW_SPEED) Then
+        If (TrimPosition - MASTER_POSITION(0)) < (SLOW_ZONE) Then
             TurnOffOutput(DUST)
 
             If bFabByKeepingMiterPosition = True Then
@@ -263,11 +263,11 @@ L1:
 
             CurrentPos = SMPosition(mPusher, False)
             If bFabByKeepingMiterPosition Then
-                ' This stops SLOW_SPEED short of the trim point. With CurrentPos 40, TrimPosition
-                ' 45 and SLOW_SPEED 8, the target is 40 − (8 − 5) = 37.
-                SMMove(CurrentPos - (SLOW_SPEED - (TrimPosition - CurrentPos)), mPusher, False, False, 0, False)
+                ' This stops SLOW_ZONE short of the trim point. With CurrentPos 40, TrimPosition
+                ' 45 and SLOW_ZONE 8, the target is 40 − (8 − 5) = 37.
+                SMMove(CurrentPos - (SLOW_ZONE - (TrimPosition - CurrentPos)), mPusher, False, False, 0, False)
             Else
-                SMVelMove(CurrentPos - (SLOW_SPEED - (TrimPosition - CurrentPos)), mPusher, (1.25 * AXIS_DIR(mPusher)), False, False, -1)
+                SMVelMove(CurrentPos - (SLOW_ZONE - (TrimPosition - CurrentPos)), mPusher, (1.25 * AXIS_DIR(mPusher)), False, False, -1)
             End If
 
             If Stop_Button(0) Or FabCancel Then

@@ -22,8 +22,7 @@ Partial Module modFabFunctions
         dr("Type") = "Load Stick"
         dr("StartTime") = Now().ToString("MM/dd/yyyy HH:mm:ss")
         ' The stick is loaded with the pusher at stock size plus Backup.
-        Dim stockdrill As Single = CSng(Val(StockSize) + Backup)
-        dr("Pusher Position") = stockdrill
+        dr("Pusher Position") = CSng(Val(StockSize) + Backup)
         dr("EndTime") = Now().ToString("MM/dd/yyyy HH:mm:ss")
         dr.EndEdit()
 
@@ -200,7 +199,7 @@ proc_err:
             Case "CIRCLE"
                 ' Circumference of the tool-centre circle: diameter 1, tool 0.25 adds 0.75 * pi,
                 ' about 2.356.
-                dblReturn += ((drvFabData("C-Diameter") - drvFabData("T-Diameter")) * 3.141592653589793)
+                dblReturn += ((drvFabData("C-Diameter") - drvFabData("T-Diameter")) * Math.PI)
         End Select
 
 

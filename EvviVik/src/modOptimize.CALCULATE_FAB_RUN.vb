@@ -543,27 +543,27 @@ L0:
 
         ' Higher Yshift comes first among rows at the same position.
         Dim FabSequenceView As DataView = GetDataView("SELECT * FROM FAB_SEQ ORDER BY LENGTH DESC, YShift DESC", DataDB, "", True)
-        For days As Integer = 0 To FabSequenceView.Count - 1
-            NEWLEN = NullCheckSingle(FabSequenceView.Item(days)("Length"))
+        For SeqRow As Integer = 0 To FabSequenceView.Count - 1
+            NEWLEN = NullCheckSingle(FabSequenceView.Item(SeqRow)("Length"))
             LastPos = NEWLEN
 
             ' Without a miter, a SAW row becomes a CUT with only the trail angle, the text before
             ' "|".
-            If NullCheckStr(FabSequenceView.Item(days)("FAB")).Contains("SAW") And bHasMiter = False Then
-                DEACOM = NullCheckStr(FabSequenceView.Item(days)("FAB")).Replace("SAW", "CUT")
+            If NullCheckStr(FabSequenceView.Item(SeqRow)("FAB")).Contains("SAW") And bHasMiter = False Then
+                DEACOM = NullCheckStr(FabSequenceView.Item(SeqRow)("FAB")).Replace("SAW", "CUT")
                 DEACOM = DEACOM.Substring(0, DEACOM.IndexOf("|"))
             Else
-                DEACOM = NullCheckStr(FabSequenceView.Item(days)("FAB"))
+                DEACOM = NullCheckStr(FabSequenceView.Item(SeqRow)("FAB"))
             End If
 
-            SHIFTSTR = NullCheckSingle(FabSequenceView.Item(days)("Yshift")).ToString
+            SHIFTSTR = NullCheckSingle(FabSequenceView.Item(SeqRow)("Yshift")).ToString
 
             If InStr(DEACOM, "LOAD") = 0 Then
-                CUTPATH = CUTPATH & NEWLEN & "," & DEACOM & "," & SHIFTSTR & "," & NullCheckStr(FabSequenceView.Item(days)("StickEnd")) & ","
-                If days + 1 < FabSequenceView.Count Then
-                    If LastPos <> NullCheckSingle(FabSequenceView.Item(days + 1)("Length")) Then
+                CUTPATH = CUTPATH & NEWLEN & "," & DEACOM & "," & SHIFTSTR & "," & NullCheckStr(FabSequenceView.Item(SeqRow)("StickEnd")) & ","
+                If SeqRow + 1 < FabSequenceView.Count Then
+                    If LastPos <> NullCheckSingle(FabSequenceView.Item(SeqRow + 1)("Length")) Then
                         CUTPATH &= "~"
-                        LastPos = NullCheckSingle(FabSequenceView.Item(days + 1)("Length"))
+                        LastPos = NullCheckSingle(FabSequenceView.Item(SeqRow + 1)("Length"))
                     End If
                 Else
                     CUTPATH &= "~"

@@ -27,7 +27,7 @@ Partial Module modOptimize
         Dim rvCL As DataRowView
         Dim dv, dv2 As DataView
         Dim iTemp, i As Integer
-        Dim lPos, lTrailAngle, lLeadAngle, lPrevLeadAngle As Single
+        Dim lPos, lTrailAngle, lLeadAngle, lPrevTrailAngle As Single
         Dim lLessThanMiter As Single
         Dim iFabLoc, Hold As Integer
         Dim f, lCenterOffset, lFirst, lLast As Single
@@ -166,15 +166,15 @@ Partial Module modOptimize
                 ' Without a miter every later piece compares 90 to 90, so cuts are always shared.
                 If bHasMiter Then
                     If i = 0 Then
-                        lPrevLeadAngle = 0
+                        lPrevTrailAngle = 0
                     Else
-                        lPrevLeadAngle = NullCheckSingle(dvManualPattern.Item(i - 1).Item("TrailAngle"))
+                        lPrevTrailAngle = NullCheckSingle(dvManualPattern.Item(i - 1).Item("TrailAngle"))
                     End If
                 Else
                     If i = 0 Then
-                        lPrevLeadAngle = 0
+                        lPrevTrailAngle = 0
                     Else
-                        lPrevLeadAngle = 90
+                        lPrevTrailAngle = 90
                     End If
                 End If
                 If i = 0 Then
@@ -184,19 +184,19 @@ Partial Module modOptimize
                     ' A lead angle matching the previous trail angle lets one cut end the previous
                     ' piece and start this one. Otherwise the lead is pulled back by both miter
                     ' adds, plus one more kerf unless the angles step in the feed direction.
-                    Select Case lPrevLeadAngle = lLeadAngle
+                    Select Case lPrevTrailAngle = lLeadAngle
                         Case True
                             rvCL.Item("LPOSITION") = lNewLast
                             rvCL.Item("Cuts") = 1
                         Case False
                             If FEED_LEFT_TO_RIGHT = False Then
-                                If lLeadAngle > lPrevLeadAngle Then
+                                If lLeadAngle > lPrevTrailAngle Then
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter)
                                 Else
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter + AngleKerf(lLeadAngle))
                                 End If
                             Else
-                                If lLeadAngle < lPrevLeadAngle Then
+                                If lLeadAngle < lPrevTrailAngle Then
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter)
                                 Else
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter + AngleKerf(lLeadAngle))
@@ -264,34 +264,34 @@ Partial Module modOptimize
 
                 If bHasMiter Then
                     If i = 1 Then
-                        lPrevLeadAngle = 0
+                        lPrevTrailAngle = 0
                     Else
-                        lPrevLeadAngle = NullCheckSingle(CurctlFab6FabJob.fgPatternDetails.Item(i - 1, "TrailAngle"))
+                        lPrevTrailAngle = NullCheckSingle(CurctlFab6FabJob.fgPatternDetails.Item(i - 1, "TrailAngle"))
                     End If
                 Else
                     If i = 1 Then
-                        lPrevLeadAngle = 0
+                        lPrevTrailAngle = 0
                     Else
-                        lPrevLeadAngle = 90
+                        lPrevTrailAngle = 90
                     End If
                 End If
                 If i = 1 Then
                     rvCL.Item("LPOSITION") = lNewLast
                     rvCL.Item("Cuts") = 1
                 Else
-                    Select Case lPrevLeadAngle = lLeadAngle
+                    Select Case lPrevTrailAngle = lLeadAngle
                         Case True
                             rvCL.Item("LPOSITION") = lNewLast
                             rvCL.Item("Cuts") = 1
                         Case False
                             If FEED_LEFT_TO_RIGHT = False Then
-                                If lLeadAngle > lPrevLeadAngle Then
+                                If lLeadAngle > lPrevTrailAngle Then
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter)
                                 Else
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter + AngleKerf(lLeadAngle))
                                 End If
                             Else
-                                If lLeadAngle < lPrevLeadAngle Then
+                                If lLeadAngle < lPrevTrailAngle Then
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter)
                                 Else
                                     lNewLast = lNewLast - (lLastTrailAdd + lLessThanMiter + AngleKerf(lLeadAngle))

@@ -25,7 +25,7 @@ Partial Module modOptimize
         Dim ColResult As ArrayList
         Dim Length As ArrayList
         Dim dvFabData As DataView
-        Dim SkptopnewVariableName As Integer
+        Dim FabNo As Integer
         Dim tPartDepth As Double = FabRun.PartDepth
 
         Dim dvFabPositions As DataView
@@ -406,25 +406,25 @@ NoBevelCut:
                             ' other location keeps the code from the previous fab, or 0 for the
                             ' first fab.
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "TOP" Then
-                                SkptopnewVariableName = 1
+                                FabNo = 1
                                 If SkipTopFab1 Then
                                     GoTo skip
                                 End If
                             End If
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "FRONT" Then
-                                SkptopnewVariableName = 2
+                                FabNo = 2
                                 If SkipFrontFab1 Then
                                     GoTo skip
                                 End If
                             End If
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "BOTTOM" Then
-                                SkptopnewVariableName = 3
+                                FabNo = 3
                                 If SkipBottomFab1 Then
                                     GoTo skip
                                 End If
                             End If
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "BACK" Then
-                                SkptopnewVariableName = 4
+                                FabNo = 4
                                 If SkipBackFab1 Then
                                     GoTo skip
                                 End If
@@ -432,7 +432,7 @@ NoBevelCut:
                             tempGuid = Guid.NewGuid
                             ' Fab positions are taken relative to this part's lead cut position,
                             ' Lead and lead angle, so these must be final before this call.
-                            FabPosition = GetFabPositions(dvFabData(fabCount), SkptopnewVariableName, LeadBevelDistance, Lead, LeadAngle, dvPatternDetails(parts)("LeadAngleType"))
+                            FabPosition = GetFabPositions(dvFabData(fabCount), FabNo, LeadBevelDistance, Lead, LeadAngle, dvPatternDetails(parts)("LeadAngleType"))
 
                             TempRow = dvFabPositions.AddNew
                             TempRow("Length") = FabPosition("Length")
@@ -463,31 +463,31 @@ skip:
                         If dvFabData(fabCount)("Skip") = True Then
                         Else
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "TOP" Then
-                                SkptopnewVariableName = 1
+                                FabNo = 1
                                 If SkipTopFab1 Then
                                     GoTo skip2
                                 End If
                             End If
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "FRONT" Then
-                                SkptopnewVariableName = 2
+                                FabNo = 2
                                 If SkipFrontFab1 Then
                                     GoTo skip2
                                 End If
                             End If
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "BOTTOM" Then
-                                SkptopnewVariableName = 3
+                                FabNo = 3
                                 If SkipBottomFab1 Then
                                     GoTo skip2
                                 End If
                             End If
                             If NullCheckStr(dvFabData(fabCount)("FabLocation")) = "BACK" Then
-                                SkptopnewVariableName = 4
+                                FabNo = 4
                                 If SkipBackFab1 Then
                                     GoTo skip2
                                 End If
                             End If
                             tempGuid = Guid.NewGuid
-                            FabPosition = GetFabPositions(dvFabData(fabCount), SkptopnewVariableName, LeadBevelDistance, Lead, LeadAngle, NullCheckStr(dvPatternDetails(parts)("LeadAngleType")))
+                            FabPosition = GetFabPositions(dvFabData(fabCount), FabNo, LeadBevelDistance, Lead, LeadAngle, NullCheckStr(dvPatternDetails(parts)("LeadAngleType")))
 
                             TempRow = dvFabPositions.AddNew
                             TempRow("Length") = FabPosition("Length")

@@ -51,7 +51,7 @@ Partial Module modOptimize
             dBaseStockLength = Val(TEXTRACT(strNewStockList(0), 3, "\"))
             ' Field 4 holds how many stock items were already added, so new numbering continues
             ' from it.
-            lNumStockItemsAdded = CInt(NullCheckLong(TEXTRACT(strNewStockList(0), 4, "\")))
+            lNumStockItemsAdded = NullCheckLong(TEXTRACT(strNewStockList(0), 4, "\"))
 
             ' The loop ends when the optimizer stops reporting OUT OF STOCK, or when one more stock
             ' length leaves the plan as it was: what is left is longer than that stock.
@@ -337,7 +337,7 @@ ErrorHandler:
             RowP = PL.DT.NewRow
             RowP("Name") = FabRun.PartName
             RowP("FINISH") = FabRun.Finish
-            RowP("LENGTH") = CSng(NullCheckSingle(DV(i)("PatternLength")))
+            RowP("LENGTH") = NullCheckSingle(DV(i)("PatternLength"))
             RowP("QTY") = totalQty
             RowP("Rack") = "FAB ONLY"
             RowP("BinNumber") = 0

@@ -38,7 +38,7 @@ Partial Module modOptimize
         Dim sngYieldQty As Single = 0
         Dim sngCurPlace As Double = 0
 
-        Dim lConstant As Integer
+        Dim iPiece As Integer
         Dim k As Integer
         Dim lLenBucket As Integer
 
@@ -107,14 +107,14 @@ Partial Module modOptimize
 
             ' One detail row per remaining piece (QTY - QTY_CUT). A count of zero or less gives no
             ' rows.
-            For lConstant = 1 To NullCheckNum(dvCutDetail(i).Item("QTY"), 0) - NullCheckNum(dvCutDetail(i).Item("QTY_CUT"), 0)
+            For iPiece = 1 To NullCheckNum(dvCutDetail(i).Item("QTY"), 0) - NullCheckNum(dvCutDetail(i).Item("QTY_CUT"), 0)
                 TrimLength = sngPattern_Yield
                 sngCurPlace += dvCutDetail(i).Item("Length") + optSAW_KERF
                 ' A piece's length and one kerf are added to the running length. Past the stock
                 ' length, the piece opens a new pattern and the running length restarts at that
                 ' piece alone, without kerf. Example: stock 240, pieces 100, kerf 0.125: 100, then
                 ' 200.125, then 300.25 opens a new pattern at 100.
-                If (i = 0 And lConstant = 1) Or sngCurPlace > dWasteAmount Then 'Entered a new pattern
+                If (i = 0 And iPiece = 1) Or sngCurPlace > dWasteAmount Then 'Entered a new pattern
                     iPattern_Num += 1
                     iPattern_Qty += 1 'Number of patterns
                     sngCurPlace = dvCutDetail(i).Item("Length")
@@ -130,7 +130,7 @@ Partial Module modOptimize
                     drPattern_Detail("SawKerf") = optSAW_KERF
                     drPattern_Detail("PatternNumber") = iPattern_Num
                     drPattern_Detail("UsableDrop") = Useable_Drop
-                    sngPattern_Yield = CSng(NullCheckSingle(dvCutDetail(i).Item("LENGTH")))
+                    sngPattern_Yield = NullCheckSingle(dvCutDetail(i).Item("LENGTH"))
                     drPattern_Detail("PatternLength") = dvStock(0).Item("Length")
                     drPattern_Detail("Yield") = 1
                     dcPattern_Detail.AddRow(drPattern_Detail)
