@@ -299,13 +299,13 @@ Printer_err:
 
     End Function
 
-    Public Function Iax(ByVal C9 As Integer, ByVal C8 As Integer) As Integer
+    Public Function IMax(ByVal C9 As Integer, ByVal C8 As Integer) As Integer
         On Error GoTo Err_
 
 11760:  If C9 > C8 Then
-            Iax = C9
+            IMax = C9
         Else
-            Iax = C8
+            IMax = C8
         End If
 EXIT_:
         Exit Function

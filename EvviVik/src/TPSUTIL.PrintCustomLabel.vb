@@ -19,8 +19,8 @@ Partial Module TPSUTIL
         ' With no matching CutList row nothing is printed and no message is shown.
         If iRecs.Count > 0 Then
 
-            Dim ProjectName As String = NullCheckStr(iRecs(0)("NAME"))
-            Dim RevCode As String = NullCheckStr(iRecs(0)("ProjectName"))
+            Dim PartName As String = NullCheckStr(iRecs(0)("NAME"))
+            Dim ProjectName As String = NullCheckStr(iRecs(0)("ProjectName"))
             Dim Length As String = NullCheckStr(iRecs(0)("LENGTH"))
             Dim DefaultBin As String = NullCheckStr(iRecs(0)("BIN_INFO"))
             Dim Remarks As String = NullCheckStr(iRecs(0)("Remarks"))
@@ -31,7 +31,7 @@ Partial Module TPSUTIL
             Dim LabelWidth As Double
 
             'Check for custom print label
-            Dim CustVals As DataView = GetDataView("SELECT * FROM Extrusion WHERE PART_Name = '" & Replace(ProjectName, "'", "''") & "'", DataDB)
+            Dim CustVals As DataView = GetDataView("SELECT * FROM Extrusion WHERE PART_Name = '" & Replace(PartName, "'", "''") & "'", DataDB)
             ' An empty CustomLabel, or no Extrusion row for the part, selects the standard layout;
             ' CustVals also feeds custom fields.
             If CustVals.Count > 0 Then LabelName = NullCheckStr(CustVals(0)("CustomLabel"))
@@ -51,14 +51,14 @@ Partial Module TPSUTIL
 
                 Case ""
 
-                    PartDescr = RevCode
+                    PartDescr = ProjectName
                     ProductLine = Mfg
                     LabelWidth = 3.75
 
                     ' Field lines follow the same order the custom layout reads from LabelFields:
                     ' horizontal, vertical, rotation, font, horizontal size, vertical size, then
                     ' the Image slot.
-                    zpl0 = zpl0 & "A25,55,0,4,1,1,N," & Chr(34) & EplText(ProjectName) & Chr(34) & vbCrLf
+                    zpl0 = zpl0 & "A25,55,0,4,1,1,N," & Chr(34) & EplText(PartName) & Chr(34) & vbCrLf
                     zpl0 = zpl0 & "A25,80,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("PartDescription"))) & Chr(34) & vbCrLf
                     zpl0 = zpl0 & "A25,105,0,3,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("ProductLine"))) & Chr(34) & vbCrLf
                     zpl0 = zpl0 & "A25,130,0,4,1,1,N," & Chr(34) & EplText(NullCheckStr(iRecs(0)("Finish"))) & Chr(34) & vbCrLf

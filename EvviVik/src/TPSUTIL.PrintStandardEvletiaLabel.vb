@@ -40,12 +40,12 @@ Partial Module TPSUTIL
         Dim BinLoc As String
         Dim StrPrintLine As String
         Dim dv As DataView
-        Dim FontSize As String
+        Dim Darkness As String
         Dim Comments As String
         Dim Finish As String
         Dim idx As Integer = 0
 
-        FontSize = "9"
+        Darkness = "9"
 
         ' Any runtime error from here on, including the database lookups, ends the routine with
         ' the printer error message. Labels already sent stay printed.
@@ -80,7 +80,7 @@ Partial Module TPSUTIL
             StrPrintLine = "N" & vbCrLf
             StrPrintLine = StrPrintLine & "Q200,28" + vbCrLf
             StrPrintLine = StrPrintLine & "q800" + vbCrLf
-            StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
+            StrPrintLine = StrPrintLine & "D" & Darkness & vbCrLf
             StrPrintLine = StrPrintLine & "ZB" + vbCrLf
 
 
@@ -158,7 +158,7 @@ Partial Module TPSUTIL
                     StrPrintLine = "N" & vbCrLf
                     StrPrintLine = StrPrintLine & "Q200,28" + vbCrLf
                     StrPrintLine = StrPrintLine & "q800" + vbCrLf
-                    StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
+                    StrPrintLine = StrPrintLine & "D" & Darkness & vbCrLf
                     StrPrintLine = StrPrintLine & "ZB" + vbCrLf
                     StrPrintLine = StrPrintLine & "A35,65,0,5,1,1,N,""" & EplText(NullCheckStr(dv(0).Item("ReinforcementCode")).ToUpper) & """" + vbCrLf
                     StrPrintLine = StrPrintLine & "P1" & vbCrLf
@@ -172,7 +172,7 @@ Partial Module TPSUTIL
                     StrPrintLine = "N" & vbCrLf
                     StrPrintLine = StrPrintLine & "Q200,28" + vbCrLf
                     StrPrintLine = StrPrintLine & "q800" + vbCrLf
-                    StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
+                    StrPrintLine = StrPrintLine & "D" & Darkness & vbCrLf
                     StrPrintLine = StrPrintLine & "ZB" + vbCrLf
                     If NullCheckStr(dv(0).Item("QASetting1")).ToUpper.Trim.Contains("NO FLANGE") Then
                         dv(0).Item("QASetting1") = "REMOVE FLANGE"
@@ -188,7 +188,7 @@ Partial Module TPSUTIL
                         StrPrintLine = "N" & vbCrLf
                         StrPrintLine = StrPrintLine & "Q200,28" + vbCrLf
                         StrPrintLine = StrPrintLine & "q800" + vbCrLf
-                        StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
+                        StrPrintLine = StrPrintLine & "D" & Darkness & vbCrLf
                         StrPrintLine = StrPrintLine & "ZB" + vbCrLf
                         If NullCheckStr(dv(0).Item("QASetting1")).ToUpper.Trim.Contains("NO FLANGE") Then
                             dv(0).Item("QASetting1") = "REMOVE FLANGE"
@@ -204,7 +204,7 @@ Partial Module TPSUTIL
                     StrPrintLine = "N" & vbCrLf
                     StrPrintLine = StrPrintLine & "Q200,28" + vbCrLf
                     StrPrintLine = StrPrintLine & "q800" + vbCrLf
-                    StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
+                    StrPrintLine = StrPrintLine & "D" & Darkness & vbCrLf
                     StrPrintLine = StrPrintLine & "ZB" + vbCrLf
                     If NullCheckStr(dv(0).Item("QASetting2")).ToUpper.Trim.Contains("NO FLANGE") Then
                         dv(0).Item("QASetting2") = "REMOVE FLANGE"
@@ -221,7 +221,7 @@ Partial Module TPSUTIL
                         StrPrintLine = "N" & vbCrLf
                         StrPrintLine = StrPrintLine & "Q200,28" + vbCrLf
                         StrPrintLine = StrPrintLine & "q800" + vbCrLf
-                        StrPrintLine = StrPrintLine & "D" & FontSize & vbCrLf
+                        StrPrintLine = StrPrintLine & "D" & Darkness & vbCrLf
                         StrPrintLine = StrPrintLine & "ZB" + vbCrLf
                         If NullCheckStr(dv(0).Item("QASetting2")).ToUpper.Trim = "NO FLANGE" Then
                             dv(0).Item("QASetting2") = "REMOVE FLANGE"

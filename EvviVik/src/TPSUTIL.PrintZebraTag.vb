@@ -76,7 +76,7 @@ Partial Module TPSUTIL
                     sLine1 = sLine1 & "ZB" & vbCrLf
                     Dim Label1 As String = RemField.Split(New Char() {"^"c})(0)
                     Dim Manufacturer As String = modTPSGlobals.Mfg
-                    Dim nFontSize As Double = 3.75
+                    Dim LabelWidthInches As Double = 3.75
 
                     ' BinID is split at its first "_". For "A12_345", TextBarCode is "A12" and
                     ' PartialBarcode is "345". InStr returns 0 when there is no "_", which reads
@@ -96,7 +96,7 @@ Partial Module TPSUTIL
 
                     Dim nFarLeft As Integer
 
-                    GetLabelSplitParameters(Label1, 4, Manufacturer, 2, nFarLeft, nFontSize, ", ")
+                    GetLabelSplitParameters(Label1, 4, Manufacturer, 2, nFarLeft, LabelWidthInches, ", ")
 
                     sLine1 = sLine1 & "A25,0,0,4,1,1,N,""" & EplText(Label1) & """" & vbCrLf
                     ' nFarLeft, as left by GetLabelSplitParameters, is the x position of the

@@ -11,7 +11,7 @@ Partial Module TPSUTIL
     Public Sub UpdateDatabaseTables()
         On Error GoTo ErrorHandler
         Dim vw As DataView, c As Integer = -1
-        Dim wtf As DataCls
+        Dim dcLabels As DataCls
         Dim oCmd As SqlClient.SqlCommand, iCnt As Integer
         Dim sSQL As String
 
@@ -1565,12 +1565,12 @@ Partial Module TPSUTIL
 
         ' The label is looked up by its exact name. Any row named Sample Label counts, so an
         ' existing one is never replaced or duplicated.
-        wtf = New DataCls("SELECT * FROM Labels WHERE LabelName = 'Sample Label'", DataDB, True, True, True)
-        ' The handler is attached before CreateSampleLabel, so any row update made through wtf.DA
+        dcLabels = New DataCls("SELECT * FROM Labels WHERE LabelName = 'Sample Label'", DataDB, True, True, True)
+        ' The handler is attached before CreateSampleLabel, so any row update made through dcLabels.DA
         ' during that call raises it.
-        AddHandler wtf.DA.RowUpdated, AddressOf modAlnoviaUtils.OnRowUpdated_ID
-        If wtf.DT.Rows.Count = 0 Then
-            CreateSampleLabel(wtf)
+        AddHandler dcLabels.DA.RowUpdated, AddressOf modAlnoviaUtils.OnRowUpdated_ID
+        If dcLabels.DT.Rows.Count = 0 Then
+            CreateSampleLabel(dcLabels)
         End If
         ' Keeps the normal path from falling into the error handler.
         Exit Sub

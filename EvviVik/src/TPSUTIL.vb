@@ -240,7 +240,7 @@ Partial Module TPSUTIL
     ''' </summary>
     Public Function FRAC(ByRef rc9 As Single, Optional ByRef Sixteenths As Boolean = False) As String
         On Error GoTo ErrorHandler
-        Dim Numerator As Short
+        Dim ReducedDenominator As Short
         Dim Denominator As Short
         Dim Whole As String
         Dim Parts As Single
@@ -296,17 +296,16 @@ Partial Module TPSUTIL
                     If Parts / Divisor Mod (Denominator / Divisor) = 0 Then
                         Whole = Whole & " " & Str(Parts / Divisor) & "/" & Str(Denominator / Divisor)
                     Else
-                        ' Numerator holds the bottom of the fraction here. Top and bottom are
-                        ' halved together while the top is even: 16/32, 8/16, 4/8, 2/4, 1/2, so
+                        ' Top and bottom are halved together while the top is even: 16/32, 8/16, 4/8, 2/4, 1/2, so
                         ' 2.5 becomes " 2 1/2". Parts = 0 took the branch above, so the top is at
                         ' least 1 and the halving loop ends.
                         ReducedNum = CShort(Parts / Divisor)
-                        Numerator = CShort(Denominator / Divisor)
+                        ReducedDenominator = CShort(Denominator / Divisor)
                         While ReducedNum Mod 2 = 0
                             ReducedNum = CShort(ReducedNum / 2)
-                            Numerator = CShort(Numerator / 2)
+                            ReducedDenominator = CShort(ReducedDenominator / 2)
                         End While
-                        Whole = Whole & Str(ReducedNum) & "/" & Numerator
+                        Whole = Whole & Str(ReducedNum) & "/" & ReducedDenominator
                     End If
                     If Sign = -1 Then
                         Whole = "-" & Whole

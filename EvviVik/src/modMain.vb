@@ -113,7 +113,7 @@ Module modMain
         Dim PrtStr As String, Ln As Single
         Dim Buf As String, ml As Single
         Dim HeightStr As String
-        Dim UL As Single, LR As Single, Hite As Single
+        Dim UL As Single, LR As Single, Angle2 As Single
 
         ' The bin barcode uses only the text after the first underscore. For example, "B_07" gives
         ' "07", and a code with no underscore gives "0". A code ending in "_" gives an empty
@@ -136,7 +136,7 @@ Module modMain
         Op = 12
         LR = Val(TEXTRACT(Remarkstr, CShort(Op), "^"))
         Op = 13
-        Hite = Val(TEXTRACT(Remarkstr, CShort(Op), "^"))
+        Angle2 = Val(TEXTRACT(Remarkstr, CShort(Op), "^"))
         Op = 14
         BeveledMit = UCase(TEXTRACT(Remarkstr, CShort(Op), "^"))
 
@@ -150,9 +150,9 @@ Module modMain
 
         ' Same conversion and limits as LR above. The two ends are handled separately, so each end
         ' gets its own arrow, angle text and UL deduction.
-        Hite = System.Math.Abs(System.Math.Round(90 - Hite, 3))
-        If Hite < 44 Then Hite = 45
-        If Hite > 136 Then Hite = 135
+        Angle2 = System.Math.Abs(System.Math.Round(90 - Angle2, 3))
+        If Angle2 < 44 Then Angle2 = 45
+        If Angle2 > 136 Then Angle2 = 135
 
         ' InStr returns a position, and any non-zero position counts as True here. A miter type
         ' that contains "BEVEL", in any case, takes the height from field 15; all others take it
@@ -200,21 +200,21 @@ Module modMain
             PrtStr = PrtStr & "LS100,10,10,325,10" & vbCrLf
         End If
 
-        If Hite < 90 Then
+        If Angle2 < 90 Then
             Ln = Ln - UL
             PrtStr = PrtStr & "LS760,20,10,650,130" & vbCrLf
             PrtStr = PrtStr & "LS765,10,10,475,10" & vbCrLf
-            Buf = Format(Hite, "#0.0")
+            Buf = Format(Angle2, "#0.0")
             PrtStr = PrtStr & "A720,120,0,3,1,1,N," & Chr(34) & Buf & Chr(34) & vbCrLf
         End If
-        If Hite > 90 Then
+        If Angle2 > 90 Then
             Ln = Ln - UL
             PrtStr = PrtStr & "LS650,20,10,760,130" & vbCrLf
             PrtStr = PrtStr & "LS657,10,10,475,10" & vbCrLf
-            Buf = Format(Hite, "#0.0")
+            Buf = Format(Angle2, "#0.0")
             PrtStr = PrtStr & "A720,20,0,3,1,1,N," & Chr(34) & Buf & Chr(34) & vbCrLf
         End If
-        If Hite = 90 Then
+        If Angle2 = 90 Then
             PrtStr = PrtStr & "LS700,20,10,700,130" & vbCrLf
             PrtStr = PrtStr & "LS700,10,10,475,10" & vbCrLf
         End If

@@ -469,7 +469,7 @@ ExitReadFile:
         ORIG_DROPLIST = DROP_LIST
         ORIG_CUTSIZES = CUT_SIZES
 
-        PzCount = Iax(1, COUNT_(DROP_LIST, 92))
+        PzCount = IMax(1, COUNT_(DROP_LIST, 92))
         ' The two extra slots keep a zero after the last entry for MIN_RVECGRZERO.
         ReDim DROPARR(PzCount + 2)
 
