@@ -39,9 +39,9 @@ Module PID_TPS
         ' The pusher target is kept between Backup and half a unit under the pusher MaxDim.
         ' Example: with Backup 10 and MaxDim 200, LoadPos 5 becomes 10 and LoadPos 250 becomes
         ' 199.5.
-        If MASTER_POSITION(0) < Backup Then MASTER_POSITION(0) = Backup
-        If MASTER_POSITION(0) > MaxDim(mPusher) Then
-            MASTER_POSITION(0) = MaxDim(mPusher) - 0.5
+        If MASTER_POSITION(MASTER) < Backup Then MASTER_POSITION(MASTER) = Backup
+        If MASTER_POSITION(MASTER) > MaxDim(mPusher) Then
+            MASTER_POSITION(MASTER) = MaxDim(mPusher) - 0.5
         End If
 ' Again is re-entered after a SystemHalt or after the conveyor light curtain clears. Each pass
 ' repeats the pusher move before the conveyor runs again.
@@ -49,9 +49,9 @@ Again:
         ' A BackupVelocity of 1 or less falls back to 1.75 times the pusher move velocity; for
         ' example, Vel 10 gives 17.5.
         If dBackupVelocity > 1 Then
-            YASKAWA.Y_UnattendedMove(mPusher, MASTER_POSITION(0), dBackupVelocity)
+            YASKAWA.Y_UnattendedMove(mPusher, MASTER_POSITION(MASTER), dBackupVelocity)
         Else
-            YASKAWA.Y_UnattendedMove(mPusher, MASTER_POSITION(0), (Vel(mPusher) * 1.75))
+            YASKAWA.Y_UnattendedMove(mPusher, MASTER_POSITION(MASTER), (Vel(mPusher) * 1.75))
         End If
         If FabCancel Then
             Exit Sub
@@ -187,7 +187,7 @@ Again:
         BackUpMove = 0
         ' If the pusher stopped short of its target, CheckPusherPosition runs before the conveyor
         ' is indexed.
-        If SMPosition(mPusher, False) < MASTER_POSITION(0) Then
+        If SMPosition(mPusher, False) < MASTER_POSITION(MASTER) Then
             CheckPusherPosition()
         End If
 
@@ -1031,10 +1031,10 @@ Catch_Error:
         bStat = YASKAWA.YasClearPathQueue(mBY)
 
         ' Segments are read from the second on; the first segment is not moved to.
-        For sbSequence = 2 To C_COUNT(pattern_data, Chr(253))
+        For sbSequence = 2 To C_COUNT(pattern_data, CoordSeparator)
 
             'Parse the two coords from pattern data.
-            strArc = TEXTRACT(pattern_data, sbSequence, Chr(253))
+            strArc = TEXTRACT(pattern_data, sbSequence, CoordSeparator)
 
             ' Each segment holds "x|y". Val reads a missing or non-numeric part as 0.
             If sbSequence = 2 Then
@@ -1092,15 +1092,15 @@ Catch_Error:
                         Do Until (Abs(SMPosition(mTX, False) - sAxisPositionX) <= Tol(mTX)) And (Abs(SMPosition(mTY, False) - sAxisPositionY) <= Tol(mTY))
 
 
-                            Dim bSpindled As Boolean = False
+                            Dim bOiled As Boolean = False
                             If bInFirst OrElse sw.ElapsedMilliseconds >= (TopOilInterval * 1000) Then
                                 bInFirst = False
                                 Call PulseTopOil()
                                 sw.Restart()
-                                bSpindled = True
+                                bOiled = True
                             End If
 
-                            If Not bSpindled Then Wait(0.07) 'This wait is here when the oil has not been pulsed
+                            If Not bOiled Then Wait(0.07) 'This wait is here when the oil has not been pulsed
                             Wait(0.125)
                         Loop
 
@@ -1122,15 +1122,15 @@ Catch_Error:
                         Do Until (Abs(SMPosition(mFZ, False) - sAxisPositionX) <= Tol(mFZ)) And (Abs(SMPosition(mFY, False) - sAxisPositionY) <= Tol(mFY))
 
 
-                            Dim bSpindled As Boolean = False
+                            Dim bOiled As Boolean = False
                             If bInFirst OrElse sw.ElapsedMilliseconds >= (FrontOilInterval * 1000) Then
                                 bInFirst = False
                                 Call PulseFrontOil()
                                 sw.Restart()
-                                bSpindled = True
+                                bOiled = True
                             End If
 
-                            If Not bSpindled Then Wait(0.07) 'This wait is here when the oil has not been pulsed
+                            If Not bOiled Then Wait(0.07) 'This wait is here when the oil has not been pulsed
                             Wait(0.125)
                         Loop
 
@@ -1156,15 +1156,15 @@ Catch_Error:
                         Do Until (Abs(SMPosition(mBX, False) - sAxisPositionX) <= Tol(mBX)) And (Abs(SMPosition(mBY, False) - sAxisPositionY) <= Tol(mBY))
 
 
-                            Dim bSpindled As Boolean = False
+                            Dim bOiled As Boolean = False
                             If bInFirst OrElse sw.ElapsedMilliseconds >= (BottomOilInterval * 1000) Then
                                 bInFirst = False
                                 Call PulseBottomOIl()
                                 sw.Restart()
-                                bSpindled = True
+                                bOiled = True
                             End If
 
-                            If Not bSpindled Then Wait(0.07) 'This wait is here when the oil has not been pulsed
+                            If Not bOiled Then Wait(0.07) 'This wait is here when the oil has not been pulsed
                             Wait(0.125)
                         Loop
 
@@ -1239,10 +1239,10 @@ EXIT_NOW:
         bStat = YASKAWA.YasClearPathQueue(mBX)
         bStat = YASKAWA.YasClearPathQueue(mBY)
 
-        For sbSequence = 1 To C_COUNT(pattern_data, Chr(253))
+        For sbSequence = 1 To C_COUNT(pattern_data, CoordSeparator)
 
             'Parse the two coords from pattern data.
-            strArc = TEXTRACT(pattern_data, sbSequence, Chr(253))
+            strArc = TEXTRACT(pattern_data, sbSequence, CoordSeparator)
 
             'if the first character is 'a' then this is an arc, otherwise a line
             If sbSequence = 1 Then

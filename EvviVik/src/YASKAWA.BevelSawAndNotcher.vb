@@ -206,8 +206,7 @@ ErrorHandler:
     End Function
     Public Function YasReadOnBoardVersion()
         On Error GoTo ErrorHandler
-        Dim versionString As String = YasControlSigma7.xReadMotionOnboardVersion
-        Return versionString
+        Return YasControlSigma7.xReadMotionOnboardVersion
 JumpFromYasReadOnBoardVersion:
         Exit Function
 ErrorHandler:

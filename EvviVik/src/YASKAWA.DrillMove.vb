@@ -7,7 +7,7 @@ Partial Module YASKAWA
     ''' </summary>
     Public Sub DrillMove(Position As Single, Motor As Int32, FeedRate As Single, RPM As Single, Optional Relative As Boolean = False, Optional Measure_Torque As Boolean = False, Optional Drill_Motor As Int32 = -1, Optional skip_oil As Boolean = False)
         On Error GoTo err_
-        Dim Velocity As Single
+        Dim Torque As Single
         Dim Back_Oil As Boolean
         Dim Top_Oil As Boolean
         Dim CurrentPosition As Single
@@ -189,20 +189,20 @@ waitOil:
             ' Only passes without an oil pulse wait 70 ms, which sets the polling rate of the
             ' loop.
             If Not Updated_Oil Then Wait(0.07)
-            ' Velocity holds drive torque here. The checks run in order, so above 260 both the 75%
-            ' and 50% feeds are sent and the later one is the one left in force.
+            ' The checks run in order, so above 260 both the 75% and 50% feeds are sent and the later
+            ' one is the one left in force.
             If Measure_Torque = True Then
-                Velocity = YasReadTorque(Drill_Motor)
-                If Velocity > 220 Then
+                Torque = YasReadTorque(Drill_Motor)
+                If Torque > 220 Then
                     completed = YasSetVelocityAbsolute(Motor, FeedRate * 0.75)
                 End If
-                If Velocity > 260 Then
+                If Torque > 260 Then
                     completed = YasSetVelocityAbsolute(Motor, FeedRate * 0.5)
                 End If
                 ' Above 275 the axis is stopped and sent to 0.125 below the target, toward the low
                 ' end of the axis whatever the drill direction. The whole move then restarts from
                 ' again, e.g. target 3.000 backs off to 2.875.
-                If Velocity > 275 Then
+                If Torque > 275 Then
                     completed = YasSetAccelerationStop(Motor, 200)
                     completed = YasMotorStop(Motor)
                     SMMove(Position - 0.125, Motor, False, False, 0, False)
@@ -304,8 +304,8 @@ err_:
         Dim CurrentPosition As Single
         Dim CurrentBPosition As Single
         Dim timeoutMove As Single
-        Dim stoptimer As New Stopwatch, Btimer As New System.Diagnostics.Stopwatch
-        Dim Timer_Oil_Top As Single, Timer_Oil_Bottom As Single
+        Dim TopOilTimer As New Stopwatch, Btimer As New System.Diagnostics.Stopwatch
+        Dim MoveStartTime As Single, Timer_Oil_Bottom As Single
         Dim first As Boolean
         Dim firstB As Boolean
         Dim Updated_Oil As Boolean
@@ -370,25 +370,24 @@ again:
             Case DRILL_BACK
                 PulseBackOil()
         End Select
-        ' Timer_Oil_Top holds a DateAndTime.Timer reading in seconds and is used as the deadline
-        ' base, not as an oil clock.
-        Timer_Oil_Top = DateAndTime.Timer
-        stoptimer.Start()
+        ' A DateAndTime.Timer reading in seconds, the base of the move's deadline.
+        MoveStartTime = DateAndTime.Timer
+        TopOilTimer.Start()
         Btimer.Start()
 
         Updated_Oil = False
-        Timer_Oil_Top = DateAndTime.Timer
+        MoveStartTime = DateAndTime.Timer
 
         Do While Math.Abs(Position - SMPosition(Motor, False)) > Tol(Motor)
             If SMStop(0, False) Then Exit Sub
             If Stop_Button(0) Then Exit Sub
             If SystemHalt Then Exit Sub
             Updated_Oil = False
-            If (Not first AndAlso (stoptimer.ElapsedMilliseconds < (TopOilInterval * 1000))) Then
+            If (Not first AndAlso (TopOilTimer.ElapsedMilliseconds < (TopOilInterval * 1000))) Then
             Else
                 first = False
                 PulseTopOil()
-                stoptimer.Restart()
+                TopOilTimer.Restart()
                 Updated_Oil = True
             End If
             If (Not firstB AndAlso Btimer.ElapsedMilliseconds < (BottomOilInterval * 1000)) Then
@@ -401,11 +400,11 @@ again:
             If Not Updated_Oil Then Wait(0.05)
             ' Motor must arrive within CommandTimeSeconds + 1 s of the trigger, or the loop goes
             ' to the position check.
-            If DateAndTime.Timer > Timer_Oil_Top + CommandTimeSeconds + 1 Then GoTo TimeOutMove
+            If DateAndTime.Timer > MoveStartTime + CommandTimeSeconds + 1 Then GoTo TimeOutMove
         Loop
         ' BMotor gets CommandTimeSeconds + 3 s counted from when Motor arrived. Leaving the loop
         ' on that deadline falls through to the same check.
-        Timer_Oil_Top = DateAndTime.Timer
+        MoveStartTime = DateAndTime.Timer
         While Math.Abs(BPosition - SMPosition(BMotor, False)) > Tol(BMotor)
             If Not Stop_Button(0) And SystemHalt = False Then
             Else
@@ -414,10 +413,10 @@ again:
             If SMStop(BMotor, False) Then Exit Sub
             If Stop_Button(0) Or SystemHalt Then Exit Sub
             Updated_Oil = False
-            If stoptimer.ElapsedMilliseconds >= (TopOilInterval * 1000) Then
+            If TopOilTimer.ElapsedMilliseconds >= (TopOilInterval * 1000) Then
                 first = False
                 PulseTopOil()
-                stoptimer.Restart()
+                TopOilTimer.Restart()
                 Updated_Oil = True
             End If
             If Btimer.ElapsedMilliseconds >= (BottomOilInterval * 1000) Then
@@ -427,10 +426,10 @@ again:
                 Updated_Oil = True
             End If
             If Not Updated_Oil Then Wait(0.05)
-            If DateAndTime.Timer > Timer_Oil_Top + CommandTimeSeconds + 3 Then Exit While
+            If DateAndTime.Timer > MoveStartTime + CommandTimeSeconds + 3 Then Exit While
         End While
 TimeOutMove:
-        stoptimer.Stop()
+        TopOilTimer.Stop()
         Btimer.Stop()
 
         If (Math.Abs(Position - SMPosition(Motor, False)) > Tol(Motor)) Or (Math.Abs(BPosition - SMPosition(BMotor, False)) > Tol(BMotor)) Then
@@ -465,7 +464,7 @@ TimeOutMove:
         End If
         Exit Sub
 err_:
-        stoptimer.Stop()
+        TopOilTimer.Stop()
         Btimer.Stop()
         SafelyDisplayError(Err.Description, "")
         Exit Sub

@@ -174,7 +174,7 @@ Err_Trap:
         MinimalVel = 15
         Dim initialize As Boolean
         initialize = True
-        Dim found_part As Boolean
+        Dim ProbeRetried As Boolean
 Err_Retry:
 
         If Not SMStop(0, False) Then
@@ -286,12 +286,11 @@ ExitFindPart:
             frmOPTMSG = Nothing
         End If
         completed = YasTriggerTorque(Motor, False)
-        ' If the axis moved less than 0.1 from the start, the probe retries once. found_part only
-        ' marks that the retry was used.
-        If Not found_part Then
+        ' If the axis moved less than 0.1 from the start, the probe retries once.
+        If Not ProbeRetried Then
             If (Current_pos - start_pos) < 0.1 Then
                 initialize = False
-                found_part = True
+                ProbeRetried = True
                 GoTo Err_Retry
             End If
         End If
@@ -440,9 +439,7 @@ Err_Trap:
     Public Sub ConveyorSet()
         On Error GoTo Err_Trap
         If Demo Then Exit Sub
-        Dim temp As Single
-        temp = ToolIndex(mConveyor)
-        completed = YasSetConveyorMoveDistance(mConveyor, temp)
+        completed = YasSetConveyorMoveDistance(mConveyor, ToolIndex(mConveyor))
         Exit Sub
 Err_Trap:
         SafelyDisplayError(Err.Description, "")

@@ -392,7 +392,7 @@ Yas_dualmove_err:
             Exit Function
         End If
 
-        Dim LivePreview As Boolean = False
+        Dim JogTimerWasRunning As Boolean = False
 
         SMStop = False
         ' Demo mode clears the stop button and never reports a stop.
@@ -403,9 +403,9 @@ Yas_dualmove_err:
 
         ' Remembers whether the jog preview timer was running so it can be restarted on exit.
         If CurctlJogAxis IsNot Nothing Then
-            LivePreview = CurctlJogAxis.tmrJog.Enabled
+            JogTimerWasRunning = CurctlJogAxis.tmrJog.Enabled
         ElseIf CurctlJogAxis1400 IsNot Nothing Then
-            LivePreview = CurctlJogAxis1400.tmrJog.Enabled
+            JogTimerWasRunning = CurctlJogAxis1400.tmrJog.Enabled
         End If
 
         Call SaveOutputs()
@@ -427,7 +427,7 @@ loop02:
 
                 sbDiagnosticLog.Append("ESTOP - " & Now.ToString & ":" & Now.Millisecond).AppendLine
 
-                If LivePreview Then
+                If JogTimerWasRunning Then
                     If CurctlJogAxis IsNot Nothing Then
                         CurctlJogAxis.tmrJog.Enabled = False
                     ElseIf CurctlJogAxis1400 IsNot Nothing Then
@@ -493,7 +493,7 @@ Exit_Diag_SMStop:
 ExitEstop:
 
         ' The timer is restarted on both the clear path and the stopped path.
-        If LivePreview Then
+        If JogTimerWasRunning Then
             If CurctlJogAxis IsNot Nothing Then
                 CurctlJogAxis.tmrJog.Enabled = True
             ElseIf CurctlJogAxis1400 IsNot Nothing Then
@@ -573,7 +573,7 @@ MtrStopErr:
         '===============================================================================
         'gets called when going backwards over a sensor, indicating that the motor is homing
         '===============================================================================
-        Dim aVar As Single
+        Dim ParkPosition As Single
         Dim bTimeOut As Integer
         ' The conveyor and an absent axis (-1) are never homed.
         If Motor = mConveyor Or Motor = -1 Then Exit Sub
@@ -623,21 +623,21 @@ MtrStopErr:
             End If
         End If
 
-        ' aVar is the park position after homing: 0.125 above the minimum, plus 0.35 on front X
+        ' The park position after homing is 0.125 above the minimum, plus 0.35 on front X
         ' (0.475) and 0.4 on bottom Z (0.525). The miter parks at 90 and the pusher at Backup.
-        aVar = MinDim(Motor) + 0.125
+        ParkPosition = MinDim(Motor) + 0.125
         If Motor = mFX Then
-            aVar = aVar + 0.35
+            ParkPosition = ParkPosition + 0.35
         End If
 
         If Motor = mBZ Then
-            aVar = aVar + 0.4
+            ParkPosition = ParkPosition + 0.4
         End If
 
-        If Motor = mMiter Then aVar = 90
+        If Motor = mMiter Then ParkPosition = 90
 
         If Motor = mPusher Then
-            aVar = Backup
+            ParkPosition = Backup
         End If
 
         '---------------------wake em Up------
@@ -760,7 +760,7 @@ Home_Again:
             Wait(0.125)
         End If
 
-        completed = YasSetPositionAbsolute(Motor, aVar)
+        completed = YasSetPositionAbsolute(Motor, ParkPosition)
         completed = YasSetAccelerationAbsolute(Motor, accel(Motor))
 
         completed = YasSetVelocityAbsolute(Motor, Vel(Motor) * AXIS_DIR(Motor))

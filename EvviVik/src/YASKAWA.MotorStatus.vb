@@ -361,7 +361,7 @@ ErrHandler:
                         End If
                         ' CInt throws if Move_Strength exceeds the Integer range, which lands in
                         ' ErrHandler.
-                        Completed = YasControl1.xWriteMotionSetTorqueLimit(Motor, CInt(CLng(Move_Strength(mPusher))))
+                        Completed = YasControl1.xWriteMotionSetTorqueLimit(Motor, CInt(Move_Strength(mPusher)))
                         Completed = YasServoON(Motor, True)
                         Wait(0.125)
                     Case mMiter

@@ -19,7 +19,7 @@ Partial Module YASKAWA
     Public Sub Rout_path(ByVal motorset As Long, Optional ByVal FeedRate As Single = 0.075)
 
         '*********************************************************************************
-        Dim CustomFunct As Integer
+        Dim DrillMotor As Integer
         Dim CoMotorIndex As Integer
         Dim mySW As New Stopwatch
         Dim FirstTimeThrough As Boolean = True
@@ -32,16 +32,16 @@ Partial Module YASKAWA
         ' also watches.
         Select Case motorset
             Case mTX
-                CustomFunct = DRILL_TOP
+                DrillMotor = DRILL_TOP
                 CoMotorIndex = mTY
             Case mBX
-                CustomFunct = DRILL_BTM
+                DrillMotor = DRILL_BTM
                 CoMotorIndex = mBY
             Case mFZ
-                CustomFunct = DRILL_FNT
+                DrillMotor = DRILL_FNT
                 CoMotorIndex = mFY
             Case mBackZ
-                CustomFunct = DRILL_BACK
+                DrillMotor = DRILL_BACK
                 CoMotorIndex = mBackY
         End Select
 
@@ -79,7 +79,7 @@ Partial Module YASKAWA
                     If Demo Or SystemHalt Then GoTo exit_function
                     If Stop_Button(0) Or SystemHalt Then GoTo exit_function
                     oiled = False
-                    Select Case CustomFunct
+                    Select Case DrillMotor
                         Case DRILL_TOP
                             ' The first pass always oils. After that, oil again once the interval
                             ' in seconds has passed, e.g. TopOilInterval 5 means 5000 ms since the
@@ -133,7 +133,7 @@ ExitSelectCaseBackOil:
                     If Demo Or SystemHalt Then GoTo exit_function
                     If Stop_Button(0) Or SystemHalt Then GoTo exit_function
                     oiled = False
-                    Select Case CustomFunct
+                    Select Case DrillMotor
                         Case DRILL_TOP
                             If Not FirstTimeThrough AndAlso mySW.ElapsedMilliseconds < (TopOilInterval * 1000) Then GoTo ExitSelectCaseTopOil1
                             FirstTimeThrough = False

@@ -277,10 +277,7 @@ ErrHandler:  'Procedure Specific
         MotionLogDataView(-999, Radius, False)
 
         If bIsSigma7 Then
-            Dim Result As Boolean
-            Dim ReturnValue As String = ""
-            Result = YasControlSigma7.xAddPathQueueArcPauseOption(motorset, Radius, StartAngle, TraverseAngle, False)
-            Return Result
+            Return YasControlSigma7.xAddPathQueueArcPauseOption(motorset, Radius, StartAngle, TraverseAngle, False)
         Else
             Return YasControl2.xAddPathQueueArc(motorset, Radius, StartAngle, TraverseAngle)
         End If
@@ -327,7 +324,7 @@ ErrHandler:  'Procedure Specific
 
         Dim TopOilNotTripped As Boolean
         Dim delta As Single
-        Dim WatchCapture As Boolean
+        Dim OiledThisPass As Boolean
         Dim OilingSpindle As Integer
         Dim OilingDrill As Integer
         Dim RoutWatch As New Stopwatch
@@ -433,7 +430,7 @@ RetryCircle:
                     Debugger.Break()
                 End If
 
-                WatchCapture = False
+                OiledThisPass = False
                 If bIsSigma7 Then
                     Wait(0.25!)
                     ' The loop ends when bit &H400 (1024) of the motion status is set; the masked
@@ -445,14 +442,14 @@ RetryCircle:
 
                         ' TopOilNotTripped is used for every head, so the first pass always pulses
                         ' oil at once.
-                        WatchCapture = False
+                        OiledThisPass = False
                         Select Case OilingSpindle
                             Case DRILL_TOP
                                 If TopOilNotTripped = True OrElse RoutWatch.ElapsedMilliseconds >= TopOilInterval * 1000.0! Then
                                     TopOilNotTripped = False
                                     PulseTopOil()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                             Case DRILL_BTM
@@ -460,7 +457,7 @@ RetryCircle:
                                     TopOilNotTripped = False
                                     PulseBottomOIl()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                             Case DRILL_FNT
@@ -468,7 +465,7 @@ RetryCircle:
                                     TopOilNotTripped = False
                                     PulseFrontOil()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                             Case DRILL_BACK
@@ -476,12 +473,12 @@ RetryCircle:
                                     TopOilNotTripped = False
                                     PulseBackOil()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                         End Select
                         ' A pass that just pulsed oil skips the 0.07 s poll delay.
-                        If WatchCapture = False Then
+                        If OiledThisPass = False Then
                             Wait(0.07!)
                         End If
                         If CircleWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then
@@ -505,14 +502,14 @@ RetryCircle:
                         If Demo Or SystemHalt Then Exit Do
                         If Stop_Button(0) = True Then Exit Do
 
-                        WatchCapture = False
+                        OiledThisPass = False
                         Select Case OilingSpindle
                             Case DRILL_TOP
                                 If TopOilNotTripped = True OrElse RoutWatch.ElapsedMilliseconds >= TopOilInterval * 1000.0! Then
                                     TopOilNotTripped = False
                                     PulseTopOil()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                             Case DRILL_BTM
@@ -520,7 +517,7 @@ RetryCircle:
                                     TopOilNotTripped = False
                                     PulseBottomOIl()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                             Case DRILL_FNT
@@ -528,7 +525,7 @@ RetryCircle:
                                     TopOilNotTripped = False
                                     PulseFrontOil()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                             Case DRILL_BACK
@@ -536,11 +533,11 @@ RetryCircle:
                                     TopOilNotTripped = False
                                     PulseBackOil()
                                     RoutWatch.Restart()
-                                    WatchCapture = True
+                                    OiledThisPass = True
                                 End If
 
                         End Select
-                        If WatchCapture = False Then
+                        If OiledThisPass = False Then
                             Wait(0.07!)
                         End If
                         If CircleWatch.Elapsed.TotalSeconds > ((delta / FeedRate) + 2) Then

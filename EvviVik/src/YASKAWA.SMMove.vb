@@ -118,7 +118,7 @@ L0:
         Dim Velocity_Obstruction_Threshold As Single
         Dim per_vel As Single
 
-        Dim overshot As Boolean
+        Dim FirstAttempt As Boolean
 
         Dim Craning As Boolean
         Dim Craning2 As Boolean
@@ -229,7 +229,7 @@ L0:
             completed = YasSetAccelerationStop(Motor, 205)
         End If
 
-        overshot = True
+        FirstAttempt = True
 
         ' A status of 0 or a drive error makes the servo cycle off and on, with 125 ms pauses,
         ' before the move is commanded.
@@ -371,8 +371,8 @@ TRY_AGAIN:
 
                 ' The first miss retries automatically after 0.5 s, and a status of 2 halts the
                 ' motor first. Later misses go to the operator prompt.
-                If overshot Then
-                    overshot = Not overshot
+                If FirstAttempt Then
+                    FirstAttempt = Not FirstAttempt
                     k = YasReadStatus(Motor)
 
                     If (k = 2) Then
@@ -394,11 +394,11 @@ TRY_AGAIN:
                         GoTo TRY_AGAIN
 
                     Else
-                        ' Retry sets overshot again, which gives another automatic retry. It also
+                        ' Retry sets FirstAttempt again, which gives another automatic retry. It also
                         ' clears Stop_Button so the stop checks after TRY_AGAIN do not abort at
                         ' once.
                         If MsgBox(AXIS_NAME(Motor) & " DRIVE MOTOR STOPPED - CHECK RAIL - TARGET POSITION: " & Position & " ACTUAL POSITION: " & SMPosition(Motor), MsgBoxStyle.RetryCancel, "ERROR - NOT AT POSITION") = MsgBoxResult.Retry Then
-                            overshot = True
+                            FirstAttempt = True
                             Stop_Button(0) = False
 
                             If YasReadStatus(Motor) = 0 Then
@@ -504,17 +504,17 @@ L0:
     Public Sub EmergencyShutDown()
         On Error GoTo L0
 
-        Dim ControlBoxJobNum As Integer
+        Dim FabThreadsRunning As Integer
         If (CurctlFab6FabJob Is Nothing) Then
-            ControlBoxJobNum = 0
+            FabThreadsRunning = 0
         ElseIf (CurctlFab6FabJob.FabThreads.Count > 0) Then
-            ControlBoxJobNum = 1
+            FabThreadsRunning = 1
         Else
-            ControlBoxJobNum = 0
+            FabThreadsRunning = 0
         End If
         ' Job threads are aborted only when a job exists and has threads. Stop_Button is set first
         ' so loops that check it can exit.
-        If (ControlBoxJobNum) Then
+        If (FabThreadsRunning) Then
             Dim FabItemCounter As Integer
 
             Dim ThreadCounter As Integer

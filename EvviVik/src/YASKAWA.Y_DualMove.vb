@@ -23,13 +23,13 @@ Partial Module YASKAWA
     Dim PositionAOld As Single
     Dim PositionBOld As Single
 
-    Dim NextMotor As Integer
+    Dim QueueMotorA As Integer
 
     Dim MovedWrong As Boolean
     Dim ResetServos As Boolean
     Dim MessageA As String
 
-    Dim RotGuideB As Integer
+    Dim QueueMotorB As Integer
 
     If Demo Then Exit Sub
     If Stop_Button(0) Then Exit Sub
@@ -246,38 +246,38 @@ Partial Module YASKAWA
           ' unknown axis maps to -1, which skips the queue restart.
           Select Case motorA
             Case mTX, mTY, mTZ
-              NextMotor = mTX
+              QueueMotorA = mTX
             Case mFX, mFY, mFZ
-              NextMotor = mFZ
+              QueueMotorA = mFZ
             Case mBX, mBY, mBZ
-              NextMotor = mBX
+              QueueMotorA = mBX
             Case mBackX, mBackY, mBackZ
-              NextMotor = mBackZ
+              QueueMotorA = mBackZ
             Case Else
-              NextMotor = -1
+              QueueMotorA = -1
           End Select
 
           Select Case motorB
             Case mTX, mTY, mTZ
-              RotGuideB = mTX
+              QueueMotorB = mTX
             Case mFX, mFY, mFZ
-              RotGuideB = mFZ
+              QueueMotorB = mFZ
             Case mBX, mBY, mBZ
-              RotGuideB = mBX
+              QueueMotorB = mBX
             Case mBackX, mBackY, mBackZ
-              RotGuideB = mBackZ
+              QueueMotorB = mBackZ
             Case Else
-              RotGuideB = -1
+              QueueMotorB = -1
           End Select
 
-          If NextMotor <> -1 Then
-            YasClearPathQueue(NextMotor)
-            YasRunPathQueue(NextMotor, False)
+          If QueueMotorA <> -1 Then
+            YasClearPathQueue(QueueMotorA)
+            YasRunPathQueue(QueueMotorA, False)
           End If
 
-          If RotGuideB <> -1 Then
-            YasClearPathQueue(RotGuideB)
-            YasRunPathQueue(RotGuideB, False)
+          If QueueMotorB <> -1 Then
+            YasClearPathQueue(QueueMotorB)
+            YasRunPathQueue(QueueMotorB, False)
           End If
 
         Else   'give option to move again

@@ -25,7 +25,7 @@ Partial Module YASKAWA
         Dim pusher_pos As Single
         Dim start_clock As Single
         Dim Motor_Standing As Integer
-        Dim Min, Max As Single
+        Dim HighLimit, LowLimit As Single
         Dim Offset As Single
 
         On Error GoTo Error_Handler
@@ -58,17 +58,16 @@ Partial Module YASKAWA
         ' subtract it. For example, a Position of 10 gives 0.0082*10 - 0.002 = 0.080.
         Offset = 0.0082 * Position - 0.002
         If Motor = mMiter Then
-            ' After this swap Max holds the smaller limit and Min the larger, so only targets
-            ' between them pass.
+            ' Only targets between the smaller and the larger limit pass.
             If MinDim(Motor) > MaxDim(Motor) Then
-                Max = MaxDim(Motor)
-                Min = MinDim(Motor)
+                LowLimit = MaxDim(Motor)
+                HighLimit = MinDim(Motor)
             Else
-                Max = MinDim(Motor)
-                Min = MaxDim(Motor)
+                LowLimit = MinDim(Motor)
+                HighLimit = MaxDim(Motor)
             End If
-            If Position < Max Then Call OPTMSG(GetMotorName(AXIS_NAME(Motor)) & " Position is too Small! --- " & Format(Position, UoMformat) & "Must be greater than " & Max, True) : Exit Sub
-            If Position > Min Then Call OPTMSG(GetMotorName(AXIS_NAME(Motor)) & " Position is too Large! --- " & Format(Position, UoMformat) & "Must be less than " & Min, True) : Exit Sub
+            If Position < LowLimit Then Call OPTMSG(GetMotorName(AXIS_NAME(Motor)) & " Position is too Small! --- " & Format(Position, UoMformat) & "Must be greater than " & LowLimit, True) : Exit Sub
+            If Position > HighLimit Then Call OPTMSG(GetMotorName(AXIS_NAME(Motor)) & " Position is too Large! --- " & Format(Position, UoMformat) & "Must be less than " & HighLimit, True) : Exit Sub
         End If
 
         ' The tolerance check uses the unadjusted target, so a target already within Tol is
