@@ -276,11 +276,8 @@ SafeExit:
     End Sub
 
     Function ASC_REPEAT(ByVal INSTRING As String, ByVal MARKER As String) As Integer
-        Dim RET As Integer
-        RET = 0
         ' Asc uses only the first character of MARKER, and an empty MARKER raises an error.
-        RET = COUNT_(INSTRING, Asc(MARKER))
-        Return RET
+        Return COUNT_(INSTRING, Asc(MARKER))
     End Function
 
 End Class

@@ -9,7 +9,7 @@ Partial Public Class ctlFab1JobSelect
     Private Function DefaultMerge()
         On Error GoTo ErrorHandler
 
-        Dim MaterialLength As Single, PartDepth As Single, PartHeight As Single, TraxHeight As Single, TraxDepth As Single
+        Dim MaterialLength As Single, PartDepth As Single, PartHeight As Single, ExtDepth As Single, ExtHeight As Single
         Dim DR As DataRow
         Dim DRV As DataRowView, FabDRV As DataRowView
         Dim Row2 As Integer
@@ -38,7 +38,7 @@ Partial Public Class ctlFab1JobSelect
             ' Chr(255) separators below match the bytes in the file.
             Data = My.Computer.FileSystem.ReadAllText(ofd.FileName, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
 
-            Dim tempString As String = ofd.FileName.ToString
+            Dim tempString As String = ofd.FileName
             Dim TempGuid As Guid
             Dim Machine As Integer
             Dim bc As SqlBulkCopy, bc2 As SqlBulkCopy
@@ -281,14 +281,13 @@ Partial Public Class ctlFab1JobSelect
 
                 Row2 = dvSB.Find(PartName)
                 If Row2 = -1 Then
-                    TraxHeight = 0
-                    TraxDepth = 0
+                    ExtDepth = 0
+                    ExtHeight = 0
                 Else
-                    ' The names are crossed: TraxHeight holds the Depth column and TraxDepth holds
-                    ' the Height column. As a result PartHeight pairs with HEIGHT and PartDepth
-                    ' with DEPTH, both when filling and when writing back.
-                    TraxHeight = NullCheckSingle(dvSB(Row2)("Depth"))
-                    TraxDepth = NullCheckSingle(dvSB(Row2)("Height"))
+                    ' PartHeight pairs with HEIGHT and PartDepth with DEPTH, both when filling and when
+                    ' writing back.
+                    ExtDepth = NullCheckSingle(dvSB(Row2)("Depth"))
+                    ExtHeight = NullCheckSingle(dvSB(Row2)("Height"))
                 End If
                 PartHeight = Val(StickFields(7))
                 PartDepth = Val(StickFields(14))
@@ -300,21 +299,21 @@ Partial Public Class ctlFab1JobSelect
                 ' the order, and none of the deletes below remove it. If the part has no EXTRUSION
                 ' row, the UPDATE changes nothing.
                 If PartHeight = 0 Then
-                    If Not TraxDepth = 0 Then
-                        PartHeight = TraxDepth
+                    If Not ExtHeight = 0 Then
+                        PartHeight = ExtHeight
                     End If
                 Else
-                    If TraxDepth = 0 Then
+                    If ExtHeight = 0 Then
                         Sql = "UPDATE EXTRUSION SET HEIGHT = " & PartHeight & " WHERE PART_NAME = '" & PartName.Replace("'", "''") & "'"
                         ExecuteSQL(Sql, DataDB)
                     End If
                 End If
                 If PartDepth = 0 Then
-                    If Not TraxHeight = 0 Then
-                        PartDepth = TraxHeight
+                    If Not ExtDepth = 0 Then
+                        PartDepth = ExtDepth
                     End If
                 Else
-                    If TraxHeight = 0 Then
+                    If ExtDepth = 0 Then
                         Sql = "UPDATE EXTRUSION SET DEPTH = " & PartDepth & " WHERE PART_NAME = '" & PartName.Replace("'", "''") & "'"
                         ExecuteSQL(Sql, DataDB)
                     End If
@@ -452,7 +451,7 @@ Partial Public Class ctlFab1JobSelect
                             ' with a 0.5 tool passes, while 0.49 aborts the whole import. Only the
                             ' ORDERS row has been saved at this point; cut and fab rows are still
                             ' in memory and are dropped.
-                            If RecData(12) = "CL" And Val(Record_Data(4)) - Val(NullCheckNum(RecData(5), 0)) < -0.005 Then
+                            If RecData(12) = "CL" And Val(Record_Data(4)) - NullCheckNum(RecData(5), 0) < -0.005 Then
                                 msg = "ERROR: CIRCLE DIAMETER IS SMALLER THAN TOOL DIAMETER ON PART " & DRV("NAME") & " AND STICK ID " & DRV("STICKID")
                                 OPTMSG(msg, True)
                                 If DC IsNot Nothing Then
@@ -524,7 +523,7 @@ Partial Public Class ctlFab1JobSelect
                             FabDRV("CenterY") = Record_Data(1)
                             FabDRV("Width") = NullCheckNum(Record_Data(2), 4)
                             FabDRV("Height") = NullCheckNum(Record_Data(3), 4)
-                            If RecData(12) = "CL" And Val(Record_Data(4)) - Val(NullCheckNum(RecData(5), 0)) < -0.005 Then
+                            If RecData(12) = "CL" And Val(Record_Data(4)) - NullCheckNum(RecData(5), 0) < -0.005 Then
                                 msg = "ERROR: CIRCLE DIAMETER IS SMALLER THAN TOOL DIAMETER ON PART " & DRV("NAME") & " AND STICK ID " & DRV("STICKID")
                                 OPTMSG(msg, True)
                                 If DC IsNot Nothing Then

@@ -87,7 +87,7 @@ err_Renamed:
         Dim iStickCounter As Integer = 0
         Dim iProgressStep As Integer
 
-        Dim iOrderName_Evletia As Integer = 0
+        Dim iPartName_Evletia As Integer = 0
         Dim iFinish_Evletia As Integer = 1
         Dim iWindowLength_Evletia As Integer = 2
         Dim iQuantity_Evletia As Integer = 3
@@ -126,8 +126,8 @@ err_Renamed:
                 My.Application.DoEvents()
                 LegacyImportText = My.Computer.FileSystem.ReadAllText(dlgLoadOrder.FileName, System.Text.Encoding.Default)
                 Dim fileExtn As String = dlgLoadOrder.FileName.Substring(dlgLoadOrder.FileName.Length - 4, 4)
-                sFilePath = dlgLoadOrder.FileName.ToString
-                asFile = dlgLoadOrder.FileName.ToString.Split("\"c)
+                sFilePath = dlgLoadOrder.FileName
+                asFile = dlgLoadOrder.FileName.Split("\"c)
                 sShortFileName = asFile(asFile.Count - 1)
                 ' Drops the last four characters as the extension, e.g. "JOB42.csv" becomes the
                 ' order name "JOB42".
@@ -211,8 +211,7 @@ err_Renamed:
                 Dim oView = GetDataView("SELECT * FROM Orders WHERE NAME = '" & sOrderName.Replace("'", "''") & "'", DataDB, "", True)
                 If oView.Count > 0 Then
                     Dim Message As String = "AN ORDER BY THIS NAME ALREADY EXISTS, WOULD YOU LIKE TO CHANGE THE ORDER NAME?"
-                    Dim Response As Boolean = OptYesNo(Message, False)
-                    If Response = True Then
+                    If OptYesNo(Message, False) Then
                         sOrderName = InputBox("NEW ORDER NAME", "CHANGE ORDER NAME", sOrderName)
                     End If
                 End If
@@ -231,7 +230,7 @@ err_Renamed:
             CutDR("OrderID") = ord
 
             'Get part name from LegacyImportText
-            sPartName = aImportLine(iOrderName_Evletia)
+            sPartName = aImportLine(iPartName_Evletia)
 
             ' A name longer than 50 characters keeps its first 49, then trailing spaces are
             ' trimmed.
@@ -336,8 +335,8 @@ err_Renamed:
             CutDR("TrailAngle") = 90
 
             'cut length
-            aImportLength = CSng(nCutLength)
-            aImportLength = CSng(Math.Round(CDbl(aImportLength), 4))
+            aImportLength = nCutLength
+            aImportLength = CSng(Math.Round(aImportLength, 4))
             CutDR("CutLength") = aImportLength
 
             'Stick IDs

@@ -60,17 +60,17 @@ PROC_ERR:
             Dim Bin As String
             Dim OrderName As String
             Dim i As Integer
-            Dim ExtR As Single
+            Dim ExtDepth As Single
             Dim i2 As Integer
-            Dim TOut As Single
-            Dim aryCollen2() As String
-            Dim HIPlane1 As Single
-            Dim HIPlane2 As Single
+            Dim ExtHeight As Single
+            Dim aryFabRecords() As String
+            Dim PartDepth As Single
+            Dim PartHeight As Single
             Dim LeadAngle As Single
             Dim TrailAngle As Single
             Dim aryData() As String
-            Dim PathLength As Long
-            Dim CutVY As Single
+            Dim CutListID As Long
+            Dim CutLength As Single
             Dim VCarve As Single
             Dim CutListRow As DataRow
             Dim FabDataRow As DataRow
@@ -131,7 +131,7 @@ PROC_ERR:
             ' Only new rows are added, and the PKey = -1 filter keeps existing orders out of this
             ' table.
             OrderTable = New DataCls("SELECT * FROM ORDERS WHERE PKey = -1", DataDB, True, True, False)
-            ' ID and PathLength are read from the row's PKey right after UpdateTable. This handler
+            ' ID and CutListID are read from the row's PKey right after UpdateTable. This handler
             ' must be attached before any row is added.
             AddHandler OrderTable.DA.RowUpdated, AddressOf OnRowUpdated_PKey
             OrderTable.DT.DefaultView.Sort = "NAME"
@@ -329,9 +329,9 @@ PROC_ERR:
                             CutListRow("PartHeight") = 1
                             CutListRow("LeadAngle") = 90
                             CutListRow("TrailAngle") = 90
-                            CutVY = Length
-                            CutVY = Math.Round(CutVY, 4)
-                            CutListRow("CutLength") = CutVY
+                            CutLength = Length
+                            CutLength = Math.Round(CutLength, 4)
+                            CutListRow("CutLength") = CutLength
 
                             ' Without a stick column, stick IDs are numbered 0, 1, 2 and so on in
                             ' file order.
@@ -343,7 +343,7 @@ PROC_ERR:
                             End If
                             CutListTable.DT.Rows.Add(CutListRow)
                             CutListTable.UpdateTable()
-                            PathLength = NullCheckLong(CutListRow.Item("PKey"))
+                            CutListID = NullCheckLong(CutListRow.Item("PKey"))
                         Else
                             If aryTemp1.Count < 5 Then
                                 Bin = aryTemp1(6)
@@ -406,54 +406,54 @@ PROC_ERR:
                                     ' It uses the name after truncation and dot removal.
                                     i1 = dvExt.Find(Name)
                                     If i1 = -1 Then
-                                        ExtR = 0
-                                        TOut = 0
+                                        ExtDepth = 0
+                                        ExtHeight = 0
                                     Else
-                                        ExtR = NullCheckSingle(dvExt(i1).Item("Depth"))
-                                        TOut = NullCheckSingle(dvExt(i1).Item("Height"))
+                                        ExtDepth = NullCheckSingle(dvExt(i1).Item("Depth"))
+                                        ExtHeight = NullCheckSingle(dvExt(i1).Item("Height"))
                                     End If
 
-                                    HIPlane2 = Val(aryTemp1(7))
-                                    HIPlane1 = Val(aryTemp1(14))
+                                    PartHeight = Val(aryTemp1(7))
+                                    PartDepth = Val(aryTemp1(14))
                                     ' Sizes outside 0 to 11 are treated as missing (0). Field 7 is
                                     ' the height and field 14 is the depth.
-                                    If HIPlane2 < 0.0 Or HIPlane2 > 11.0 Then
-                                        HIPlane2 = 0.0
+                                    If PartHeight < 0.0 Or PartHeight > 11.0 Then
+                                        PartHeight = 0.0
                                     End If
-                                    If HIPlane1 < 0.0 Or HIPlane1 > 11.0 Then
-                                        HIPlane1 = 0.0
+                                    If PartDepth < 0.0 Or PartDepth > 11.0 Then
+                                        PartDepth = 0.0
                                     End If
 
                                     ' A missing height in the file is taken from EXTRUSION. A
                                     ' height in the file is written back to EXTRUSION only when
                                     ' the stored height is 0 or the part name was not found there.
-                                    If HIPlane2 = 0.0 Then
-                                        If Not TOut = 0.0 Then
-                                            HIPlane2 = TOut
+                                    If PartHeight = 0.0 Then
+                                        If Not ExtHeight = 0.0 Then
+                                            PartHeight = ExtHeight
                                         End If
                                     Else
-                                        If TOut = 0.0 Then
+                                        If ExtHeight = 0.0 Then
 
-                                            SQLstr = "UPDATE EXTRUSION SET HEIGHT = " & HIPlane2 & " WHERE PART_NAME = '" & Name.Replace("'", "''") & "'"
+                                            SQLstr = "UPDATE EXTRUSION SET HEIGHT = " & PartHeight & " WHERE PART_NAME = '" & Name.Replace("'", "''") & "'"
 
                                             ExecuteSQL(SQLstr, DataDB)
                                         End If
                                     End If
 
-                                    If HIPlane1 = 0.0 Then
-                                        If Not ExtR = 0.0 Then
-                                            HIPlane1 = ExtR
+                                    If PartDepth = 0.0 Then
+                                        If Not ExtDepth = 0.0 Then
+                                            PartDepth = ExtDepth
                                         End If
                                     Else
-                                        If ExtR = 0.0 Then
+                                        If ExtDepth = 0.0 Then
 
-                                            SQLstr = "UPDATE EXTRUSION SET DEPTH = " & HIPlane1 & " WHERE PART_NAME = '" & Name.Replace("'", "''") & "'"
+                                            SQLstr = "UPDATE EXTRUSION SET DEPTH = " & PartDepth & " WHERE PART_NAME = '" & Name.Replace("'", "''") & "'"
                                             ExecuteSQL(SQLstr, DataDB)
                                         End If
                                     End If
 
-                                    CutListRow("PartDepth") = HIPlane1
-                                    CutListRow("PartHeight") = HIPlane2
+                                    CutListRow("PartDepth") = PartDepth
+                                    CutListRow("PartHeight") = PartHeight
 
                                     LeadAngle = Val(aryTemp1(11))
 
@@ -492,33 +492,33 @@ PROC_ERR:
                                         VCarve = 1.0
                                     End If
 
-                                    CutVY = Length
+                                    CutLength = Length
 
                                     ' VCarve is taken off once for each end that is not square.
                                     ' For example, length 100 with VCarve 0.5, lead 45 and trail
                                     ' 90 gives a cut length of 99.5, and with both ends angled it
                                     ' gives 99.
                                     If Not LeadAngle = 90 Then
-                                        CutVY = CutVY - VCarve
+                                        CutLength = CutLength - VCarve
                                     End If
                                     If Not TrailAngle = 90 Then
-                                        CutVY = CutVY - VCarve
+                                        CutLength = CutLength - VCarve
                                     End If
 
-                                    CutVY = Math.Round(CutVY, 4)
-                                    CutListRow("CutLength") = CutVY
+                                    CutLength = Math.Round(CutLength, 4)
+                                    CutListRow("CutLength") = CutLength
                                     CutListTable.DT.Rows.Add(CutListRow)
                                     CutListTable.UpdateTable()
-                                    PathLength = NullCheckLong(CutListRow.Item("PKey"))
+                                    CutListID = NullCheckLong(CutListRow.Item("PKey"))
 
                                     ' Field 8 holds the operations, separated by Chr(255). Each
                                     ' operation's fields are separated by Chr(250). The file is
                                     ' read with Encoding.Default, so these characters come from
                                     ' the system ANSI code page, the same one Chr uses.
-                                    aryCollen2 = Split(aryTemp1(8), Chr(255)) 'FAB data records starts
-                                    For i = 0 To aryCollen2.Count - 1
-                                        If Not aryCollen2(i).Trim = "" Then
-                                            aryData = Split(aryCollen2(i), Chr(250))
+                                    aryFabRecords = Split(aryTemp1(8), Chr(255)) 'FAB data records starts
+                                    For i = 0 To aryFabRecords.Count - 1
+                                        If Not aryFabRecords(i).Trim = "" Then
+                                            aryData = Split(aryFabRecords(i), Chr(250))
                                             ' Operations with fewer than 15 fields are skipped
                                             ' without any message.
                                             If aryData.Count < 15 Then
@@ -528,7 +528,7 @@ PROC_ERR:
                                                 ' CutListID needs the PKey of the cut row, so the
                                                 ' cut row must be saved before its operations are
                                                 ' added.
-                                                FabDataRow("CutListID") = PathLength
+                                                FabDataRow("CutListID") = CutListID
                                                 FabDataRow("XLocation") = aryData(0)
                                                 FabDataRow("YLocation") = aryData(1)
                                                 FabDataRow("ZLocation") = aryData(2)
@@ -556,7 +556,7 @@ PROC_ERR:
                                                     ' whole import. Every cut and order row saved so far
                                                     ' is deleted by ID, and the function returns True
                                                     ' before VERIFY_CUTLIST_DATA runs.
-                                                    If aryData(12) = "CL" And Val(aryActionData(4)) - Val(NullCheckNum(aryData(5), 0)) < -0.005 Then
+                                                    If aryData(12) = "CL" And Val(aryActionData(4)) - NullCheckNum(aryData(5), 0) < -0.005 Then
                                                         Dim msg As String = "ERROR: CIRCLE DIAMETER IS SMALLER THAN TOOL DIAMETER ON PART " & CutListRow("NAME") & " AND STICK ID " & CutListRow("STICKID")
                                                         OPTMSG(msg, False)
                                                         If OrderTable IsNot Nothing Then

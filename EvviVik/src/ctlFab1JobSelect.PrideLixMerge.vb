@@ -44,11 +44,11 @@ Partial Public Class ctlFab1JobSelect
         Dim bKeyWay As Boolean
         Dim drc As Integer
         Dim sPartDimStr As String
-        Dim binString As String = ""
+        Dim sOrderName As String = ""
         Dim sHoleFilter As String = ""
         Dim sBinInfo As String = ""
         Dim sCircleEdit As String = ""
-        Dim sCutCode As String = ""
+        Dim sSQL As String = ""
         Dim iStickID As Integer = 0
         Dim ExtrusionCode As Integer = 0
         ' Zero-based field positions in each comma-split line. Barcode and OrderLine both read
@@ -125,13 +125,13 @@ Partial Public Class ctlFab1JobSelect
                 sFileText = My.Computer.FileSystem.ReadAllText(dw.FileName, System.Text.Encoding.Default)
 
                 uc = dw.FileName.Substring(dw.FileName.Length - 4, 4)
-                sFilePath = dw.FileName.ToString
-                pathName = dw.FileName.ToString.Split("\")
+                sFilePath = dw.FileName
+                pathName = dw.FileName.Split("\")
                 sPartNo = pathName(pathName.Count - 1)
                 ' Drops the last 4 characters as the extension, for example "JOB123.csv" becomes
                 ' "JOB123". A name with a shorter extension loses part of its stem.
                 sPartNo = sPartNo.Substring(0, sPartNo.Length - 4)
-                binString = sPartNo
+                sOrderName = sPartNo
 
             Else
                 Exit Function
@@ -142,7 +142,7 @@ Partial Public Class ctlFab1JobSelect
             sPartNo = pathName(pathName.Count - 1)
             sPartNo = sPartNo.Substring(0, sPartNo.Length - 4)
 
-            binString = sPartNo
+            sOrderName = sPartNo
         End If
 
         ' The file is moved into MergeBak before parsing, and its text is already in memory. If
@@ -181,7 +181,7 @@ Partial Public Class ctlFab1JobSelect
         ' The maximum is Count - 1 so that it matches the loop index i, which is what Value is set
         ' to.
         frmProgress1.ProgressBar1.Maximum = sStickLine.Count - 1
-        frmProgress1.lblMessageLabel.Text = "MERGING " & binString & "..."
+        frmProgress1.lblMessageLabel.Text = "MERGING " & sOrderName & "..."
         frmProgress1.StartPosition = FormStartPosition.CenterScreen
         frmProgress1.ShowInTaskbar = False
         frmProgress1.Show(frmMain)
@@ -208,15 +208,15 @@ Partial Public Class ctlFab1JobSelect
                 Dim ds As DataView
                 ' Quotes are doubled for the SQL literal. A name entered in the InputBox is not
                 ' checked again, and Cancel returns an empty name.
-                ds = GetDataView("SELECT * FROM Orders WHERE NAME = '" & binString.Replace("'", "''") & "'", DataDB, "", True)
+                ds = GetDataView("SELECT * FROM Orders WHERE NAME = '" & sOrderName.Replace("'", "''") & "'", DataDB, "", True)
                 If ds.Count > 0 Then
                     If OptYesNo("AN ORDER BY THIS NAME ALREADY EXISTS, WOULD YOU LIKE TO CHANGE THE ORDER NAME?", False) Then
-                        binString = InputBox("NEW ORDER NAME", "CHANGE ORDER NAME", binString)
+                        sOrderName = InputBox("NEW ORDER NAME", "CHANGE ORDER NAME", sOrderName)
                     End If
                 End If
                 ds.Dispose()
                 ds = Nothing
-                fRow("NAME") = binString
+                fRow("NAME") = sOrderName
                 ' Stored as a string in the current culture's date format.
                 fRow("LoadDate") = Now.ToString
                 MachineNo = Val(tString(MachineCode))
@@ -319,8 +319,8 @@ Partial Public Class ctlFab1JobSelect
                 If Not tPartHeight = 0 Then hLength = tPartHeight
             Else
                 If tPartHeight = 0 Then
-                    sCutCode = "UPDATE EXTRUSION SET HEIGHT = " & hLength & " WHERE PART_NAME = '" & sPartNo.Replace("'", "''") & "'"
-                    ExecuteSQL(sCutCode, DataDB)
+                    sSQL = "UPDATE EXTRUSION SET HEIGHT = " & hLength & " WHERE PART_NAME = '" & sPartNo.Replace("'", "''") & "'"
+                    ExecuteSQL(sSQL, DataDB)
                 End If
             End If
 
@@ -329,8 +329,8 @@ Partial Public Class ctlFab1JobSelect
                 If Not tPartDepth = 0 Then dLength = tPartDepth
             Else
                 If tPartDepth = 0 Then
-                    sCutCode = "UPDATE EXTRUSION SET DEPTH = " & dLength & " WHERE PART_NAME = '" & sPartNo.Replace("'", "''") & "'"
-                    ExecuteSQL(sCutCode, DataDB)
+                    sSQL = "UPDATE EXTRUSION SET DEPTH = " & dLength & " WHERE PART_NAME = '" & sPartNo.Replace("'", "''") & "'"
+                    ExecuteSQL(sSQL, DataDB)
                 End If
             End If
 

@@ -270,14 +270,14 @@ Public Class ctlFab2Cutlist
             'WE SEARCH FOR WHATEVER USER INPUTED IN MANY COLUMNS WITH A OR CONDITION
             If IsNumeric(FilterString) Then
                 sCompare = FilterString.Replace(",", "")
-                dcCutlist.DT.DefaultView.RowFilter = "NAME LIKE '%" & sCompare.ToString & "%' OR FINISH LIKE '%" & sCompare.ToString & "%' OR BIN_INFO LIKE '%" & sCompare.ToString & _
-                                                       "%' OR BATCH LIKE '%" & sCompare.ToString & "%' OR OrderName LIKE '%" & sCompare.ToString & "%' OR REMARKS LIKE '%" & sCompare.ToString & _
-                                                       "%' OR OrderLineWindow LIKE '%" & sCompare.ToString & "%' OR PROJECTNAME LIKE '%" & sCompare.ToString & "%' OR STICKID LIKE '%" & sCompare.ToString & "%' OR convert(LENGTH, 'System.String') LIKE '%" & FilterString.ToString & "%'"
+                dcCutlist.DT.DefaultView.RowFilter = "NAME LIKE '%" & sCompare & "%' OR FINISH LIKE '%" & sCompare & "%' OR BIN_INFO LIKE '%" & sCompare & _
+                                                       "%' OR BATCH LIKE '%" & sCompare & "%' OR OrderName LIKE '%" & sCompare & "%' OR REMARKS LIKE '%" & sCompare & _
+                                                       "%' OR OrderLineWindow LIKE '%" & sCompare & "%' OR PROJECTNAME LIKE '%" & sCompare & "%' OR STICKID LIKE '%" & sCompare & "%' OR convert(LENGTH, 'System.String') LIKE '%" & FilterString & "%'"
             Else
                 sCompare = sCompare.Replace("'", "''")
-                dcCutlist.DT.DefaultView.RowFilter = "NAME LIKE '%" & sCompare.ToString & "%' OR FINISH LIKE '%" & sCompare.ToString & "%' OR BIN_INFO LIKE '%" & sCompare.ToString & _
-                                                       "%' OR BATCH LIKE '%" & sCompare.ToString & "%' OR ORDERname LIKE '%" & sCompare.ToString & "%' OR REMARKS LIKE '%" & sCompare.ToString & _
-                                                       "%' OR OrderLineWindow LIKE '%" & sCompare.ToString & "%' OR PROJECTNAME LIKE '%" & sCompare.ToString & "%' OR STICKID LIKE '%" & sCompare.ToString & "%' OR convert(LENGTH, 'System.String') LIKE '%" & FilterString.Replace("'", "''") & "%'"
+                dcCutlist.DT.DefaultView.RowFilter = "NAME LIKE '%" & sCompare & "%' OR FINISH LIKE '%" & sCompare & "%' OR BIN_INFO LIKE '%" & sCompare & _
+                                                       "%' OR BATCH LIKE '%" & sCompare & "%' OR ORDERname LIKE '%" & sCompare & "%' OR REMARKS LIKE '%" & sCompare & _
+                                                       "%' OR OrderLineWindow LIKE '%" & sCompare & "%' OR PROJECTNAME LIKE '%" & sCompare & "%' OR STICKID LIKE '%" & sCompare & "%' OR convert(LENGTH, 'System.String') LIKE '%" & FilterString.Replace("'", "''") & "%'"
             End If
 
             fgCutList.Refresh()
@@ -462,7 +462,7 @@ Public Class ctlFab2Cutlist
     ''' Yes saves the same way as btnFabList. Cancel sets CancelMouseClick so the back navigation
     ''' stops. No throws away unsaved edits by dropping dcCutlist.
     ''' </summary>
-    Private Sub ctlBackButton2_MouseClickCustom(sender As Object, e As EventArgs) Handles ctlBackButton1.MouseClickCustom
+    Private Sub ctlBackButton1_MouseClickCustom(sender As Object, e As EventArgs) Handles ctlBackButton1.MouseClickCustom
         Try
             fgCutList.FinishEditing()
 
@@ -550,7 +550,7 @@ Public Class ctlFab2Cutlist
     ''' Same prompt as the back button. This path checks dcCutlist for Nothing before saving or
     ''' discarding.
     ''' </summary>
-    Private Sub ctlMainMenuButton2_MouseClickCustom(sender As Object, e As EventArgs) Handles ctlMainMenuButton1.MouseClickCustom
+    Private Sub ctlMainMenuButton1_MouseClickCustom(sender As Object, e As EventArgs) Handles ctlMainMenuButton1.MouseClickCustom
         Try
             fgCutList.FinishEditing()
 

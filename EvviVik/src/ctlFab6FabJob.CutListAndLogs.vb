@@ -477,7 +477,7 @@ L0:
             drv("EndTime") = EndTime.ToString("MM/dd/yyyy HH:mm")
             drv("SecondsTaken") = NullCheckNum(drv("SecondsTaken"), 0) + SecondsTaken
             drv("TimeTaken") = SecondsToString(drv("SecondsTaken"))
-            drv("Quantity") = Val(NullCheckNum(drv("Quantity"), 0)) + Quantity
+            drv("Quantity") = NullCheckNum(drv("Quantity"), 0) + Quantity
             drv.EndEdit()
         Else
             'Create New Record

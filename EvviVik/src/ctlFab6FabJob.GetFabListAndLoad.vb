@@ -254,7 +254,7 @@ RetryLoad:
             FabID += 1
             mR("Pusher Position") = Math.Round(Val(dvFabSeq.Item(FabIDX)("LENGTH")), 3)
             If dvFabSeq.Item(FabIDX)("FAB").ToString.StartsWith("FAB") Then
-                Yshift = Val(NullCheckNum(dvFabSeq.Item(FabIDX)("YShift"), 0))
+                Yshift = NullCheckNum(dvFabSeq.Item(FabIDX)("YShift"), 0)
                 'FAB,4,TRAIL,LOC,LENGTH,FABCODE,DESCRIPTOR,DETAILTYPE,STEPS,TSKNAME,TABLETOP,FACEPLATES,HEIGHT,WIDTH,DEPTH,CutlistID
                 Idx2 = dv.Find(dvFabSeq.Item(FabIDX)("FabDataID"))
                 If Idx2 = -1 Then

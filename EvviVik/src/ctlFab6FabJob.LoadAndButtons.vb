@@ -132,7 +132,7 @@ LoadFabrications2_Error:
 
     End Sub
 
-    Private Sub ctlFab5FabJob_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ctlFab6FabJob_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CurctlFab6FabJob = Me
         'in progress. BottomMenu should be used in back for main menu button
         BottomMenu = tlpBottomMenu

@@ -129,10 +129,10 @@ PROC_ERR:
             Next
         End With
 
-        Dim cutLengths As String()
+        Dim matchMultipliers As String()
         Dim totLength As Single
         Dim totCutLen As Single
-        Dim TotalStockLength As Integer
+        Dim TotalStickCount As Integer
 
 
         Dim index As Integer
@@ -145,23 +145,23 @@ PROC_ERR:
         ' Stick count is Multiplier plus each "|"-separated match entry, with a zero entry counted
         ' as 1. For Multiplier 1 and "0|2" the count is 1 + 1 + 2 = 4.
         If NullCheckStr(FabRun.MatchMultiplier) <> "" Then
-            cutLengths = FabRun.MatchMultiplier.Split("|"c)
-            TotalStockLength = FabRun.Multiplier
+            matchMultipliers = FabRun.MatchMultiplier.Split("|"c)
+            TotalStickCount = FabRun.Multiplier
 
-            For index = 0 To cutLengths.Count - 1
-                If CDbl(cutLengths(index)) = 0 Then
-                    cutLengths(index) = 1
+            For index = 0 To matchMultipliers.Count - 1
+                If CDbl(matchMultipliers(index)) = 0 Then
+                    matchMultipliers(index) = 1
                 End If
-                TotalStockLength = TotalStockLength + CDbl(cutLengths(index))
+                TotalStickCount = TotalStickCount + CDbl(matchMultipliers(index))
             Next
         Else
-            TotalStockLength = FabRun.Multiplier
+            TotalStickCount = FabRun.Multiplier
         End If
 
         ' A single multiplier with several multiples adds QTY - 1 of the first piece. For QTY 3
         ' that adds 2. With no detail rows this throws and the handler below takes over.
         If FabRun.Multiplier = 1 And FabRun.Multiples > 1 Then
-            TotalStockLength = TotalStockLength + (dvPatternDetails.Item(0).Item("QTY") - 1)
+            TotalStickCount = TotalStickCount + (dvPatternDetails.Item(0).Item("QTY") - 1)
         End If
 
         CurMultiples = 1
@@ -171,7 +171,7 @@ PROC_ERR:
             fgFabList.Visible = False
             ' Only counts 1 to 4 change the panel layout. Any other count leaves the panels as the
             ' last call set them.
-            If TotalStockLength = 1 Then
+            If TotalStickCount = 1 Then
                 tlpExtrusion1.Visible = True
                 tlpExtrusion2.Visible = False
                 tlpExtrusion3.Visible = False
@@ -180,7 +180,7 @@ PROC_ERR:
                 TableLayoutPanel3.Dock = DockStyle.None
             End If
 
-            If TotalStockLength = 2 Then
+            If TotalStickCount = 2 Then
                 tlpExtrusion1.Visible = False
                 tlpExtrusion2.Visible = True
                 ' Each BringToFront puts that panel on top, so the order of these calls sets the
@@ -197,7 +197,7 @@ PROC_ERR:
                 TableLayoutPanel1.RowStyles(4).Height = 43
             End If
 
-            If TotalStockLength = 3 Then
+            If TotalStickCount = 3 Then
                 tlpExtrusion1.Visible = False
                 tlpExtrusion2.Visible = True
                 tlpExtrusion2.BringToFront()
@@ -213,7 +213,7 @@ PROC_ERR:
                 TableLayoutPanel1.RowStyles(4).Height = 43
             End If
 
-            If TotalStockLength = 4 Then
+            If TotalStickCount = 4 Then
                 tlpExtrusion1.Visible = False
                 tlpExtrusion2.Visible = True
                 tlpExtrusion2.BringToFront()

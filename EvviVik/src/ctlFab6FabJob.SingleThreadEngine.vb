@@ -17,7 +17,7 @@ Partial Public Class ctlFab6FabJob
         Dim InnerForLoop As Integer, OuterForLoop As Integer, pPercent As Integer
         Dim CurrentFeedPos As Single
         Dim Feed As Boolean, Retract As Boolean
-        Dim IsDone As Boolean     'preset make stick is complete
+        Dim bLeaveLoaderOn As Boolean
         Dim ManageDropComplete As Boolean
         Dim sCutShape As String
         Dim dvProfileCuts, dvTopDrills, dvFrontDrills, dvBottomDrills, dvBackDrills As DataView   'create dataview required for cutting profile
@@ -51,11 +51,11 @@ FilterAndCheckForDrills:
         End If    'check to see if drills need to be parked
 
         heightColIndex = 0
-        Dim dNewHeight As Single
-        dNewHeight = PID_TPS.GetPartDepth(FabRun.PartName)
+        Dim dPartDepth As Single
+        dPartDepth = PID_TPS.GetPartDepth(FabRun.PartName)
 
         ' -1 means no part depth was found, so the job stops before any motion.
-        If dNewHeight = -1 Then
+        If dPartDepth = -1 Then
             GoToEstop()
             Exit Sub
         End If
@@ -77,10 +77,10 @@ FilterAndCheckForDrills:
         For OuterForLoop = 1 To iTestRunQty
             ' Patterns are counted from the current pattern number, so a resumed job starts where
             ' it stopped.
-            For II As Integer = Val(txtCurrentPattern.Text) To txtTotalPatterns.Text
+            For iPattern As Integer = Val(txtCurrentPattern.Text) To txtTotalPatterns.Text
                 'inner loop: repeats through each branch in pattern starting at active row # in fgPatternDetails grid
                 'all data has been selected & sorted ready to be used.
-                If Not GetFabListAndLoad(IsDone) Then
+                If Not GetFabListAndLoad(bLeaveLoaderOn) Then
                     GoToEstop()
                     Exit Sub
                 End If
@@ -432,7 +432,7 @@ CheckPendingCut:
                     SaveMotionLog()
                 End If
                 ' The next pattern is loaded only while more patterns remain.
-                If II < Val(txtTotalPatterns.Text) Then btnNextPattern_Click("RUNNING", Nothing)
+                If iPattern < Val(txtTotalPatterns.Text) Then btnNextPattern_Click("RUNNING", Nothing)
 
             Next
         Next 'runqty loop
@@ -441,8 +441,8 @@ CheckPendingCut:
         '
         'kill all MDR threads that are running
         '
-        For QQ As Integer = 0 To FabThreads.Count - 1
-            FabThreads.Item(QQ).Abort()
+        For iThread As Integer = 0 To FabThreads.Count - 1
+            FabThreads.Item(iThread).Abort()
         Next
         FabThreads.Clear()
 
@@ -512,8 +512,8 @@ ToMainMenu:
         '====================================================
         MDR(0) = False
         bFabRunning = False
-        For QQ As Integer = 0 To FabThreads.Count - 1
-            FabThreads.Item(QQ).Abort()
+        For iThread As Integer = 0 To FabThreads.Count - 1
+            FabThreads.Item(iThread).Abort()
         Next
         FabThreads.Clear()
         '   LOG FAB DATA
@@ -554,7 +554,7 @@ ErrHandler:
         Dim iRow As Integer
         Dim arListOfRows As New ArrayList
         Dim drv As DataRowView
-        Dim QQ As Integer
+        Dim i As Integer
         ' The saw and bevel drive stop jogging first, before any logging or resume work.
         YasTriggerJog(SAW_MOTOR, False)
         YasTriggerJog(mBevelDrive, False)
@@ -564,8 +564,8 @@ ErrHandler:
         TurnOffOutput(YELLOW_LIGHT)           'Light
 
         bFabRunning = False
-        For QQ = 0 To FabThreads.Count - 1
-            FabThreads.Item(QQ).Abort()
+        For i = 0 To FabThreads.Count - 1
+            FabThreads.Item(i).Abort()
         Next
         FabThreads.Clear()
         '   LOG FAB DATA
@@ -603,8 +603,8 @@ ErrHandler:
                 ' Rows are deleted from the highest index down so that each deletion does not
                 ' shift the rows still waiting to be deleted.
                 arListOfRows.Reverse()      'needs to be done in reverse order as when each record is removed then the remaining records shift up one.
-                For QQ = 0 To arListOfRows.Count - 1
-                    dvFabList.Delete(arListOfRows.Item(QQ))
+                For i = 0 To arListOfRows.Count - 1
+                    dvFabList.Delete(arListOfRows.Item(i))
                 Next
                 EStopResume.dvFabList = New DataView(dvFabList.Table, "", "[Pusher Position] DESC", DataViewRowState.CurrentRows)
                 drv = EStopResume.dvFabList.AddNew
@@ -647,27 +647,27 @@ ErrHandler:
                 ' e.g. with 6 controls and Row 2, 1 is silver, 2 is blue, and 3 and 4 are green.
                 tlpExtrusion.Controls.Item(fgPatternDetails.Row).BackColor = Color.Blue
                 ' The first and last controls are never recolored.
-                For QQ As Integer = 1 To tlpExtrusion.Controls.Count - 2
-                    If QQ < fgPatternDetails.Row Then
-                        tlpExtrusion.Controls.Item(QQ).BackColor = Color.Silver
-                    ElseIf QQ = fgPatternDetails.Row Then
+                For iCtl As Integer = 1 To tlpExtrusion.Controls.Count - 2
+                    If iCtl < fgPatternDetails.Row Then
+                        tlpExtrusion.Controls.Item(iCtl).BackColor = Color.Silver
+                    ElseIf iCtl = fgPatternDetails.Row Then
                     Else
-                        tlpExtrusion.Controls.Item(QQ).BackColor = Color.Green
+                        tlpExtrusion.Controls.Item(iCtl).BackColor = Color.Green
                     End If
                 Next
             End If
         Else
             If tlpExtrusion.Controls.Count > 0 Then
-                For QQ As Integer = 1 To tlpExtrusion.Controls.Count - 2
-                    ' Left to right the order is mirrored: the control with QQ + Row = Count - 1
+                For iCtl As Integer = 1 To tlpExtrusion.Controls.Count - 2
+                    ' Left to right the order is mirrored: the control with iCtl + Row = Count - 1
                     ' is blue; e.g. with 6 controls and Row 2, 3 is blue, 1 and 2 are green, and 4
                     ' is silver.
-                    If (QQ + fgPatternDetails.Row) = tlpExtrusion.Controls.Count - 1 Then
-                        tlpExtrusion.Controls.Item(QQ).BackColor = Color.Blue
-                    ElseIf (QQ + fgPatternDetails.Row) < tlpExtrusion.Controls.Count - 1 Then
-                        tlpExtrusion.Controls.Item(QQ).BackColor = Color.Green
-                    ElseIf (QQ + fgPatternDetails.Row) > tlpExtrusion.Controls.Count - 1 Then
-                        tlpExtrusion.Controls.Item(QQ).BackColor = Color.Silver
+                    If (iCtl + fgPatternDetails.Row) = tlpExtrusion.Controls.Count - 1 Then
+                        tlpExtrusion.Controls.Item(iCtl).BackColor = Color.Blue
+                    ElseIf (iCtl + fgPatternDetails.Row) < tlpExtrusion.Controls.Count - 1 Then
+                        tlpExtrusion.Controls.Item(iCtl).BackColor = Color.Green
+                    ElseIf (iCtl + fgPatternDetails.Row) > tlpExtrusion.Controls.Count - 1 Then
+                        tlpExtrusion.Controls.Item(iCtl).BackColor = Color.Silver
                     End If
                 Next
             End If

@@ -15,10 +15,10 @@ Partial Public Class ctlFab6FabJob
     Sub SmarterFab_Engine2()
         On Error GoTo ERR_RTN
 
-        Dim bFabLoaded As Boolean
+        Dim bLeaveLoaderOn As Boolean
         ' Declared at method level, so a stored lead bevel angle carries across groups and
         ' patterns.
-        Dim dDrillSize As Double
+        Dim dLeadBevelAngle As Double
         Dim bHasUndone As Boolean
 
         Dim sw As New Stopwatch
@@ -89,7 +89,7 @@ Partial Public Class ctlFab6FabJob
 
                     ' If loading fails, the stop button ends in E-stop and a halt restarts the
                     ' pass. Otherwise the method returns without the end-of-run steps.
-                    If GetFabListAndLoad(bFabLoaded) = False Then
+                    If GetFabListAndLoad(bLeaveLoaderOn) = False Then
                         If Stop_Button(0) Then
                             GoToEstop()
                             Exit Sub
@@ -107,7 +107,7 @@ Partial Public Class ctlFab6FabJob
                     ' Read once per pattern and passed unchanged to every cut and trim in it.
                     Dim lastCutPosition As Single = SMPosition(mMiter, False)
 
-                    Dim TrimMove As CellRange
+                    Dim selRange As CellRange
 
                     dvFabList.Sort = "Type"
 
@@ -119,7 +119,7 @@ Partial Public Class ctlFab6FabJob
                     ' only when each target lies below the current pusher position.
                     dvFabList.Sort = "[Pusher Position] DESC"
 
-                    Dim dvX, dv1, dvY, dvZ As DataView
+                    Dim dvTopDrills, dvFrontDrills, dvBottomDrills, dvBackDrills As DataView
                     Dim dvLog As DataView
                     Dim frmCol As FormCollection
                     Dim tpos, iFabRow As Integer
@@ -216,15 +216,15 @@ ExceptionRetryNew:
                         ' are handled: cuts by YShift descending, then XPosition. Each face uses
                         ' its own axis order.
                         Dim dvLastCuts As New DataView(dvFabList.Table, "([Pusher Position] = " & dvFabList(i)("Pusher Position") & ") AND (TYPE = 'CUT' OR TYPE = 'TRIM')", "YShift DESC, XPosition", DataViewRowState.CurrentRows)
-                        dvX = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP'", "ZPosition DESC, DrillDepth, YShift DESC, XPosition", DataViewRowState.CurrentRows)
-                        dv1 = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT'", " XPosition DESC, DrillDepth, YShift DESC, ZPosition", DataViewRowState.CurrentRows)
-                        dvY = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM'", "ZPosition, DrillDepth, YShift DESC, XPosition", DataViewRowState.CurrentRows)
-                        dvZ = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK'", "XPosition, DrillDepth, YShift DESC, ZPosition", DataViewRowState.CurrentRows)
+                        dvTopDrills = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP'", "ZPosition DESC, DrillDepth, YShift DESC, XPosition", DataViewRowState.CurrentRows)
+                        dvFrontDrills = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT'", " XPosition DESC, DrillDepth, YShift DESC, ZPosition", DataViewRowState.CurrentRows)
+                        dvBottomDrills = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM'", "ZPosition, DrillDepth, YShift DESC, XPosition", DataViewRowState.CurrentRows)
+                        dvBackDrills = New DataView(dvFabList.Table, "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK'", "XPosition, DrillDepth, YShift DESC, ZPosition", DataViewRowState.CurrentRows)
 
                         If dvLastCuts.Count > 0 Then
                             If Not bHasMiter Then AllDrillsOff()
                         Else
-                            CheckForCollisionsIntermediate(dvX, dv1, dvY, dvZ, False)
+                            CheckForCollisionsIntermediate(dvTopDrills, dvFrontDrills, dvBottomDrills, dvBackDrills, False)
                         End If
 
                         ' Finds the first row past this group, or Count at the end of the list.
@@ -239,10 +239,10 @@ ExceptionRetryNew:
 
                         ' Grid rows sit one below the view index, so view rows 1 to 3 select grid
                         ' rows 2 to 4.
-                        TrimMove.r1 = i + 1
-                        TrimMove.r2 = tpos
+                        selRange.r1 = i + 1
+                        selRange.r2 = tpos
 
-                        fgFabList.Select(TrimMove)
+                        fgFabList.Select(selRange)
 
                         My.Application.DoEvents()
 
@@ -424,8 +424,8 @@ ExceptionRetryNew:
 
                                     dvFabList(iFabRow)("StartTime") = Now.ToString("MM/dd/yyyy HH:mm:ss")
 
-                                    ' dDrillSize holds an angle here and lives for the whole
-                                    ' method. A LEAD BEVEL cut that is not 90 stores its angle.
+                                    ' dLeadBevelAngle lives for the whole method. A LEAD BEVEL cut that is not 90
+                                    ' stores its angle.
                                     ' The next cut gets dKerf = AngleCutAdd(stored angle,
                                     ' PartHeight, True), and the stored value is cleared. Any
                                     ' other cut with nothing stored gets a dKerf of 0.
@@ -433,12 +433,12 @@ ExceptionRetryNew:
                                     If NullCheckStr(dvLastCuts(l)("Location")) = "BEVEL" AndAlso
                                         NullCheckStr(dvLastCuts(l)("StickEnd")) = "LEAD" AndAlso
                                         NullCheckNum(dvLastCuts(l)("Angle"), 0) <> 90 Then
-                                        dDrillSize = NullCheckNum(dvLastCuts(l)("Angle"), 0)
+                                        dLeadBevelAngle = NullCheckNum(dvLastCuts(l)("Angle"), 0)
                                     Else
-                                        If dDrillSize > 0 Then
-                                            dKerf = AngleCutAdd(dDrillSize, FabRun.PartHeight, True)
+                                        If dLeadBevelAngle > 0 Then
+                                            dKerf = AngleCutAdd(dLeadBevelAngle, FabRun.PartHeight, True)
                                         End If
-                                        dDrillSize = 0
+                                        dLeadBevelAngle = 0
                                     End If
                                     ' A trim on a machine without a miter makes the next pusher
                                     ' approach slow. With backcut, the first trim at a position
@@ -785,10 +785,10 @@ ExceptionRetryNew:
                         ' First pass: only rows with HasCollision = 0, spread over the four faces
                         ' and run in parallel. Rows with HasCollision = 1 run afterwards on this
                         ' thread, one face at a time.
-                        dvX.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP' AND HasCollision = 0"
-                        dv1.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT' AND HasCollision = 0"
-                        dvY.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM' AND HasCollision = 0"
-                        dvZ.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK' AND HasCollision = 0"
+                        dvTopDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP' AND HasCollision = 0"
+                        dvFrontDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT' AND HasCollision = 0"
+                        dvBottomDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM' AND HasCollision = 0"
+                        dvBackDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK' AND HasCollision = 0"
                         ' These flags are set only for faces whose thread is started, and the
                         ' joins below wait only on those faces.
                         bTopRunning = False
@@ -810,19 +810,19 @@ ExceptionRetryNew:
                         ' face with no rows gets no entry. Test runs do not start the drills.
                         Dim Drills As New Dictionary(Of Integer, Integer)
 
-                        If dvX IsNot Nothing AndAlso dvX.Count > 0 Then
+                        If dvTopDrills IsNot Nothing AndAlso dvTopDrills.Count > 0 Then
                             Drills.Add(DRILL_TOP, tool(1).DrillRPM)
                         End If
 
-                        If dv1 IsNot Nothing AndAlso dv1.Count > 0 Then
+                        If dvFrontDrills IsNot Nothing AndAlso dvFrontDrills.Count > 0 Then
                             Drills.Add(DRILL_FNT, tool(2).DrillRPM)
                         End If
 
-                        If dvY IsNot Nothing AndAlso dvY.Count > 0 Then
+                        If dvBottomDrills IsNot Nothing AndAlso dvBottomDrills.Count > 0 Then
                             Drills.Add(DRILL_BTM, tool(3).DrillRPM)
                         End If
 
-                        If dvZ IsNot Nothing AndAlso dvZ.Count > 0 Then
+                        If dvBackDrills IsNot Nothing AndAlso dvBackDrills.Count > 0 Then
                             Drills.Add(DRILL_BACK, tool(4).DrillRPM)
                         End If
 
@@ -840,28 +840,28 @@ ExceptionRetryNew:
                         ' outrank it while it waits in Join.
                         Thread.CurrentThread.Priority = ThreadPriority.Highest
 
-                        If dvX IsNot Nothing AndAlso dvX.Count > 0 Then
+                        If dvTopDrills IsNot Nothing AndAlso dvTopDrills.Count > 0 Then
                             FabThreads(1).IsBackground = True
                             bTopRunning = True
-                            FabThreads(1).Start(dvX)
+                            FabThreads(1).Start(dvTopDrills)
                         End If
 
-                        If dv1 IsNot Nothing AndAlso dv1.Count > 0 Then
+                        If dvFrontDrills IsNot Nothing AndAlso dvFrontDrills.Count > 0 Then
                             FabThreads(2).IsBackground = True
                             bFrontRunning = True
-                            FabThreads(2).Start(dv1)
+                            FabThreads(2).Start(dvFrontDrills)
                         End If
 
-                        If dvY IsNot Nothing AndAlso dvY.Count > 0 Then
+                        If dvBottomDrills IsNot Nothing AndAlso dvBottomDrills.Count > 0 Then
                             FabThreads(3).IsBackground = True
                             bBottomRunning = True
-                            FabThreads(3).Start(dvY)
+                            FabThreads(3).Start(dvBottomDrills)
                         End If
 
-                        If dvZ IsNot Nothing AndAlso dvZ.Count > 0 Then
+                        If dvBackDrills IsNot Nothing AndAlso dvBackDrills.Count > 0 Then
                             FabThreads(4).IsBackground = True
                             bBackRunning = True
-                            FabThreads(4).Start(dvZ)
+                            FabThreads(4).Start(dvBackDrills)
                         End If
 
                         For iThread As Integer = 0 To FabThreads.Count - 1
@@ -924,32 +924,32 @@ ExceptionRetryNew:
 
                         ' Collision rows run one face at a time, each after turning on only its
                         ' own drill.
-                        dvX.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP' AND HasCollision = 1"
+                        dvTopDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP' AND HasCollision = 1"
 
-                        If dvX.Count > 0 Then
+                        If dvTopDrills.Count > 0 Then
                             Drill_ON(1, tool(1).DrillRPM)
-                            RunTopFabs(dvX)
+                            RunTopFabs(dvTopDrills)
                         End If
 
-                        dv1.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT' AND HasCollision = 1"
+                        dvFrontDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT' AND HasCollision = 1"
 
-                        If dv1.Count > 0 Then
+                        If dvFrontDrills.Count > 0 Then
                             Drill_ON(2, tool(2).DrillRPM)
-                            RunFrontFabs(dv1)
+                            RunFrontFabs(dvFrontDrills)
                         End If
 
-                        dvY.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM' AND HasCollision = 1"
+                        dvBottomDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM' AND HasCollision = 1"
 
-                        If dvY.Count > 0 Then
+                        If dvBottomDrills.Count > 0 Then
                             Drill_ON(3, tool(3).DrillRPM)
-                            RunBottomFabs(dvY)
+                            RunBottomFabs(dvBottomDrills)
                         End If
 
-                        dvZ.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK' AND HasCollision = 1"
+                        dvBackDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK' AND HasCollision = 1"
 
-                        If dvZ.Count > 0 Then
+                        If dvBackDrills.Count > 0 Then
                             Drill_ON(4, tool(4).DrillRPM)
-                            RunBackFabs(dvZ)
+                            RunBackFabs(dvBackDrills)
                         End If
 
                         If Not bTestRun Then DrillsON(Drills)
@@ -1005,37 +1005,37 @@ ExceptionRetryNew:
                         sbPauseLog.Append("Check for incomplete fabs - " & Now.ToString("HH:mm:ss:fff")).AppendLine()
 
                         bHasUndone = False
-                        dvX.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP'"
-                        dv1.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT'"
-                        dvY.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM'"
-                        dvZ.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK'"
+                        dvTopDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'TOP'"
+                        dvFrontDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'FRONT'"
+                        dvBottomDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BOTTOM'"
+                        dvBackDrills.RowFilter = "[Pusher Position] = " & dvFabList(i)("Pusher Position") & " AND Location = 'BACK'"
 
                         ' There is no retry limit. Any face row at this position that is not yet
                         ' IsComplete sends the whole group back to the retry point, and this
                         ' repeats until all rows are done.
-                        For n As Integer = 0 To dvX.Count - 1
-                            If dvX(n)("IsComplete") = False Then
+                        For n As Integer = 0 To dvTopDrills.Count - 1
+                            If dvTopDrills(n)("IsComplete") = False Then
                                 'Stop internal loop and rerun section
                                 GoTo ExceptionRetryNew
                             End If
                         Next
 
-                        For n As Integer = 0 To dv1.Count - 1
-                            If dv1(n)("IsComplete") = False Then
+                        For n As Integer = 0 To dvFrontDrills.Count - 1
+                            If dvFrontDrills(n)("IsComplete") = False Then
                                 'Stop internal loop and rerun section
                                 GoTo ExceptionRetryNew
                             End If
                         Next
 
-                        For n As Integer = 0 To dvY.Count - 1
-                            If dvY(n)("IsComplete") = False Then
+                        For n As Integer = 0 To dvBottomDrills.Count - 1
+                            If dvBottomDrills(n)("IsComplete") = False Then
                                 'Stop internal loop and rerun section
                                 GoTo ExceptionRetryNew
                             End If
                         Next
 
-                        For n As Integer = 0 To dvZ.Count - 1
-                            If dvZ(n)("IsComplete") = False Then
+                        For n As Integer = 0 To dvBackDrills.Count - 1
+                            If dvBackDrills(n)("IsComplete") = False Then
                                 'Stop internal loop and rerun section
                                 GoTo ExceptionRetryNew
                             End If

@@ -259,7 +259,7 @@ Repeat:         c = c + 1
             ' this pattern's yield times the patterns it added above (the multiplier plus each match
             ' multiplier, 0 counting as 1). The last character of txtYield is dropped first. For
             ' example, with a multiplier of 1, 80 over 4 patterns plus 90 gives (320 + 90) / 5 = 82.
-            TotalYield = NullCheckNum(CutLog.DT.Rows(0)("TotalYield"), 0) * PatternsBefore + (Val(txtYield.Text.ToString.Substring(0, txtYield.Text.Length - 1)) * (NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) - PatternsBefore))
+            TotalYield = NullCheckNum(CutLog.DT.Rows(0)("TotalYield"), 0) * PatternsBefore + (Val(txtYield.Text.Substring(0, txtYield.Text.Length - 1)) * (NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0) - PatternsBefore))
             CutLog.DT.Rows(0)("TotalYield") = TotalYield / NullCheckNum(CutLog.DT.Rows(0)("PatternsCompleted"), 0)
 
             ' Only advances the grid when more patterns remain. The last pattern leaves the grid
@@ -314,10 +314,10 @@ EH:
     End Function
     Private Sub InitializeFabThreads()
         ' Threads are only created here. Starting them is left to the caller.
-        t1 = New Threading.Thread(AddressOf RunAdvancePatterns)
-        t2 = New Threading.Thread(AddressOf Run_PATTERN_DETAIL_DATA_VALIDATION)
-        t3 = New Threading.Thread(AddressOf STOP_QC_CHECK)
-        t4 = New Threading.Thread(AddressOf Start_stop_material_flow_sensor)
+        t1 = New Threading.Thread(AddressOf RunTopFabsThread)
+        t2 = New Threading.Thread(AddressOf RunFrontFabsThread)
+        t3 = New Threading.Thread(AddressOf RunBottomFabsThread)
+        t4 = New Threading.Thread(AddressOf RunBackFabsThread)
     End Sub
 
 

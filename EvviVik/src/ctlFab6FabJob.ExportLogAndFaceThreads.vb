@@ -59,19 +59,19 @@ L0:
     ''' Top, Front, Bottom and Back and starts each with the view of its face's fab rows, which the
     ''' face's fab routine then runs.
     ''' </summary>
-    Private Sub RunAdvancePatterns(ByVal dvFabs As Object)
+    Private Sub RunTopFabsThread(ByVal dvFabs As Object)
         RunTopFabs(dvFabs)
     End Sub
 
-    Private Sub Run_PATTERN_DETAIL_DATA_VALIDATION(ByVal dvFabs As Object)
+    Private Sub RunFrontFabsThread(ByVal dvFabs As Object)
         RunFrontFabs(dvFabs)
     End Sub
 
-    Private Sub STOP_QC_CHECK(ByVal dvFabs As Object)
+    Private Sub RunBottomFabsThread(ByVal dvFabs As Object)
         RunBottomFabs(dvFabs)
     End Sub
 
-    Private Sub Start_stop_material_flow_sensor(ByVal dvFabs As Object)
+    Private Sub RunBackFabsThread(ByVal dvFabs As Object)
         RunBackFabs(dvFabs)
     End Sub
 
