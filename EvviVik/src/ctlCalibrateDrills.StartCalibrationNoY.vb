@@ -226,14 +226,14 @@ RELOAD:
         drRow("Location") = "TRIM"
         drRow("Y") = ActualLength - Val(txtTrim.Text)
         drRow.EndEdit()
-        Dim ManualNibble As Single
+        Dim CutOffYPosition As Single
         If Val(txtCutLength.Text) > 0 Then
             drRow = DSDrills.AddNew()
             drRow("Location") = "CUT"
             ' First cut position. Example: measured 240.5, trim 0.5, cut 60, kerf 0.125 gives
             ' 179.875.
-            ManualNibble = ActualLength - Val(txtTrim.Text) - Val(txtCutLength.Text) - Saw_Kerf
-            drRow("Y") = ManualNibble
+            CutOffYPosition = ActualLength - Val(txtTrim.Text) - Val(txtCutLength.Text) - Saw_Kerf
+            drRow("Y") = CutOffYPosition
             drRow.EndEdit()
         End If
         Dim AccumOffset As Single
@@ -282,8 +282,8 @@ RELOAD:
                 If Val(txtCutLength.Text) > 0 Then
                     drRow = DSDrills.AddNew()
                     drRow("Location") = "CUT"
-                    drRow("Y") = ManualNibble - Val(txtCutLength.Text) - Saw_Kerf
-                    ManualNibble = ManualNibble - Val(txtCutLength.Text) - Saw_Kerf
+                    drRow("Y") = CutOffYPosition - Val(txtCutLength.Text) - Saw_Kerf
+                    CutOffYPosition = CutOffYPosition - Val(txtCutLength.Text) - Saw_Kerf
                 End If
                 drRow.EndEdit()
             Next

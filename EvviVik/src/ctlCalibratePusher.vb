@@ -44,24 +44,24 @@ Public Class ctlCalibratePusher
         'ASK USER IF MEASUREMENT IS CORRECT
         Dim Msg As String
 
-        Dim YasPusherExtrudePosition As Single
+        Dim SuggestedNotchStart As Single
 
         ' Inverse of the calculation below, as 0.316 is half the .632 default width. With
         ' NotchOffset at 2.375 and Eye_to_SawOUT at 10, the suggested start is 7.309, which stores
         ' 10 again.
-        YasPusherExtrudePosition = Val(Format(Eye_to_SawOUT - NotchOffset - 0.316, UoMformat))
+        SuggestedNotchStart = Val(Format(Eye_to_SawOUT - NotchOffset - 0.316, UoMformat))
 
         Msg = "PLEASE INPUT THE DISTANCE FROM THE LEADING EDGE TO THE START OF THE NOTCH."
         Dim Notch_StartBlade1 As Single
-        Notch_StartBlade1 = Val(InputBox(Msg, "NOTCH DISTANCE", YasPusherExtrudePosition))
+        Notch_StartBlade1 = Val(InputBox(Msg, "NOTCH DISTANCE", SuggestedNotchStart))
 
-        Dim YasPusherExtrudeWidth As Single
+        Dim EnteredNotchWidth As Single
         ' Val gives 0 for a blank or cancelled box, so the notch centre then equals the entered
         ' start.
-        YasPusherExtrudeWidth = Val(InputBox("PLEASE ENTER THE NOTCH WIDTH.", "NOTCH WIDTH", ".632"))
+        EnteredNotchWidth = Val(InputBox("PLEASE ENTER THE NOTCH WIDTH.", "NOTCH WIDTH", ".632"))
 
         'CALCULATE NOTCH OFFSET BASED ON USER INPUT
-        Notch_StartBlade1 = Notch_StartBlade1 + 0.5 * YasPusherExtrudeWidth
+        Notch_StartBlade1 = Notch_StartBlade1 + 0.5 * EnteredNotchWidth
 
         'GET THE PIECE LENGTH FROM USER
         Dim PieceLength As Single
@@ -190,7 +190,7 @@ ErrorMessage:
 
     End Sub
 
-    Private Sub ctlCalibrateMeasuring_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ctlCalibratePusher_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CurctlCalibratePusher = Me
         Call LoadScreen()
     End Sub
@@ -397,7 +397,6 @@ ErrorMessage:
             Exit Sub
         End If
 
-        Dim PHOTO_EYE_to_SAW_Temp As Single
         Dim PHOTO_EYE_to_SAW_Sum As Single
         ' Stock measuring runs only when bMeasureStock is set and the machine is not one of the
         ' pusher or stop variants.
@@ -411,10 +410,9 @@ ErrorMessage:
                 Exit Sub
             End If
 
-            PHOTO_EYE_to_SAW_Temp = PHOTO_EYE_to_SAW_Sum - 0
             ' Adds to the stored value rather than replacing it, so the MeasureStock result is
             ' taken as a correction.
-            PhotoEYE_to_SAW += PHOTO_EYE_to_SAW_Temp
+            PhotoEYE_to_SAW += PHOTO_EYE_to_SAW_Sum
             OPTMSG("NEW SAW TO EYE IN VALUE: " & PhotoEYE_to_SAW.ToString, False)
 
             SMMove(Backup, mPusher, False, False, 0, False)

@@ -159,8 +159,8 @@ Partial Public Class ctlManualCutting
         PictureBox1.Image.RotateFlip(RotateFlipType.RotateNoneFlipX)
         PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
 
-        dPrevStockLen = CDbl(Val(txtStkLen.Text))
-        dPrevCutLen = CDbl(Val(txtCutLength.Text))
+        dPrevStockLen = Val(txtStkLen.Text)
+        dPrevCutLen = Val(txtCutLength.Text)
         dPrevDepth = Val(txtDepth.Text)
         dPrevHeight = Val(txtHeight.Text)
         dPrevLAngle = Val(txtLAngle.Text)

@@ -488,16 +488,16 @@ Partial Public Class ctlManualCutting
     Private Sub ManualStop()
         On Error GoTo err_1
 
-        Dim cExcel As New DataCls("SELECT * FROM TotalsLog", DataDB, True, True, True)
-        AddHandler cExcel.DA.RowUpdated, New SqlRowUpdatedEventHandler(AddressOf OnRowUpdated_ID)
-        If cExcel.DT.Rows.Count < 1 Then
-            Dim row As DataRow = cExcel.DT.NewRow
+        Dim dcTotalsLog As New DataCls("SELECT * FROM TotalsLog", DataDB, True, True, True)
+        AddHandler dcTotalsLog.DA.RowUpdated, New SqlRowUpdatedEventHandler(AddressOf OnRowUpdated_ID)
+        If dcTotalsLog.DT.Rows.Count < 1 Then
+            Dim row As DataRow = dcTotalsLog.DT.NewRow
             row("PatternsCompleted") = 0
             row("TotalYield") = 0
             row("CutsCompleted") = 0
             row("PartsCreated") = 0
             row("ManualCuts") = 0
-            cExcel.AddRow(row)
+            dcTotalsLog.AddRow(row)
         End If
 
         For i As Integer = 1 To Val(txtRepeat.Text)
@@ -517,7 +517,7 @@ NextRepeatManual:
             End If
 
             'Mark total manual cuts
-            cExcel.DT.Rows(0)("ManualCuts") = NullCheckNum(cExcel.DT.Rows(0)("ManualCuts"), 0) + 1
+            dcTotalsLog.DT.Rows(0)("ManualCuts") = NullCheckNum(dcTotalsLog.DT.Rows(0)("ManualCuts"), 0) + 1
 
             If Stop_Button(0) = True OrElse FabCancel = True Then GoTo err_
             ' SystemHalt jumps back to the label, which repeats the current piece without
@@ -546,26 +546,26 @@ removepart:
 
         ' Counts are written to the database once, at the end or at a stop. Errors that go to
         ' err_1 dispose the table without saving.
-        cExcel.UpdateTable()
-        cExcel.Dispose()
-        cExcel = Nothing
+        dcTotalsLog.UpdateTable()
+        dcTotalsLog.Dispose()
+        dcTotalsLog = Nothing
 
         Me.Enabled = True 'enable controls back
         frmMain.Cursor = Cursors.Default
         Exit Sub
 
         err_:
-        cExcel.UpdateTable()
-        cExcel.Dispose()
-        cExcel = Nothing
+        dcTotalsLog.UpdateTable()
+        dcTotalsLog.Dispose()
+        dcTotalsLog = Nothing
         SMHalt(mPusher, False) 'halt pusher on screen activity, in case stop button was pressed down
         Me.Enabled = True 'enable controls back
         frmMain.Cursor = Cursors.Default
         Exit Sub
 
         err_1:
-        If Not cExcel Is Nothing Then cExcel.Dispose()
-        cExcel = Nothing
+        If Not dcTotalsLog Is Nothing Then dcTotalsLog.Dispose()
+        dcTotalsLog = Nothing
         SafelyDisplayError(Err.Description, "")
     End Sub
 End Class

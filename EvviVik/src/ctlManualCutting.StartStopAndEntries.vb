@@ -228,7 +228,6 @@ errorhandler:
     Public Sub Return_to_main_Click()
 
         On Error GoTo errorhandler
-        Dim PageNum As Integer
 
         ' Pending UI events are processed before and after outputs are switched off, so the screen
         ' stays responsive.
@@ -254,8 +253,7 @@ errorhandler:
         LOADER_TURNED_ON = False
         AUTO_LOADER_LOADED = False
         Wait(0.1)
-        PageNum = 1
-        ShowScreen(PageNum, True, True, True)
+        ShowScreen(ShowScreenTypes.MainMenu, True, True, True)
 
         Exit Sub
 errorhandler:
@@ -610,6 +608,6 @@ errorhandler:
 
     Private Sub btnSelect_Click(sender As Object, e As EventArgs) Handles btnSelect.Click
         SelectPartBool = True
-        ShowScreen(17, True, False, True)
+        ShowScreen(ShowScreenTypes.PartsLibrary, True, False, True)
     End Sub
 End Class

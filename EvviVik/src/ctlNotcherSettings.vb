@@ -305,10 +305,7 @@ CatchError:
 
     End Sub
 
-    ''' <summary>
-    ''' Handles wires this to BtnZone2Adjust despite its name.
-    ''' </summary>
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnZone2Adjust.Click
+    Private Sub BtnZone2Adjust_Click(sender As Object, e As EventArgs) Handles BtnZone2Adjust.Click
 
         On Error GoTo CatchError
         frmKeypad.sValue = TxtZone2Adjust.Text

@@ -239,10 +239,9 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' Edits txtDefaultStockLength. The Handles clause, not the method name, ties this to its
-    ''' button.
+    ''' Edits txtDefaultStockLength.
     ''' </summary>
-    Private Sub btnDrillSafeZone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultStockLength.Click
+    Private Sub btnDefaultStockLength_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultStockLength.Click
         On Error GoTo ErrHandler
         ' The shared keypad is seeded with the current text. Whatever sValue holds when the dialog
         ' closes is written back without validation, and only the Update handler checks the saw
@@ -331,10 +330,9 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' Edits txtBevelZOffset through the keypad. The Handles clause, not the method name, ties this
-    ''' to its button.
+    ''' Edits txtBevelZOffset through the keypad.
     ''' </summary>
-    Private Sub btnSawSafeZone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBevelZOffset.Click
+    Private Sub btnBevelZOffset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBevelZOffset.Click
         On Error GoTo ErrHandler
         frmKeypad.sValue = txtBevelZOffset.Text
         frmKeypad.bPassCode = False
@@ -383,10 +381,9 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' Edits txtBevelKerf through the keypad. The Handles clause, not the method name, ties this to
-    ''' its button.
+    ''' Edits txtBevelKerf through the keypad.
     ''' </summary>
-    Private Sub btnSawToEyeOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBevelKerf.Click
+    Private Sub btnBevelKerf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBevelKerf.Click
         On Error GoTo ErrHandler
         frmKeypad.sValue = txtBevelKerf.Text
         frmKeypad.bPassCode = False
@@ -530,10 +527,9 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' Opens the RS login dialog from btnRSSettings. The Handles clause, not the method name, ties
-    ''' this to its button.
+    ''' Opens the RS login dialog from btnRSSettings.
     ''' </summary>
-    Private Sub btnChangeServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRSSettings.Click
+    Private Sub btnRSSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRSSettings.Click
         frmRSLogin.ShowDialog()
     End Sub
 End Class

@@ -6,11 +6,7 @@ Partial Public Class ctlSystemSettings
         ' changing any of them.
         ShowScreen(ShowScreenTypes.MergeFileFormat, True, False, True)
     End Sub
-    ''' <summary>
-    ''' The method name does not match the button; the Handles clause is what wires this to
-    ''' btnUserList, so renaming either side needs the clause updated too.
-    ''' </summary>
-    Private Sub btnSecurity_Click(sender As Object, e As EventArgs) Handles btnUserList.Click
+    Private Sub btnUserList_Click(sender As Object, e As EventArgs) Handles btnUserList.Click
         ' ShowDialog is modal, so this handler does not return until the user list is closed.
         frmUsers.ShowDialog()
     End Sub

@@ -192,7 +192,7 @@ ErrHandler:
 
     End Sub
 
-    Private Sub btnPlungeVel_Click(sender As Object, e As EventArgs) Handles btnXYVel.Click
+    Private Sub btnXYVel_Click(sender As Object, e As EventArgs) Handles btnXYVel.Click
         On Error GoTo ErrHandler
         frmKeypad.sValue = Me.txtXYVel.Text
         frmKeypad.bPassCode = False
@@ -207,7 +207,7 @@ ErrHandler:
 
     End Sub
 
-    Private Sub btnPlungeAcc_Click(sender As Object, e As EventArgs) Handles btnXYAcc.Click
+    Private Sub btnXYAcc_Click(sender As Object, e As EventArgs) Handles btnXYAcc.Click
         On Error GoTo ErrHandler
         frmKeypad.sValue = Me.txtXYAcc.Text
         frmKeypad.bPassCode = False
@@ -222,7 +222,7 @@ ErrHandler:
 
     End Sub
 
-    Private Sub btnIntVel_Click(sender As Object, e As EventArgs) Handles btnZVel.Click
+    Private Sub btnZVel_Click(sender As Object, e As EventArgs) Handles btnZVel.Click
         On Error GoTo ErrHandler
         frmKeypad.sValue = Me.txtZVel.Text
         frmKeypad.bPassCode = False
@@ -237,7 +237,7 @@ ErrHandler:
 
     End Sub
 
-    Private Sub btnIntAcc_Click(sender As Object, e As EventArgs) Handles btnZAcc.Click
+    Private Sub btnZAcc_Click(sender As Object, e As EventArgs) Handles btnZAcc.Click
         On Error GoTo ErrHandler
         frmKeypad.sValue = Me.txtZAcc.Text
         frmKeypad.bPassCode = False
