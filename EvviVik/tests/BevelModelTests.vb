@@ -21,7 +21,7 @@ Public Class BevelModelTests
     <Fact>
     Public Sub Bevel_model_calibrates_its_bevel_and_cuts_bevels()
         Try
-            Machine.RunAsModel(18, GetType(BevelModel18Tests))
+            Machine.RunAsModel(RV.v1350, GetType(BevelModel18Tests))
         Finally
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try

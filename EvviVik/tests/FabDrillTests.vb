@@ -18,7 +18,7 @@ Public Class FabDrillTests
 
     <Fact>
     Public Sub Fab_job_drills_the_holes_on_the_drill_model()
-        Machine.RunAsModel(10, GetType(FabJobDrillTests))
+        Machine.RunAsModel(RV.v1100, GetType(FabJobDrillTests))
     End Sub
 End Class
 

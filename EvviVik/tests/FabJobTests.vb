@@ -79,7 +79,7 @@ Public Class FabJobTests
         Assert.Equal({3}, Rows("SELECT QTY_CUT FROM CUTLIST WHERE OrderName = @p0 AND NAME = 'TEST-200'", "FABRUN").Rows.Cast(Of DataRow).Select(Function(r) CInt(r("QTY_CUT"))))
         Assert.Equal(4, w.SawCuts.Count)
         For i As Integer = 1 To 3
-            Assert.Equal(CSng(60 + Saw_Kerf), w.SawCuts(i - 1) - w.SawCuts(i), 2)
+            Assert.Equal(60 + Saw_Kerf, w.SawCuts(i - 1) - w.SawCuts(i), 2)
         Next
         Dim Tags As String() = IO.Directory.GetFiles(Printer).Where(Function(f) Not Before.Contains(f)).Select(Function(f) IO.File.ReadAllText(f)).ToArray
         Assert.Equal(3, Tags.Length)

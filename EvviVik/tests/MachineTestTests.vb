@@ -61,7 +61,7 @@ Public Class MachineTestTests
             Next
             Assert.Equal(2, Visits)
         Next
-        Assert.Equal(CSng(Backup), YasReadPosition(mPusher), 2)
+        Assert.Equal(Backup, YasReadPosition(mPusher), 2)
     End Sub
 
     ''' <summary>

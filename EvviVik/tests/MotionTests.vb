@@ -127,9 +127,9 @@ Public Class MotionTests
         scr.btnHomeAll.PerformClick()
         w.Finish()
 
-        Assert.Equal(CSng(MinDim(mPusher)), w.Positions.Min(), 2)
+        Assert.Equal(MinDim(mPusher), w.Positions.Min(), 2)
         Assert.True(home_complete(mPusher))
-        Assert.Equal(CSng(Backup), YasReadPosition(mPusher), 2)
+        Assert.Equal(Backup, YasReadPosition(mPusher), 2)
         Assert.Contains("PUSHER - HOMED", scr.lstAxes.Items.Cast(Of String))
         ShowScreen(ShowScreenTypes.MainMenu)
     End Sub

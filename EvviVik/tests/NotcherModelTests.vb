@@ -20,7 +20,7 @@ Public Class NotcherModelTests
     <Fact>
     Public Sub Notcher_model_homes_all_and_opens_and_leaves_manual_cutting()
         Try
-            Machine.RunAsModel(20, GetType(NotcherModel20Tests))
+            Machine.RunAsModel(RV.vNotcher, GetType(NotcherModel20Tests))
         Finally
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try
@@ -29,7 +29,7 @@ Public Class NotcherModelTests
     <Fact>
     Public Sub Moxa_notcher_manual_START_loads_cuts_and_ejects_a_piece()
         Try
-            Machine.RunAsModel(6, GetType(NotcherModel6Tests))
+            Machine.RunAsModel(RV.v900_2_5, GetType(NotcherModel6Tests))
         Finally
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try
@@ -127,7 +127,7 @@ Public Class NotcherModel20Tests
             Assert.Empty(Seen)
             Assert.Equal("CUTS COMPLETE -- EMPTY MACHINE", scr.lblStatusBar.Text)
             Assert.Equal(3, w.SawCuts.Count)
-            Assert.All({w.SawCuts(0) - w.SawCuts(1), w.SawCuts(1) - w.SawCuts(2)}, Sub(d) Assert.Equal(CSng(20 + Saw_Kerf), d, 2))
+            Assert.All({w.SawCuts(0) - w.SawCuts(1), w.SawCuts(1) - w.SawCuts(2)}, Sub(d) Assert.Equal(20 + Saw_Kerf, d, 2))
         Finally
             tmr.Dispose()
         End Try

@@ -178,7 +178,7 @@ Public Class SettingsTests
         PID_TPS.Load_Defaults()
 
         Assert.Equal(72.0F, CSng(SettingsRow()("MinAutoLoad")))
-        Assert.Equal(72.0F, CSng(MinAutoloadLength))
+        Assert.Equal(72.0F, MinAutoloadLength)
     End Sub
 
     ''' <summary>
@@ -209,7 +209,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub Calibrate_drills_saves_the_keyed_values_and_runs_on_them_on_the_drill_model()
         Try
-            Machine.RunAsModel(10, GetType(DrillModelTests))
+            Machine.RunAsModel(RV.v1100, GetType(DrillModelTests))
         Finally
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try

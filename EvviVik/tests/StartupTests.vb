@@ -30,7 +30,7 @@ Public Class StartupTests
             Sub(sQuery)
                 Dim cmd As New SqlClient.SqlCommand(sQuery, EvviVik.modAlnoviaUtils.DataDB)
                 cmd.Parameters.AddWithValue("@p0", 29)
-                cmd.Parameters.AddWithValue("@p1", 4)
+                cmd.Parameters.AddWithValue("@p1", CInt(EvviVik.modTPSGlobals.RhinoVersion))
                 cmd.ExecuteNonQuery()
             End Sub
         Dim Seen As New List(Of String)

@@ -21,7 +21,7 @@ Public Class StopMachineTests
     <Fact>
     Public Sub Stop_machine_runs_its_fab_job_manual_cut_and_measuring_calibration()
         Try
-            Machine.RunAsModel(13, GetType(StopModelTests))
+            Machine.RunAsModel(RV.vRhinoStop_1, GetType(StopModelTests))
         Finally
             ShowScreen(ShowScreenTypes.MainMenu)
         End Try
@@ -245,7 +245,7 @@ Public Class StopModelTests
 
         Try
             Assert.Equal({"OLD CALIBRATION VALUE: " & OldCal & " NEW CALIBRATION VALUE: " & CSng(OldCal * 100.5 / 100)}, Seen)
-            Dim dv As DataView = GetParamDataView("SELECT calibration FROM MotorSettings WHERE MachineNumber = @p0 AND motor_number = @p1", 13, mPusher)
+            Dim dv As DataView = GetParamDataView("SELECT calibration FROM MotorSettings WHERE MachineNumber = @p0 AND motor_number = @p1", CInt(RhinoVersion), mPusher)
             Assert.Equal(CInt(CSng(OldCal * 100.5 / 100)), CInt(dv(0)(0)))
         Finally
             YasCalibration(mPusher) = OldCal

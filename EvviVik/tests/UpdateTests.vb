@@ -66,11 +66,11 @@ Public Class UpdateTests
         Try
             SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x," & Above.ToString & ",9.0.0.0")
             Environment.SetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN", "Recommended update available: Version " & Above.ToString)
-            Machine.RunAsModel(4, GetType(UpdateStartTests))
+            Machine.RunAsModel(RV.v600_2, GetType(UpdateStartTests))
 
             SetRows("Update Info", "1,v1,9.0.0.0,9.0.0.0", Model & ",x," & Running.ToString & "," & Above.ToString)
             Environment.SetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN", "Optional update available: Version " & Above.ToString)
-            Machine.RunAsModel(4, GetType(UpdateStartTests))
+            Machine.RunAsModel(RV.v600_2, GetType(UpdateStartTests))
         Finally
             Environment.SetEnvironmentVariable("EVVIVIK_UPDATE_SHOWN", Nothing)
             SetSetting("CheckForUpdate", False)
@@ -91,7 +91,7 @@ Public Class UpdateTests
         SetSetting("LastVersion", "0.9.0.0")
         SetSetting("CheckForUpdate", True)
         Try
-            Machine.RunAsModel(4, GetType(UpdateStartTests))
+            Machine.RunAsModel(RV.v600_2, GetType(UpdateStartTests))
         Finally
             SetSetting("CheckForUpdate", False)
         End Try

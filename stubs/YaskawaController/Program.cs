@@ -6,7 +6,7 @@
 // Each address given is one Modbus TCP device on port 502 (or --port). Nothing it reports is
 // canned: the status, positions, velocities and inputs all follow from what was written to it.
 //
-// Controller (register map of notes/hardware.md §3, the one YaskawaControlsClass uses):
+// Controller (the register map YaskawaControlsClass uses):
 //  * FC 0x10 writes holding registers, FC 0x04 reads input registers; both tables are 64K words
 //    and separate. Anything else gets exception 01.
 //  * Axis slot s (0..16) has its registers at 0x40 + 0x40·s. Holding +0/+1 is the control word
