@@ -134,9 +134,9 @@ namespace DorreNo
             // Each slot's registers start at 0x40 + slot × 0x40. For example, slot 2 gives 0xC0,
             // and the arc radius goes at 0xC0 + 0x30 = 0xF0. The three path-segment values must be
             // written before the add-arc bit is pulsed.
-            bool flag = this.xModbusSetReal(vif_Radius, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 0x30);
-            bool flag2 = this.xModbusSetReal(vif_StartAngle, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 50);
-            bool flag3 = this.xModbusSetReal(vif_TraverseAngle, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 0x34);
+            bool flag = this.xModbusSetReal(vif_Radius, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PathSegmentVar1);
+            bool flag2 = this.xModbusSetReal(vif_StartAngle, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PathSegmentVar2);
+            bool flag3 = this.xModbusSetReal(vif_TraverseAngle, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PathSegmentVar3);
             string str = "Axis = " + vii_axisSetNumber.ToString() + ", ";
             str = str + "Radius = " + vif_Radius.ToString() + "(" + flag.ToString() + "), ";
             str = str + "StartAngle = " + vif_StartAngle.ToString() + "(" + flag2.ToString() + "), ";
@@ -144,34 +144,34 @@ namespace DorreNo
             this.xBaseRecordMessage(str);
             // Pulses bit 10, waits 40 ms, then writes the bit low twice. Only the trigger writes
             // decide the result; failed parameter writes are only recorded in the message.
-            bool flag4 = this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 10, 2);
+            bool flag4 = this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_AddPathArc, (int) eeTriggerFunctionality.cycle);
             Thread.Sleep(40);
-            return ((flag4 && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 10, 0)) && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 10, 0));
+            return ((flag4 && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_AddPathArc, (int) eeTriggerFunctionality.off)) && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_AddPathArc, (int) eeTriggerFunctionality.off));
         }
 
         public bool xAddPathQueueLine(int vii_axisSetNumber, float vif_xPos, float vif_yPos)
         {
             // A line segment reuses the first two path-segment registers, at +0x30 and +50, for X
             // and Y. The results of these writes are ignored.
-            this.xModbusSetReal(vif_xPos, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 0x30);
-            this.xModbusSetReal(vif_yPos, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 50);
-            bool flag = this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 9, 2);
+            this.xModbusSetReal(vif_xPos, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PathSegmentVar1);
+            this.xModbusSetReal(vif_yPos, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PathSegmentVar2);
+            bool flag = this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_AddPathLine, (int) eeTriggerFunctionality.cycle);
             Thread.Sleep(40);
-            return ((flag && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 9, 0)) && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 9, 0));
+            return ((flag && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_AddPathLine, (int) eeTriggerFunctionality.off)) && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_AddPathLine, (int) eeTriggerFunctionality.off));
         }
 
         public bool xClearPathQueue(int vii_axisSetNumber)
         {
-            bool flag = this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 8, 2);
+            bool flag = this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_ClearPathQueue, (int) eeTriggerFunctionality.cycle);
             Thread.Sleep(40);
             // The trailing && flag repeats the first condition, so the result is true only if all
             // three writes succeeded.
-            return (((flag && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 8, 0)) && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 8, 0)) && flag);
+            return (((flag && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_ClearPathQueue, (int) eeTriggerFunctionality.off)) && this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_ClearPathQueue, (int) eeTriggerFunctionality.off)) && flag);
         }
 
         public bool xWriteMotionTriggerBuildQueue(int vii_AxisSetNumber)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_AxisSetNumber), 13, 2);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_AxisSetNumber), (int) eeWriteBitsOffset.vib_TriggerQueueLoad, (int) eeTriggerFunctionality.cycle);
         }
 
         public void xModbusDisconnect()
@@ -190,7 +190,7 @@ namespace DorreNo
                 this.vguser_Modbus.OnResponseData += new Master.ResponseData(this.vguser_Modbus_OnResponseData);
             }
             this.vgb_FirstConnection = false;
-            return this.vguser_Modbus.connect(this.vgs_IPAddress, (ushort) 0x1f6);
+            return this.vguser_Modbus.connect(this.vgs_IPAddress, 0x1f6);
         }
 
         public void vguser_Modbus_OnResponseData(ushort vii_ID, byte vii_Function, byte[] viaby_Data)
@@ -357,7 +357,7 @@ namespace DorreNo
         /// </summary>
         public bool xModbusSetBool(bool vib_Value, int vii_WhichAxis, int vii_BitOffset)
         {
-            int num = Convert.ToInt32((double) Math.Pow(2.0, (double) vii_BitOffset));
+            int num = Convert.ToInt32(Math.Pow(2.0, vii_BitOffset));
             if (vib_Value)
             {
                 this.vgai_ControlInts[vii_WhichAxis] |= num;
@@ -376,7 +376,7 @@ namespace DorreNo
         /// </summary>
         public bool xModbusSetBoolGET(int vii_WhichAxis, int vii_BitOffset)
         {
-            return ((Convert.ToInt32((double) Math.Pow(2.0, (double) vii_BitOffset)) & this.vgai_ControlInts[vii_WhichAxis]) > 0);
+            return ((Convert.ToInt32(Math.Pow(2.0, vii_BitOffset)) & this.vgai_ControlInts[vii_WhichAxis]) > 0);
         }
 
         /// <summary>
@@ -506,7 +506,7 @@ namespace DorreNo
             lock (this.vpu_Lock)
             {
                 // The error code is at slot base + 2, one word.
-                return this.xModbusReadInteger((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 2, 1);
+                return this.xModbusReadInteger((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeReadRegisterAxisOffset.voi_ErrorCode, 1);
             }
         }
 
@@ -515,7 +515,7 @@ namespace DorreNo
             lock (this.vpu_Lock)
             {
                 // Position, torque and velocity are floats at slot base + 12, + 14 and + 0x10.
-                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 12);
+                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeReadRegisterAxisOffset.vof_MotionFeedbackPosition);
             }
         }
 
@@ -523,7 +523,7 @@ namespace DorreNo
         {
             lock (this.vpu_Lock)
             {
-                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 14);
+                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeReadRegisterAxisOffset.vof_MotionFeedbackTorque);
             }
         }
 
@@ -531,33 +531,33 @@ namespace DorreNo
         {
             lock (this.vpu_Lock)
             {
-                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x10);
+                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeReadRegisterAxisOffset.vof_MotionFeedbackVelocity);
             }
         }
 
         public bool xRunPathQueue(int vii_axisSetNumber, bool vii_Trigger)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 11, vii_Trigger);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_TriggerPathQueue, vii_Trigger);
         }
 
         public bool xRunPathQueue(int vii_axisSetNumber)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), 11, 2);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber), (int) eeWriteBitsOffset.vib_TriggerPathQueue, (int) eeTriggerFunctionality.cycle);
         }
 
         public bool xWriteInterpolateAccel(int vii_axisSetNumber, float vif_Accel)
         {
-            return this.xModbusSetReal(vif_Accel, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 40);
+            return this.xModbusSetReal(vif_Accel, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelPath);
         }
 
         public bool xWriteInterpolateVelocity(int vii_axisSetNumber, float vif_Speed)
         {
-            return this.xModbusSetReal(vif_Speed, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + 0x1a);
+            return this.xModbusSetReal(vif_Speed, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisSetNumber(vii_axisSetNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_VelocityPath);
         }
 
         public bool xWriteMotionInvertDirection(int vii_AxisNumber, bool vib_InvertDirection)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 7, vib_InvertDirection);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_InvertDirection, vib_InvertDirection);
         }
 
         public bool xWriteMotionMaxError(int vii_AxisNumber, int vii_MaxError)
@@ -567,67 +567,67 @@ namespace DorreNo
 
         public bool xWriteMotionMultiStop(string vis_AxisToTrigger)
         {
-            return this.xWriteTriggerMulti(vis_AxisToTrigger, 5, 2);
+            return this.xWriteTriggerMulti(vis_AxisToTrigger, (int) eeWriteBitsOffset.vib_TriggerStop, (int) eeTriggerFunctionality.cycle);
         }
 
         public bool xWriteMotionTriggerMultiAbsolute(string vis_AxisToTrigger)
         {
-            return this.xWriteTriggerMulti(vis_AxisToTrigger, 1, 2);
+            return this.xWriteTriggerMulti(vis_AxisToTrigger, (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute, (int) eeTriggerFunctionality.cycle);
         }
 
         public bool xWriteMotionTriggerMultiRelative(string vis_AxisToTrigger)
         {
-            return this.xWriteTriggerMulti(vis_AxisToTrigger, 2, 2);
+            return this.xWriteTriggerMulti(vis_AxisToTrigger, (int) eeWriteBitsOffset.vib_TriggerMoveRelative, (int) eeTriggerFunctionality.cycle);
         }
 
         public bool xWriteMotionScaleDenominator(int vii_AxisNumber, int vii_Denomenator)
         {
-            return this.xModbusSetInteger(vii_Denomenator, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 4);
+            return this.xModbusSetInteger(vii_Denomenator, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vii_ScaleDenomenator);
         }
 
         public bool xWriteMotionScaleNumerator(int vii_AxisNumber, int vii_Numerator)
         {
-            return this.xModbusSetInteger(vii_Numerator, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 2);
+            return this.xModbusSetInteger(vii_Numerator, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vii_ScaleNumerator);
         }
 
         public bool xWriteMotionServoOn(int vii_AxisNumber, bool vib_Enable)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 0, vib_Enable);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_EnableAxis, vib_Enable);
         }
 
         public bool xWriteMotionSetAbsolutePosition(int vii_AxisNumber, float vif_AbsolutePosition)
         {
-            return this.xModbusSetReal(vif_AbsolutePosition, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x2c);
+            return this.xModbusSetReal(vif_AbsolutePosition, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PositionAbsolute);
         }
 
         public bool xWriteMotionSetAccelerationsAbsolute(int vii_AxisNumber, float vif_Acceleration)
         {
-            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 30);
+            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelAbsolute);
         }
 
         public bool xWriteMotionSetAccelerationsHome(int vii_AxisNumber, float vif_Acceleration)
         {
-            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x24);
+            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelHome);
         }
 
         public bool xWriteMotionSetAccelerationsJog(int vii_AxisNumber, float vif_Acceleration)
         {
-            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x2a);
+            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelJog);
         }
 
         public bool xWriteMotionSetAccelerationsRelative(int vii_AxisNumber, float vif_Acceleration)
         {
-            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x20);
+            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelRelative);
         }
 
         public bool xWriteMotionSetAccelerationsTorque(int vii_AxisNumber, float vif_Acceleration)
         {
-            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x22);
+            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelTorque);
         }
 
         public bool xWriteMotionSetAccelerationStop(int vii_AxisNumber, float vif_Acceleration)
         {
-            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x26);
+            return this.xModbusSetReal(vif_Acceleration, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_AccelStop);
         }
 
         /// <summary>
@@ -643,17 +643,17 @@ namespace DorreNo
             try
             {
                 num = 2;
-                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 7, vib_ReverseDirection);
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_InvertDirection, vib_ReverseDirection);
                 num = 3;
-                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15))
+                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerDirectionBitSet))
                 {
                     num = 4;
-                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 0);
+                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerDirectionBitSet, (int) eeTriggerFunctionality.off);
                     num = 5;
                     Thread.Sleep(40);
                 }
                 num = 6;
-                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 1);
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerDirectionBitSet, (int) eeTriggerFunctionality.on);
                 num = 7;
                 DateTime time = DateTime.Now.AddMilliseconds(15000.0);
                 bool flag2 = false;
@@ -667,9 +667,9 @@ namespace DorreNo
                     num = 11;
                     if (num2 >= 0)
                     {
-                        flag = (num2 & ((int) Math.Pow(2.0, 11.0))) > 0;
+                        flag = (num2 & ((int) Math.Pow(2.0, (double) eeReadMotionStatusFeedback.vob_DirectionBitWriteComplete))) > 0;
                         num = 12;
-                        flag2 = (num2 & ((int) Math.Pow(2.0, 12.0))) > 0;
+                        flag2 = (num2 & ((int) Math.Pow(2.0, (double) eeReadMotionStatusFeedback.vob_DirectionBitWriteError))) > 0;
                         num = 13;
                     }
                 }
@@ -680,43 +680,43 @@ namespace DorreNo
             }
             // Bit 15 is cleared on every path, including a timeout or an exception, so the next
             // call starts from low.
-            this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 15, 0);
+            this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerDirectionBitSet, (int) eeTriggerFunctionality.off);
             return flag;
         }
 
         public bool xWriteMotionSetHomingTorque(int vii_AxisNumber, float torquePercentage)
         {
-            return this.xModbusSetReal(torquePercentage, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x38);
+            return this.xModbusSetReal(torquePercentage, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_TorqueHome);
         }
 
         public bool xWriteMotionSetOrigin(int vii_AxisNumber, float vif_OriginSetPoint)
         {
-            return this.xModbusSetReal(vif_OriginSetPoint, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x36);
+            return this.xModbusSetReal(vif_OriginSetPoint, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_OriginPosition);
         }
 
         public bool xWriteMotionSetRelativeDistance(int vii_AxisNumber, float vif_RelativePosition)
         {
-            return this.xModbusSetReal(vif_RelativePosition, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x2e);
+            return this.xModbusSetReal(vif_RelativePosition, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_PositionRelative);
         }
 
         public bool xWriteMotionSetTorque(int vii_AxisNumber, float vif_TorquePercentage)
         {
-            return this.xModbusSetReal(vif_TorquePercentage, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x3a);
+            return this.xModbusSetReal(vif_TorquePercentage, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_TorqueModeLimit);
         }
 
         public bool xWriteMotionSetTorqueLimit(int vii_AxisNumber, int vii_TorqueLimit)
         {
-            return this.xModbusSetInteger(vii_TorqueLimit, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 10);
+            return this.xModbusSetInteger(vii_TorqueLimit, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vii_OverallTorqueLimit);
         }
 
         public bool xWriteMotionSetVelocityAbsolute(int vii_AxisNumber, float vif_Velocity)
         {
-            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x12);
+            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_VelocityAbsolute);
         }
 
         public bool xWriteMotionSetVelocityHome(int vii_AxisNumber, float vif_Velocity)
         {
-            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x18);
+            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_VelocityHome);
         }
 
         public bool xWriteMotionSetVelocityHomeFinal(int vii_AxisNumber, float vif_Velocity)
@@ -726,22 +726,22 @@ namespace DorreNo
 
         public bool xWriteMotionSetVelocityJog(int vii_AxisNumber, float vif_Velocity)
         {
-            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x1c);
+            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_VelocityJog);
         }
 
         public bool xWriteMotionSetVelocityRelative(int vii_AxisNumber, float vif_Velocity)
         {
-            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 20);
+            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_VelocityRelative);
         }
 
         public bool xWriteMotionSetVelocityTorque(int vii_AxisNumber, float vif_Velocity)
         {
-            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 0x16);
+            return this.xModbusSetReal(vif_Velocity, (this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeWriteRegisterOffset.vif_VelocityTorque);
         }
 
         public bool xWriteMotionStop(int vii_AxisNumber)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 5, 2);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerStop, (int) eeTriggerFunctionality.cycle);
         }
 
         /// <summary>
@@ -754,19 +754,19 @@ namespace DorreNo
             bool flag = false;
             lock (this.vpu_Lock)
             {
-                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 1))
+                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute))
                 {
-                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 1, 0);
+                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute, (int) eeTriggerFunctionality.off);
                     Thread.Sleep(40);
                 }
-                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 1, 1);
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute, (int) eeTriggerFunctionality.on);
                 // A status read error of -1 has all bits set, so it passes this test as if bit 1
                 // were set.
-                for (DateTime time = DateTime.Now.AddMilliseconds(200.0); !flag && (time.CompareTo(DateTime.Now) > 0); flag = (this.xReadMotionStatus(vii_AxisNumber) & ((int) Math.Pow(2.0, 1.0))) > 0)
+                for (DateTime time = DateTime.Now.AddMilliseconds(200.0); !flag && (time.CompareTo(DateTime.Now) > 0); flag = (this.xReadMotionStatus(vii_AxisNumber) & ((int) Math.Pow(2.0, (double) eeReadMotionStatusFeedback.vob_Moving))) > 0)
                 {
                     Thread.Sleep(10);
                 }
-                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 1, 0);
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute, (int) eeTriggerFunctionality.off);
             }
             return flag;
         }
@@ -777,25 +777,25 @@ namespace DorreNo
             {
                 if (vib_Run)
                 {
-                    return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 1, 1);
+                    return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute, (int) eeTriggerFunctionality.on);
                 }
-                return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 1, 0);
+                return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute, (int) eeTriggerFunctionality.off);
             }
         }
 
         public bool xWriteMotionTriggerHome(int vii_AxisNumber)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 3, 2);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerHome, (int) eeTriggerFunctionality.cycle);
         }
 
         public bool xWriteMotionTriggerJog(int vii_AxisNumber, bool vib_Run)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 12, vib_Run);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerJog, vib_Run);
         }
 
         public bool xWriteMotionTriggerMultiJog(string vis_AxisToTrigger, bool vib_Run)
         {
-            return this.xWriteTriggerMulti(vis_AxisToTrigger, 12, vib_Run);
+            return this.xWriteTriggerMulti(vis_AxisToTrigger, (int) eeWriteBitsOffset.vib_TriggerJog, vib_Run);
         }
 
         /// <summary>
@@ -806,17 +806,17 @@ namespace DorreNo
             bool flag = false;
             lock (this.vpu_Lock)
             {
-                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 2))
+                if (this.xModbusSetBoolGET(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveRelative))
                 {
-                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 2, 0);
+                    this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveRelative, (int) eeTriggerFunctionality.off);
                     Thread.Sleep(40);
                 }
-                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 2, 1);
-                for (DateTime time = DateTime.Now.AddMilliseconds(200.0); !flag && (time.CompareTo(DateTime.Now) > 0); flag = (this.xReadMotionStatus(vii_AxisNumber) & ((int) Math.Pow(2.0, 1.0))) > 0)
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveRelative, (int) eeTriggerFunctionality.on);
+                for (DateTime time = DateTime.Now.AddMilliseconds(200.0); !flag && (time.CompareTo(DateTime.Now) > 0); flag = (this.xReadMotionStatus(vii_AxisNumber) & ((int) Math.Pow(2.0, (double) eeReadMotionStatusFeedback.vob_Moving))) > 0)
                 {
                     Thread.Sleep(10);
                 }
-                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 2, 0);
+                this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveRelative, (int) eeTriggerFunctionality.off);
             }
             return flag;
         }
@@ -827,25 +827,25 @@ namespace DorreNo
             {
                 if (vib_Run)
                 {
-                    return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 2, 1);
+                    return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveRelative, (int) eeTriggerFunctionality.on);
                 }
-                return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 2, 0);
+                return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerMoveRelative, (int) eeTriggerFunctionality.off);
             }
         }
 
         public bool xWriteMotionTriggerSetHome(int vii_AxisNumber, bool vib_OnOff)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 3, vib_OnOff);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerHome, vib_OnOff);
         }
 
         public bool xWriteMotionTriggerSetOrigin(int vii_AxisNumber)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 4, 2);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerSetOrigin, (int) eeTriggerFunctionality.cycle);
         }
 
         public bool xWriteMotionTriggerTorque(int vii_AxisNumber, bool vib_Run)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 14, vib_Run);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerTorqueMode, vib_Run);
         }
 
         /// <summary>
@@ -901,7 +901,7 @@ namespace DorreNo
             lock (this.vpu_Lock)
             {
                 // The aux encoder is a float at slot base + 20.
-                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + 20);
+                return this.xModbusReadReal((this.vgci_InitialOffset + (this.xBaseGetControllerAxisNumber(vii_AxisNumber) * this.vgci_OffsetPerAxis)) + (int) eeReadRegisterAxisOffset.vof_MotionFeedbackAuxEncoder);
             }
         }
 
@@ -1011,7 +1011,7 @@ namespace DorreNo
 
         public bool xWriteMotionTriggerResetAbsEncoder(int vii_AxisNumber, bool vib_OnOff)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 6, vib_OnOff);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerResetAbsEncoder, vib_OnOff);
         }
 
         /// <summary>
@@ -1027,7 +1027,7 @@ namespace DorreNo
         /// </summary>
         public bool xWriteMotionTriggerSetOrigin(int vii_AxisNumber, bool vib_OnOff)
         {
-            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), 4, vib_OnOff);
+            return this.xWriteTrigger(this.xBaseGetControllerAxisNumber(vii_AxisNumber), (int) eeWriteBitsOffset.vib_TriggerSetOrigin, vib_OnOff);
         }
 
         /// <summary>
@@ -1102,7 +1102,7 @@ namespace DorreNo
         {
             lock (this.vpu_Lock)
             {
-                if (vii_TriggerFunctionality == 2)
+                if (vii_TriggerFunctionality == (int) eeTriggerFunctionality.cycle)
                 {
                     // Before a new pulse, one due clear is flushed. If it was for this same axis
                     // and bit, the 30 ms wait keeps the controller from seeing the old falling
@@ -1115,32 +1115,31 @@ namespace DorreNo
                 }
                 // Any nonzero mode, including 2, sets the bit. Only 0 clears it here.
                 bool flag = this.xModbusSetBool(vii_TriggerFunctionality != 0, vii_AxisNumber, vii_Offset);
-                if (vii_TriggerFunctionality == 2)
+                if (vii_TriggerFunctionality == (int) eeTriggerFunctionality.cycle)
                 {
                     // The entry is stamped after the write, so the delay counts from when the bit
                     // actually went high.
-                    TurnOffOutput output2 = new TurnOffOutput(DateTime.Now, vii_AxisNumber, vii_Offset);
-                    this.vgastruct_ToBeDisabled.Add(output2);
+                    this.vgastruct_ToBeDisabled.Add(new TurnOffOutput(DateTime.Now, vii_AxisNumber, vii_Offset));
                 }
                 // For these bits the call always waits 61 ms and then runs one background pass.
                 // With the 60 ms vgci_DelayTime, a pulse on these bits is normally cleared before
                 // the call returns.
                 switch (vii_Offset)
                 {
-                    case 1:
-                    case 2:
-                    case 3:
-                    case 8:
-                    case 10:
-                    case 9:
-                    case 11:
-                    case 13:
+                    case (int) eeWriteBitsOffset.vib_TriggerMoveAbsolute:
+                    case (int) eeWriteBitsOffset.vib_TriggerMoveRelative:
+                    case (int) eeWriteBitsOffset.vib_TriggerHome:
+                    case (int) eeWriteBitsOffset.vib_ClearPathQueue:
+                    case (int) eeWriteBitsOffset.vib_AddPathArc:
+                    case (int) eeWriteBitsOffset.vib_AddPathLine:
+                    case (int) eeWriteBitsOffset.vib_TriggerPathQueue:
+                    case (int) eeWriteBitsOffset.vib_TriggerQueueLoad:
                         Thread.Sleep(0x3d);
                         this.xBaseBackground();
                         // For bit 11 in mode 0 or 2, the clear is also written directly, twice.
                         // This holds the path-queue trigger low even if the queued clear was not
                         // sent.
-                        if (vii_Offset == 11 && vii_TriggerFunctionality != 1)
+                        if (vii_Offset == (int) eeWriteBitsOffset.vib_TriggerPathQueue && vii_TriggerFunctionality != (int) eeTriggerFunctionality.on)
                         {
                             this.xModbusSetBool(false, vii_AxisNumber, vii_Offset);
                             this.xModbusSetBool(false, vii_AxisNumber, vii_Offset);
