@@ -1002,7 +1002,7 @@ Catch_Error:
         Dim sAxisPositionX, sAxisPositionY As Single
         Dim sbSequence As Integer
         Dim intPointCount As Integer = 0
-        Dim xFirstCoord, yFirstCoord As Single
+        Dim xPrevCoord, yPrevCoord As Single
         Dim strArc As String
         Dim arc_start_ANGLE As Single 'start angle (x axis degrees)
         Dim arc_stop_ANGLE As Single 'stop angle (x axis degrees)
@@ -1011,8 +1011,8 @@ Catch_Error:
         Dim CoordSeparator As Char = Chr(253)
         Dim sw As Stopwatch = New Stopwatch
         Dim bInFirst As Boolean = False
-        xFirstCoord = StartPX
-        yFirstCoord = StartPY
+        xPrevCoord = StartPX
+        yPrevCoord = StartPY
 
         'Determine if this segment has any coordinate pairs.
         If C_COUNT(pattern_data, CoordSeparator) < 1 Then
@@ -1063,10 +1063,10 @@ Catch_Error:
                 ' RatioYByX is |dy/dx| from the previous point, and 1 when either difference is
                 ' zero, so no division by zero occurs. Example: (0,0) to (4,2) gives 0.5. Only the
                 ' top head uses it; front and bottom always pass 1.
-                If ((sAxisPositionY - yFirstCoord = 0) Or (sAxisPositionX - xFirstCoord = 0)) Then
+                If ((sAxisPositionY - yPrevCoord = 0) Or (sAxisPositionX - xPrevCoord = 0)) Then
                     RatioYByX = 1
                 Else
-                    RatioYByX = Abs((sAxisPositionY - yFirstCoord) / (sAxisPositionX - xFirstCoord))
+                    RatioYByX = Abs((sAxisPositionY - yPrevCoord) / (sAxisPositionX - xPrevCoord))
                 End If
 
                 ' From here a runtime error jumps to EXIT_NOW and the function returns False.
@@ -1176,8 +1176,8 @@ Catch_Error:
 
             End If
 
-            xFirstCoord = sAxisPositionX
-            yFirstCoord = sAxisPositionY
+            xPrevCoord = sAxisPositionX
+            yPrevCoord = sAxisPositionY
         Next
         Return True
 

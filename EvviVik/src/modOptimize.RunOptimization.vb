@@ -351,8 +351,8 @@ Error_Renamed:
         ' Clears retry flags left by an earlier run so they cannot force a retry now.
         ResetTrickOptimizerValues()
         While True                       'This would cause an infinite loop anyway if it continually failed
-            Dim dv As Short = 0, CalledRoutine As String = ""
-            If OPTIMIZE(dv, CalledRoutine) = True Then
+            Dim fileType As Short = 0, DataPath As String = ""
+            If OPTIMIZE(fileType, DataPath) = True Then
                 Exit While 'exit on success
             End If
             ' The loop repeats only while OPTIMIZE fails and has also requested a retry.
@@ -363,8 +363,8 @@ Error_Renamed:
         End While
         ' When flagged, OPTIMIZE runs once more and its result is not checked.
         If TrickOptimizer.UseOriginalOptimization Then
-            Dim dv As Short = 0, CalledRoutine As String = ""
-            OPTIMIZE(dv, CalledRoutine)
+            Dim fileType As Short = 0, DataPath As String = ""
+            OPTIMIZE(fileType, DataPath)
         End If
         ' Cleared again so the next run starts without flags.
         ResetTrickOptimizerValues()
