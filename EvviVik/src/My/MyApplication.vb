@@ -649,7 +649,7 @@ Startup_Error:
         idx = tmpdv.Find("CONVEYOR ESTOP")
 
         If idx <> -1 Then
-            CONVEYOR_CURTAIN = tmpdv(idx)("InputNumber") - 1
+            CONVEYOR_CURTAIN = NullCheckLong(tmpdv(idx)("InputNumber")) - 1
         End If
         idx = tmpdv.Find("CONVEYOR CURTAIN")
 
