@@ -337,7 +337,7 @@ Err_:
             dvMotionLogBack = Nothing
         End If
         ' clean up old log entries
-        ExecuteSQL("DELETE FROM MotionLog WHERE TimeOfMove < '" & Now.AddDays(-14) & "'", DataDB)
+        ExecuteSQL("DELETE FROM MotionLog WHERE TimeOfMove < '" & Now.AddDays(-14).ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", DataDB)
         Exit Sub
 Err_:
         SafelyDisplayError(Err.Description, "")
@@ -429,6 +429,7 @@ Send_it:
 Err_:
         SafelyDisplayError(Err.Description, "")
         ' After an error the routine shows it and exits. The rows are not retried.
+        If sbc IsNot Nothing Then sbc.Close()
         Resume [Send_it]
         Resume
 
