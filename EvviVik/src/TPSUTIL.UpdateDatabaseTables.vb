@@ -1038,10 +1038,9 @@ Partial Module TPSUTIL
 
             modAlnoviaUtils.ExecuteSQL("UPDATE SystemSettings SET AutoExport = 'None'", modAlnoviaUtils.DataDB)
             modAlnoviaUtils.ExecuteSQL("UPDATE SystemSettings SET AutoExportTime = '12:00:00'", modAlnoviaUtils.DataDB)
-            ' The '/' in the format string becomes the current culture's date separator. SQL
-            ' Server then reads the resulting month-first text under the session's date format
-            ' setting.
-            modAlnoviaUtils.ExecuteSQL("UPDATE SystemSettings SET LastAutoExport = '" & Now.ToString("MM/dd/yyyy HH:mm:ss") & "'", modAlnoviaUtils.DataDB)
+            ' The date is written with the invariant culture in the ISO 8601 form with a T, which
+            ' SQL Server reads the same way under any session date format setting.
+            modAlnoviaUtils.ExecuteSQL("UPDATE SystemSettings SET LastAutoExport = '" & Now.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", modAlnoviaUtils.DataDB)
 
         End If
         If vwSystemSettings Is Nothing Then vwSystemSettings = modAlnoviaUtils.GetDataView("SELECT * FROM SystemSettings WHERE PKey = -1", modAlnoviaUtils.DataDB, "", True)
