@@ -85,6 +85,8 @@ ErrHandler:
         SawToHSawOut = 0
         SawHClampAngle = 0
         SawToTensionRollerOut = 0
+        SawToBlackSawIn = 0
+        SawToBlackSawOut = 0
 
         Select Case RhinoVersion
             Case eRhinoMachineVersion.Pegasus, eRhinoMachineVersion.Metaler, eRhinoMachineVersion.Legacy      'Note - Metaler probably not right
