@@ -195,6 +195,10 @@ exit_function:
 
 exit_error:
         mySW.Stop()
+        SafelyDisplayError(Err.Description, "")
+        YasRunPathQueue(motorset, False)
+        YasClearPathQueue(motorset)
+        Stop_Button(0) = True
 
         Exit Sub
 
@@ -420,6 +424,7 @@ run_submit:
 
             If (Not SAW_MOTOR_IS_ON()) And Not bTestRun Then
                 If EstopRetry("TURN ON SAW MOTOR!") Then
+                    spinUpWaitIdx = 0
                     ' Waits up to 30 * 0.25 s = 7.5 s for the motor. The Continue then re-checks
                     ' it and prompts again if it is still off.
                     While Not SAW_MOTOR_IS_ON()
