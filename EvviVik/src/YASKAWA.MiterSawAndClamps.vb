@@ -284,9 +284,9 @@ BadexitRunMiterSaw:
     Public Sub RollerInOFF()
 
         If Demo = True Then Exit Sub
-        ' This selects by bHasDrills, not by version, so it can switch off a different output than
+        ' This selects by version, the same way RollerInON does, so it switches off the output
         ' RollerInON switched on.
-        If bHasDrills = False Then
+        If RhinoVersion = RV.v145 Or RhinoVersion = RV.v545 Or RhinoVersion = RV.v100 Or RhinoVersion = RV.v100_Sigma5 Then
             Call TurnOffOutput(ROLL_S_IN)
         Else
             If RhinoVersion = RV.v1400 Then
@@ -577,6 +577,7 @@ BAD_EXIT:
                 Call SMDualMove(mTX, MaxDim(mTX) - 0.125, mFX, MinDim(mFX) + 0.125, False)
                 Call SMMove(MaxDim(mTX) - 0.125, mTX, False, False, 0, False)
                 Call SMMove(MaxDim(mBX) - 0.125, mBX, False, False, 0, False)
+                If mTY <> -1 Then Call SMMove(MaxDim(mBY) - 1, mBY, False, False, 0, False)
                 Call SMMove(MaxDim(mBZ) - 0.125, mBZ, False, False, 0, False)
 
         End Select
@@ -623,7 +624,7 @@ BAD_EXIT:
             Case "BOTTOM"
                 If SMPosition(mBX, False) = MaxDim(mBX) - 0.125 AndAlso SMPosition(mBZ, False) = MaxDim(mBZ) - 0.125 Then
                     If mBY <> -1 Then
-                        If SMPosition(mBY, False) = MaxDim(mBY) - 0.125 Then
+                        If SMPosition(mBY, False) = MaxDim(mBY) - 1 Then
                             IsInLoadPosition = True
                         Else
                             IsInLoadPosition = False
@@ -650,7 +651,7 @@ BAD_EXIT:
                        SMPosition(mFX, False) = MinDim(mFX) + 0.125 AndAlso _
                        SMPosition(mFY, False) = MinDim(mFY) + 0.125 AndAlso _
                        SMPosition(mBX, False) = MaxDim(mBX) - 0.125 AndAlso _
-                       SMPosition(mBY, False) = MaxDim(mBY) - 0.125 AndAlso _
+                       SMPosition(mBY, False) = MaxDim(mBY) - 1 AndAlso _
                        SMPosition(mBZ, False) = MaxDim(mBZ) - 0.125 Then
                         IsInLoadPosition = True
                     Else
