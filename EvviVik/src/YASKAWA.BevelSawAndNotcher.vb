@@ -251,7 +251,7 @@ JumpFromError:
 
         YasTriggerJog(SAW_MOTOR, False)
         SMMove(MinDim(mStroke) + 0.125, mStroke)
-        TurnOnOutput(OIL_Bevel)
+        If Oil Then TurnOnOutput(OIL_Bevel)
         YasSetTorque(mBevelDrive, TorqueLimit)
         ' Spin-up only runs when the drive is nearly stopped, so a saw already turning is not
         ' re-jogged. Jogging to 0, waiting, then to the target restarts the jog from rest. Speed
@@ -501,7 +501,9 @@ JumpFromError:
         Dim LowerPos As Double
         Dim LowerDiff As Double
 
-        ' Folds angles past 90 onto their mirror, so 135 is treated as 45.
+        ' SMBevelAngleMove adds half a turn to targets above 90, so 315 is taken back to 135 first.
+        ' Angles past 90 are then folded onto their mirror, so 135 is treated as 45.
+        If Angle > 180 Then Angle -= 180
         If Angle > 90 Then Angle = 180 - Angle
         If PartHeight >= 3 Then Return ToolIndex(mBevelStroke)
         If Angle <= 40 Then Return ToolIndex(mBevelStroke)
@@ -553,7 +555,7 @@ ErrorHandler:
 
                 If ReturnKeyStr = "NO" Then
                     Stop_Button(0) = True
-                    Exit Do
+                    GoTo JumpFromEjectMat
                 End If
                 If Stop_Button(0) Then GoTo JumpFromEjectMat
                 If SMStop(0) Then GoTo JumpFromEjectMat

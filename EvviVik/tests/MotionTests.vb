@@ -249,4 +249,31 @@ Public Class MotionTests
         End Using
         Assert.Equal({"PUSHER 0 Manual"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("MotorName") & " " & r("AxisName") & " " & r("ScreenName")))
     End Sub
+
+    ''' <summary>
+    ''' EjectMaterial asks to insert material first; CANCEL on that prompt ends it as a stop, and the
+    ''' pusher does not jog, even with the out eye blocked. A jog would carry the stick out of the
+    ''' eye, which then clears.
+    ''' </summary>
+    <Fact>
+    Public Sub Cancelling_the_insert_material_prompt_leaves_the_pusher_still()
+        SMMove(100, mPusher, False, False, 0, False)
+        Machine.SetInput(Controller, EYE_OUT, True)
+        Dim tmr As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler tmr.Tick,
+            Sub()
+                Dim Prompt As frmOPTMSG = Application.OpenForms.OfType(Of frmOPTMSG).FirstOrDefault(Function(f) f.Visible)
+                If Prompt IsNot Nothing Then Prompt.btnNegative.PerformClick()
+                If Math.Abs(YasReadPosition(mPusher) - 100) > 1 Then Machine.SetInput(Controller, EYE_OUT, False)
+            End Sub
+        tmr.Start()
+        Try
+            Assert.False(EjectMaterial(False))
+        Finally
+            tmr.Dispose()
+            Machine.SetInput(Controller, EYE_OUT, Nothing)
+            Stop_Button(0) = False
+        End Try
+        Assert.Equal(100.0F, YasReadPosition(mPusher), 2)
+    End Sub
 End Class
