@@ -13,8 +13,8 @@ Partial Module YASKAWA
         MotorRows = GetDataView("SELECT * FROM MotorSettings WHERE MachineNumber = " & CInt(RhinoVersion) & " ORDER BY motor_number", DataDB, "", True)
         If RhinoVersion = RV.v1400 Then
             For x = 0 To MotorRows.Count - 1
-                frmOPTMSG.lblMessageLabel.Text = "WRITING PARAMETERS - " & GetMotorNameFromIndex(Motor)
                 Motor = MotorRows(x).Item("Motor_Number")
+                frmOPTMSG.lblMessageLabel.Text = "WRITING PARAMETERS - " & GetMotorNameFromIndex(Motor)
                 Completed = YasServoON(Motor, False)
                 If WriteParameters Then
                     Select Case Motor
@@ -315,9 +315,9 @@ ErrHandler:
         If count > 0 Then
             MotorCount = count
             For x = 0 To MotorRows.Count - 1
+                Motor = MotorRows(x).Item("Motor_Number")
                 frmOPTMSG.lblMessageLabel.Text = "INITIALIZING MOTORS " & Motor
                 Application.DoEvents()
-                Motor = MotorRows(x).Item("Motor_Number")
                 Select Case Motor 'Start of initialization procedure
                     Case mPusher
                         Completed = YasControl1.xWriteMotionTriggerSetHome(Motor, False)
