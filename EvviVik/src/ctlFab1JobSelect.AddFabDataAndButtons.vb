@@ -51,6 +51,7 @@ Partial Public Class ctlFab1JobSelect
 
         Dim iRow As Integer
         Dim drTemp As DataRow
+        Dim PrevMaxDepth As Object = Nothing
         For iRow = 0 To dvFabOperations.Count - 1
             drTemp = dcFabData.DT.NewRow
             drTemp.Item("YLocation") = StartY
@@ -75,10 +76,13 @@ Partial Public Class ctlFab1JobSelect
             If iRow = 0 Then
                 drTemp.Item("MaxDepth") = dvFabOperations(iRow).Item("DEPTH")
             Else
-                If NullCheckNum(drTemp.Item("MaxDepth"), 0) < NullCheckNum(dvFabOperations(iRow).Item("DEPTH"), 0) Then
+                If NullCheckNum(PrevMaxDepth, 0) < NullCheckNum(dvFabOperations(iRow).Item("DEPTH"), 0) Then
                     drTemp.Item("MaxDepth") = dvFabOperations(iRow).Item("DEPTH")
+                Else
+                    drTemp.Item("MaxDepth") = PrevMaxDepth
                 End If
             End If
+            PrevMaxDepth = drTemp.Item("MaxDepth")
 
             ' -1 means no extrusion match, and the material size and plane columns are then left
             ' unset.
