@@ -18,6 +18,7 @@ Partial Public Class ctlFab6FabJob
         End If
 
         PatternQuantity = 1
+        PartQuantity = CutQuantity
         If FabRun.MatchPart <> "" Then
             LeadsAndTrails = FabRun.MatchPart.Split("|")
             ' MatchPart holds "|"-separated pieces, and each cut makes one part more than there
@@ -51,8 +52,8 @@ Partial Public Class ctlFab6FabJob
             dr("PatternsCompleted") += PatternQuantity
             ' Running average weighted by pattern count, e.g. a stored yield of 80 over 4 patterns
             ' plus a new yield of 90 for 1 pattern gives (320 + 90) / 5 = 82. The new yield text
-            ' is added once, even when this run adds more than one pattern.
-            dr("Yield") = ((pQty + Val(txtYield.Text)) / dr("PatternsCompleted"))
+            ' is weighted by the number of patterns this run adds.
+            dr("Yield") = ((pQty + Val(txtYield.Text) * PatternQuantity) / dr("PatternsCompleted"))
             dr.EndEdit()
         End If
         dcTotals.UpdateTable()
