@@ -122,6 +122,9 @@ ErrHandler:
 
         Call SafelyDisplayError(Err.Description, "")
 
+        If Demo = False Then Call TurnOffAllOutput()
+        Call KillDLLs()
+
         End
 
         Resume
