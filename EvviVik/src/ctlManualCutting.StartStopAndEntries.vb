@@ -222,6 +222,7 @@ errorhandler:
 
         SafelyDisplayError(Err.Description, "")
         frmMain.Cursor = Cursors.Default
+        Enabled = True
 
     End Sub
 
