@@ -313,6 +313,8 @@ Partial Public Class ctlSystemSettings
                         If txt.Name <> "txtBackupDistance" And _
                         txt.Name <> "txtSawKerf" And _
                         txt.Name <> "txtJigTool" And _
+                        txt.Name <> "txtSawRPM" And _
+                        txt.Name <> "txtBevelRPM" And _
                         txt.Name <> "txtDefaultStockLength" Then
 
                             txt.Text = "0"
