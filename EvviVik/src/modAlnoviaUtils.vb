@@ -81,6 +81,8 @@ ErrHandler:
         End
         Exit While
       End If
+      Threading.Thread.Sleep(1000)
+      sOUT.Refresh()
     End While
 
     Return
@@ -115,7 +117,7 @@ ErrHandler:
     ' ExecuteSQL, so a timeout on the DELETE itself also lands here.
     If SQLStatement.Contains("MotionLog") And Err.Description.Contains("Execution Timeout Expired") Then
       ' The trim always works on DataDB, whichever connection the failing statement was given.
-      DataDB.Open()
+      If DataDB.State <> ConnectionState.Open Then DataDB.Open()
       Dim dv As DataView = GetDataView("SELECT COUNT(*) FROM MotionLog", DataDB)
       While dv(0)(0) > 10000
 
@@ -272,6 +274,7 @@ ErrHandler:
     'This function is called by the error handler in most procedures.
 
     Dim m, m2 As String
+    Static bReporting As Boolean
 
     On Error GoTo ErrHandler
 
@@ -338,8 +341,12 @@ ErrHandler:
     Exit Sub
 
 ErrHandler:
-    ' An error raised here is reported through a fresh call to this same routine.
-    SafelyDisplayError(Err.Description)
+    ' An error raised here is reported once through a fresh call to this same routine.
+    If Not bReporting Then
+      bReporting = True
+      SafelyDisplayError(Err.Description)
+      bReporting = False
+    End If
     Exit Sub
 
   End Sub
@@ -391,9 +398,8 @@ ErrHandler:
         Case "B" : tableColumn.DataType = GetType(Boolean) : tableColumn.DefaultValue = False
       End Select
 
-      ' The name is compared here before trimming, so "A, O4" does not mark O4. AddDataViewColumns
-      ' trims the name first.
-      If sSplit(ColCount) = "O4" Then
+      ' The name is trimmed before it is compared, so "A, O4" marks O4, as in AddDataViewColumns.
+      If sSplit(ColCount).Trim = "O4" Then
         'This sets the primary key for the column.  If the column name is "O4" it makes it a unique column
         PrimaryKeyColumns(0) = tableColumn
         tableColumn.Unique = True
@@ -577,6 +583,7 @@ ErrHandler:
         End If
 
       Next
+      Console.WriteLine(sb.ToString)
     Next
 
     Exit Sub
@@ -636,6 +643,7 @@ ErrHandler:
         End If
 
       Next
+      Console.WriteLine(sb.ToString)
     Next
 
     Exit Sub
@@ -693,6 +701,7 @@ ErrHandler:
           sb.Append(col(ColCount).PadRight(iFieldSizes(ColCount) + 2))
         End If
       Next
+      Console.WriteLine(sb.ToString)
     Next
 
     Exit Sub
@@ -760,6 +769,7 @@ ErrHandler:
           sb.Append(col(ColCount).PadRight(iFieldSizes(ColCount) + 2))
         End If
       Next
+      Console.WriteLine(sb.ToString)
     Next
 
     Exit Sub
@@ -866,13 +876,14 @@ Standard:
 ExitHere:
     Exit Function
 
-' Every error here is swallowed, and the function returns Nothing.
+' Every error here is reported, and the function returns Nothing.
 ErrHandler:
 
     Select Case Err.Number
 
     End Select
 
+    SafelyDisplayError(Err.Description)
     Resume ExitHere
 
   End Function
@@ -911,11 +922,12 @@ ErrHandler:
     Select Case Err.Number
     End Select
 
-    ' Resume runs the failing line again, so these two errors are retried with no limit until the
-    ' fill succeeds.
-    If Err.Description.ToUpper = "Invalid column name 'VertListCount'.".ToUpper Then Resume
+    ' A missing VertListCount column is shown and the function returns Nothing.
+    If Err.Description.ToUpper = "Invalid column name 'VertListCount'.".ToUpper Then SafelyDisplayError(Err.Description) : Resume ExitHere
     ' A missing G1 column returns Nothing without any message.
     If Err.Description = "Invalid column name 'G1'." Then Resume ExitHere
+    ' Resume runs the failing line again, so a reader that another thread (such as the run time
+    ' estimate) holds open on the same connection is waited out.
     If Err.Description.Contains("open DataReader associated") Then Resume
     SafelyDisplayError(Err.Description)
     Resume ExitHere
@@ -1060,6 +1072,12 @@ ErrHandler:
     dlTotalBytes = CStr(e.TotalBytesToReceive)
     dlProgress = CStr(e.ProgressPercentage)
   End Sub
+  Private Sub DownloadCompletedCallback(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+    Dim WC As WebClient = CType(sender, WebClient)
+    RemoveHandler WC.DownloadProgressChanged, AddressOf DownloadProgressCallback
+    RemoveHandler WC.DownloadFileCompleted, AddressOf DownloadCompletedCallback
+    WC.Dispose()
+  End Sub
   Public Function DownloadFile(ByVal URL As String, ByVal FileName As String)
 
     On Error GoTo ErrHandler
@@ -1068,9 +1086,11 @@ ErrHandler:
 
     ' The file is saved beside the application in the GetAppPath folder.
     WC.DownloadFile(URL, GetAppPath() & "\" & FileName)
+    WC.Dispose()
     Exit Function
 
 ErrHandler:
+    If Not WC Is Nothing Then WC.Dispose()
     MsgBox("Download File" & Err.Description)
     Exit Function
   End Function
@@ -1084,6 +1104,7 @@ ErrHandler:
 
     Dim WC As New WebClient
     AddHandler WC.DownloadProgressChanged, AddressOf DownloadProgressCallback
+    AddHandler WC.DownloadFileCompleted, AddressOf DownloadCompletedCallback
 
     Dim U As New Uri(URL)
 
