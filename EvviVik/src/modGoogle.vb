@@ -27,6 +27,7 @@ Module modGoogle
         Dim stream As New FileStream(GetAppPath() & "\SmartFilter-faed233fe29b.json", FileMode.Open, FileAccess.Read)
         editedPath = "token.json"
         Dim credential As GoogleCredential = GoogleCredential.FromStream(stream)
+        stream.Close()
         credential = credential.CreateScoped(Scopes)
 
         ' Create the Google Sheets API service.
@@ -40,6 +41,7 @@ Module modGoogle
         spreadsheetId = "YOUR_SPREADSHEET_ID" 'Hardcode CUSTOMER DATA
         Exit Sub
 Err_:
+        If stream IsNot Nothing Then stream.Close()
         SafelyDisplayError(Err.Description, "")
 
     End Sub
