@@ -260,7 +260,7 @@ Module modMain
         If retval = 0 Then
             MsgBox("Cannot open printer " & lpjobname)
         Else
-            i = StartDocPrinter(PRINTHANDLE, 1, d)
+            i = StartDocPrinter(New IntPtr(PRINTHANDLE), 1, d)
             retval = StartPagePrinter(PRINTHANDLE)
             retval = WritePrinter(PRINTHANDLE, Prntstr, Len(Prntstr), copied)
             retval = EndPagePrinter(PRINTHANDLE)
@@ -282,7 +282,9 @@ errtrap:
         ' The string is converted to ANSI, one byte per character, so nLen works as the byte count
         ' only while the label text stays single-byte.
         pBytes = Marshal.StringToCoTaskMemAnsi(szString)
-        SendBytesToPrinter(szPrinterName, pBytes, nLen)
+        If Not SendBytesToPrinter(szPrinterName, pBytes, nLen) Then
+            SafelyDisplayError("Cannot print to printer " & szPrinterName, "")
+        End If
         ' The buffer is freed only after SendBytesToPrinter returns, because the spooler reads
         ' from it during WritePrinter.
         Marshal.FreeCoTaskMem(pBytes)

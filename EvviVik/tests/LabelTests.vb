@@ -180,10 +180,13 @@ Public Class LabelTests
         Assert.Contains("""BIN: 3""", Label)
     End Sub
 
-    ''' <summary>WriteToPrntr sends the label's text itself to the printer TPS1.</summary>
+    ''' <summary>
+    ''' WriteToPrntr sends the label's text itself to the printer TPS1, in a job named by its job
+    ''' name (the printer stand-in puts it into the file's name).
+    ''' </summary>
     <Fact>
     Public Sub Label_written_to_the_printer_port_is_its_text()
-        Dim Label As String = Printed("TPS1", Sub() EvviVik.modMain.WriteToPrntr("N" & vbCrLf & "P1" & vbCrLf, "LABEL-1", "LPT1"))
+        Dim Label As String = Printed("TPS1_LABEL-1", Sub() EvviVik.modMain.WriteToPrntr("N" & vbCrLf & "P1" & vbCrLf, "LABEL-1", "LPT1"))
 
         Assert.Equal("N" & vbCrLf & "P1" & vbCrLf, Label)
     End Sub
