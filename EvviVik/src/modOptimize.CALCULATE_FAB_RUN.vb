@@ -199,7 +199,7 @@ Partial Module modOptimize
             If I = 1 Then
                 LastTrailAngle = 0
             Else
-                LastTrailAngle = NullCheckSingle(CurctlFab6FabJob.fgPatternDetails.GetData(I - 1, "TrailAngle"))
+                LastTrailAngle = If(bHasMiter, NullCheckSingle(CurctlFab6FabJob.fgPatternDetails.GetData(I - 1, "TrailAngle")), 90.0F)
             End If
 
             'DO LEAD CUT IF TrailANGLE HAS CHANGED
@@ -288,7 +288,7 @@ Partial Module modOptimize
                 INSERT(WORD, PatternStringResult, 1, Chr(255))
             End If
 
-            FABLOG = FABLOG + NullCheckStr(CurctlFab6FabJob.fgPatternDetails.GetData(I, "LENGTH")) + " - " + PatternStringResult
+            FABLOG = FABLOG + NullCheckStr(CurctlFab6FabJob.fgPatternDetails.GetData(I + 1, "LENGTH")) + " - " + PatternStringResult
 
             ' Field J of this split is paired with FabData row J, so the two must be in the same
             ' order. A row past the last field raises an error that ends the run through L4.
