@@ -183,6 +183,7 @@ Module modScreens
             ' data.
             If ShowScrnType = CurScreen Then
                 frmMain.Cursor = Cursors.Default
+                bLoadingScreen = False
                 Return
             End If
         End If
@@ -752,6 +753,7 @@ ErrHand:
 
         uGr = frmMain.CreateGraphics
         lngPixels = CLng(lngTwips / 1440 * uGr.DpiX)
+        uGr.Dispose()
         Return lngPixels
     End Function
 
@@ -764,6 +766,7 @@ ErrHand:
 
         uGr = frmMain.CreateGraphics
         lngPixels = CLng(lngTwips / 1440 * uGr.DpiY)
+        uGr.Dispose()
         Return lngPixels
     End Function
 
@@ -775,14 +778,16 @@ ErrHand:
         Dim uc As Graphics
 
         uc = frmMain.CreateGraphics
-        Return CLng(CSng(lPixels * (1440 / uc.DpiX)))
+        ConvertPixelsToTwipsX = CLng(CSng(lPixels * (1440 / uc.DpiX)))
+        uc.Dispose()
     End Function
 
     Public Function ConvertPixelsToTwipsY(lPixels As Long) As Long
         Dim uc As Graphics
 
         uc = frmMain.CreateGraphics
-        Return CLng(CSng(lPixels * (1440 / uc.DpiY)))
+        ConvertPixelsToTwipsY = CLng(CSng(lPixels * (1440 / uc.DpiY)))
+        uc.Dispose()
     End Function
 
     ' The VB6 Right, Left functions are a 1-based system, not 0-based.
