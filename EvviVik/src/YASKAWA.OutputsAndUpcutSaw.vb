@@ -186,7 +186,7 @@ stop_path_queue:
 
         End If
 
-' A stop, halt or demo exit also ends here, so the queue is cleared on those exits too.
+' A stop, halt, demo exit or error also ends here, so the queue is cleared on those exits too.
 exit_function:
         YasClearPathQueue(motorset)
         mySW.Stop()
@@ -194,13 +194,10 @@ exit_function:
         Exit Sub
 
 exit_error:
-        mySW.Stop()
         SafelyDisplayError(Err.Description, "")
         YasRunPathQueue(motorset, False)
-        YasClearPathQueue(motorset)
         Stop_Button(0) = True
-
-        Exit Sub
+        Resume exit_function
 
     End Sub
 

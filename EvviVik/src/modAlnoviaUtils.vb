@@ -922,8 +922,6 @@ ErrHandler:
     Select Case Err.Number
     End Select
 
-    ' A missing VertListCount column is shown and the function returns Nothing.
-    If Err.Description.ToUpper = "Invalid column name 'VertListCount'.".ToUpper Then SafelyDisplayError(Err.Description) : Resume ExitHere
     ' A missing G1 column returns Nothing without any message.
     If Err.Description = "Invalid column name 'G1'." Then Resume ExitHere
     ' Resume runs the failing line again, so a reader that another thread (such as the run time
